@@ -1,0 +1,1936 @@
+Partial Public Class Cliente
+    Inherits System.Windows.Forms.Form
+
+#Region " Código generado por el Diseñador de Windows Forms "
+
+    'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento
+    'Puede modificarse utilizando el Diseñador de Windows Forms. 
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Cliente))
+        Me.cmdAnterior = New System.Windows.Forms.Button
+        Me.cmdSiguiente = New System.Windows.Forms.Button
+        Me.cmdPrimero = New System.Windows.Forms.Button
+        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.Label75 = New System.Windows.Forms.Label
+        Me.Label73 = New System.Windows.Forms.Label
+        Me.TextBox24 = New System.Windows.Forms.TextBox
+        Me.Label46 = New System.Windows.Forms.Label
+        Me.Label47 = New System.Windows.Forms.Label
+        Me.TextBox23 = New System.Windows.Forms.TextBox
+        Me.Label44 = New System.Windows.Forms.Label
+        Me.Label45 = New System.Windows.Forms.Label
+        Me.TextBox21 = New System.Windows.Forms.TextBox
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.Label40 = New System.Windows.Forms.Label
+        Me.TextBox18 = New System.Windows.Forms.TextBox
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.Label34 = New System.Windows.Forms.Label
+        Me.TextBox16 = New System.Windows.Forms.TextBox
+        Me.Label28 = New System.Windows.Forms.Label
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.TextBox14 = New System.Windows.Forms.TextBox
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.TextBox13 = New System.Windows.Forms.TextBox
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.TxtMoneda3 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.TxtMoneda2 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TxtMoneda1 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.TxtConta1 = New TextConta.TxtConta
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.Label31 = New System.Windows.Forms.Label
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.Label43 = New System.Windows.Forms.Label
+        Me.TextBox15 = New System.Windows.Forms.TextBox
+        Me.Label41 = New System.Windows.Forms.Label
+        Me.TextBox22 = New System.Windows.Forms.TextBox
+        Me.Label42 = New System.Windows.Forms.Label
+        Me.TextBox11 = New System.Windows.Forms.TextBox
+        Me.TextBox10 = New System.Windows.Forms.TextBox
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.TextBox9 = New System.Windows.Forms.TextBox
+        Me.TextBox8 = New System.Windows.Forms.TextBox
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.FlatComboBox1 = New vbWindowsUI.FlatComboBox
+        Me.TextBox7 = New System.Windows.Forms.TextBox
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.TextBox12 = New System.Windows.Forms.TextBox
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.Label20 = New System.Windows.Forms.Label
+        Me.TextBox17 = New System.Windows.Forms.TextBox
+        Me.Label32 = New System.Windows.Forms.Label
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.Label35 = New System.Windows.Forms.Label
+        Me.Fecha1 = New Fecha.Fecha
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.cmdReporte = New System.Windows.Forms.Button
+        Me.cmdCancelar = New System.Windows.Forms.Button
+        Me.cmdModificar = New System.Windows.Forms.Button
+        Me.cmdBuscar = New System.Windows.Forms.Button
+        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.Label37 = New System.Windows.Forms.Label
+        Me.Panel0 = New System.Windows.Forms.Panel
+        Me.Panel6 = New System.Windows.Forms.Panel
+        Me.Label71 = New System.Windows.Forms.Label
+        Me.Label70 = New System.Windows.Forms.Label
+        Me.Label69 = New System.Windows.Forms.Label
+        Me.Label68 = New System.Windows.Forms.Label
+        Me.Label67 = New System.Windows.Forms.Label
+        Me.Label66 = New System.Windows.Forms.Label
+        Me.Label65 = New System.Windows.Forms.Label
+        Me.Label64 = New System.Windows.Forms.Label
+        Me.Label63 = New System.Windows.Forms.Label
+        Me.Label62 = New System.Windows.Forms.Label
+        Me.Label61 = New System.Windows.Forms.Label
+        Me.Label60 = New System.Windows.Forms.Label
+        Me.Label59 = New System.Windows.Forms.Label
+        Me.Label58 = New System.Windows.Forms.Label
+        Me.Label57 = New System.Windows.Forms.Label
+        Me.Label56 = New System.Windows.Forms.Label
+        Me.Label55 = New System.Windows.Forms.Label
+        Me.Label54 = New System.Windows.Forms.Label
+        Me.Label51 = New System.Windows.Forms.Label
+        Me.Label50 = New System.Windows.Forms.Label
+        Me.Label52 = New System.Windows.Forms.Label
+        Me.Label53 = New System.Windows.Forms.Label
+        Me.cmdIdentificacion = New System.Windows.Forms.Button
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.CheckBox5 = New System.Windows.Forms.CheckBox
+        Me.CheckBox4 = New System.Windows.Forms.CheckBox
+        Me.Label72 = New System.Windows.Forms.Label
+        Me.CheckBox3 = New System.Windows.Forms.CheckBox
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.Label36 = New System.Windows.Forms.Label
+        Me.Fecha2 = New Fecha.Fecha
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.TextBox5 = New System.Windows.Forms.TextBox
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label76 = New System.Windows.Forms.Label
+        Me.Label74 = New System.Windows.Forms.Label
+        Me.cmdVentas = New System.Windows.Forms.Button
+        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.dgcontacto = New System.Windows.Forms.DataGrid
+        Me.TextBox20 = New System.Windows.Forms.TextBox
+        Me.cmdObservacion = New System.Windows.Forms.Button
+        Me.cmdVistaPrevia = New System.Windows.Forms.Button
+        Me.Tool1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.cmdEliminar = New System.Windows.Forms.Button
+        Me.cmdNuevo = New System.Windows.Forms.Button
+        Me.cmdGrabar = New System.Windows.Forms.Button
+        Me.cmdUltimo = New System.Windows.Forms.Button
+        Me.cmdUbicacion = New System.Windows.Forms.Button
+        Me.BottomRightColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.CheckBox2 = New vbWindowsUI.FlatCheckBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TextBox6 = New System.Windows.Forms.TextBox
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label24 = New System.Windows.Forms.Label
+        Me.cmddatosctacte = New System.Windows.Forms.Button
+        Me.Panel5 = New System.Windows.Forms.Panel
+        Me.dgdatos = New System.Windows.Forms.DataGrid
+        Me.TextBox25 = New System.Windows.Forms.TextBox
+        Me.Label48 = New System.Windows.Forms.Label
+        Me.Label49 = New System.Windows.Forms.Label
+        Me.Panel3.SuspendLayout()
+        Me.Panel2.SuspendLayout()
+        Me.Panel0.SuspendLayout()
+        Me.Panel6.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        Me.Panel4.SuspendLayout()
+        CType(Me.dgcontacto, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel5.SuspendLayout()
+        CType(Me.dgdatos, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'cmdAnterior
+        '
+        Me.cmdAnterior.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdAnterior.BackColor = System.Drawing.Color.Transparent
+        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdAnterior.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdAnterior.Location = New System.Drawing.Point(640, 40)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Size = New System.Drawing.Size(96, 23)
+        Me.cmdAnterior.TabIndex = 6
+        Me.cmdAnterior.Text = "&Anterior"
+        '
+        'cmdSiguiente
+        '
+        Me.cmdSiguiente.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdSiguiente.BackColor = System.Drawing.Color.Transparent
+        Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdSiguiente.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdSiguiente.Location = New System.Drawing.Point(640, 64)
+        Me.cmdSiguiente.Name = "cmdSiguiente"
+        Me.cmdSiguiente.Size = New System.Drawing.Size(96, 23)
+        Me.cmdSiguiente.TabIndex = 7
+        Me.cmdSiguiente.Text = "&Siguiente"
+        '
+        'cmdPrimero
+        '
+        Me.cmdPrimero.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdPrimero.BackColor = System.Drawing.Color.Transparent
+        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdPrimero.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdPrimero.Location = New System.Drawing.Point(640, 16)
+        Me.cmdPrimero.Name = "cmdPrimero"
+        Me.cmdPrimero.Size = New System.Drawing.Size(96, 23)
+        Me.cmdPrimero.TabIndex = 5
+        Me.cmdPrimero.Text = "&Primero"
+        '
+        'Panel3
+        '
+        Me.Panel3.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel3.BackColor = System.Drawing.Color.Transparent
+        Me.Panel3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel3.Controls.Add(Me.Label75)
+        Me.Panel3.Controls.Add(Me.Label73)
+        Me.Panel3.Controls.Add(Me.TextBox24)
+        Me.Panel3.Controls.Add(Me.Label46)
+        Me.Panel3.Controls.Add(Me.Label47)
+        Me.Panel3.Controls.Add(Me.TextBox23)
+        Me.Panel3.Controls.Add(Me.Label44)
+        Me.Panel3.Controls.Add(Me.Label45)
+        Me.Panel3.Controls.Add(Me.TextBox21)
+        Me.Panel3.Controls.Add(Me.Label39)
+        Me.Panel3.Controls.Add(Me.Label40)
+        Me.Panel3.Controls.Add(Me.TextBox18)
+        Me.Panel3.Controls.Add(Me.Label29)
+        Me.Panel3.Controls.Add(Me.Label34)
+        Me.Panel3.Controls.Add(Me.TextBox16)
+        Me.Panel3.Controls.Add(Me.Label28)
+        Me.Panel3.Controls.Add(Me.Label23)
+        Me.Panel3.Controls.Add(Me.TextBox14)
+        Me.Panel3.Controls.Add(Me.Label19)
+        Me.Panel3.Controls.Add(Me.Label21)
+        Me.Panel3.Controls.Add(Me.TextBox13)
+        Me.Panel3.Controls.Add(Me.Label13)
+        Me.Panel3.Controls.Add(Me.Label14)
+        Me.Panel3.Controls.Add(Me.TxtMoneda3)
+        Me.Panel3.Controls.Add(Me.Label12)
+        Me.Panel3.Controls.Add(Me.Label11)
+        Me.Panel3.Controls.Add(Me.TxtMoneda2)
+        Me.Panel3.Controls.Add(Me.TxtMoneda1)
+        Me.Panel3.Controls.Add(Me.Label27)
+        Me.Panel3.Controls.Add(Me.Label26)
+        Me.Panel3.Controls.Add(Me.TxtConta1)
+        Me.Panel3.Controls.Add(Me.Label16)
+        Me.Panel3.Controls.Add(Me.Label31)
+        Me.Panel3.Location = New System.Drawing.Point(16, 192)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(720, 312)
+        Me.Panel3.TabIndex = 24
+        '
+        'Label75
+        '
+        Me.Label75.BackColor = System.Drawing.Color.Transparent
+        Me.Label75.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label75.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label75.Location = New System.Drawing.Point(264, 152)
+        Me.Label75.Name = "Label75"
+        Me.Label75.Size = New System.Drawing.Size(160, 48)
+        Me.Label75.TabIndex = 183
+        Me.Label75.Text = "Label75"
+        Me.Label75.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label73
+        '
+        Me.Label73.BackColor = System.Drawing.Color.Transparent
+        Me.Label73.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label73.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label73.Location = New System.Drawing.Point(424, 152)
+        Me.Label73.Name = "Label73"
+        Me.Label73.Size = New System.Drawing.Size(264, 48)
+        Me.Label73.TabIndex = 182
+        Me.Label73.Text = "Label73"
+        Me.Label73.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox24
+        '
+        Me.TextBox24.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox24.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox24.Location = New System.Drawing.Point(144, 105)
+        Me.TextBox24.MaxLength = 5
+        Me.TextBox24.Name = "TextBox24"
+        Me.TextBox24.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox24.TabIndex = 177
+        Me.TextBox24.Text = "TEXTBOX24"
+        '
+        'Label46
+        '
+        Me.Label46.BackColor = System.Drawing.Color.Transparent
+        Me.Label46.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label46.Location = New System.Drawing.Point(-24, 105)
+        Me.Label46.Name = "Label46"
+        Me.Label46.Size = New System.Drawing.Size(160, 20)
+        Me.Label46.TabIndex = 178
+        Me.Label46.Text = "Label46"
+        Me.Label46.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label47
+        '
+        Me.Label47.BackColor = System.Drawing.Color.Transparent
+        Me.Label47.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label47.Location = New System.Drawing.Point(232, 105)
+        Me.Label47.Name = "Label47"
+        Me.Label47.Size = New System.Drawing.Size(456, 20)
+        Me.Label47.TabIndex = 179
+        Me.Label47.Text = "Label47"
+        Me.Label47.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox23
+        '
+        Me.TextBox23.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox23.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox23.Location = New System.Drawing.Point(144, 57)
+        Me.TextBox23.MaxLength = 5
+        Me.TextBox23.Name = "TextBox23"
+        Me.TextBox23.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox23.TabIndex = 174
+        Me.TextBox23.Text = "TEXTBOX23"
+        '
+        'Label44
+        '
+        Me.Label44.BackColor = System.Drawing.Color.Transparent
+        Me.Label44.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label44.Location = New System.Drawing.Point(-24, 57)
+        Me.Label44.Name = "Label44"
+        Me.Label44.Size = New System.Drawing.Size(160, 20)
+        Me.Label44.TabIndex = 175
+        Me.Label44.Text = "Label44"
+        Me.Label44.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label45
+        '
+        Me.Label45.BackColor = System.Drawing.Color.Transparent
+        Me.Label45.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label45.Location = New System.Drawing.Point(232, 57)
+        Me.Label45.Name = "Label45"
+        Me.Label45.Size = New System.Drawing.Size(456, 20)
+        Me.Label45.TabIndex = 176
+        Me.Label45.Text = "Label45"
+        Me.Label45.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox21
+        '
+        Me.TextBox21.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox21.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox21.Location = New System.Drawing.Point(144, 280)
+        Me.TextBox21.MaxLength = 5
+        Me.TextBox21.Name = "TextBox21"
+        Me.TextBox21.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox21.TabIndex = 9
+        Me.TextBox21.Text = "TEXTBOX21"
+        '
+        'Label39
+        '
+        Me.Label39.BackColor = System.Drawing.Color.Transparent
+        Me.Label39.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label39.Location = New System.Drawing.Point(-24, 280)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(160, 20)
+        Me.Label39.TabIndex = 172
+        Me.Label39.Text = "Label39"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label40
+        '
+        Me.Label40.BackColor = System.Drawing.Color.Transparent
+        Me.Label40.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label40.Location = New System.Drawing.Point(232, 280)
+        Me.Label40.Name = "Label40"
+        Me.Label40.Size = New System.Drawing.Size(456, 20)
+        Me.Label40.TabIndex = 173
+        Me.Label40.Text = "Label40"
+        Me.Label40.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox18
+        '
+        Me.TextBox18.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox18.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox18.Location = New System.Drawing.Point(144, 81)
+        Me.TextBox18.MaxLength = 5
+        Me.TextBox18.Name = "TextBox18"
+        Me.TextBox18.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox18.TabIndex = 3
+        Me.TextBox18.Text = "TEXTBOX18"
+        '
+        'Label29
+        '
+        Me.Label29.BackColor = System.Drawing.Color.Transparent
+        Me.Label29.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label29.Location = New System.Drawing.Point(-24, 81)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(160, 20)
+        Me.Label29.TabIndex = 169
+        Me.Label29.Text = "Label29"
+        Me.Label29.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label34
+        '
+        Me.Label34.BackColor = System.Drawing.Color.Transparent
+        Me.Label34.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label34.Location = New System.Drawing.Point(232, 81)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(456, 20)
+        Me.Label34.TabIndex = 170
+        Me.Label34.Text = "Label34"
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox16
+        '
+        Me.TextBox16.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox16.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox16.Location = New System.Drawing.Point(144, 256)
+        Me.TextBox16.MaxLength = 100
+        Me.TextBox16.Name = "TextBox16"
+        Me.TextBox16.Size = New System.Drawing.Size(568, 20)
+        Me.TextBox16.TabIndex = 8
+        Me.TextBox16.Text = "TEXTBOX16"
+        '
+        'Label28
+        '
+        Me.Label28.BackColor = System.Drawing.Color.Transparent
+        Me.Label28.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label28.Location = New System.Drawing.Point(-24, 256)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Size = New System.Drawing.Size(160, 20)
+        Me.Label28.TabIndex = 167
+        Me.Label28.Text = "Label28"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label23
+        '
+        Me.Label23.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label23.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label23.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label23.Location = New System.Drawing.Point(7, 136)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(704, 1)
+        Me.Label23.TabIndex = 162
+        '
+        'TextBox14
+        '
+        Me.TextBox14.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox14.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox14.Location = New System.Drawing.Point(144, 33)
+        Me.TextBox14.MaxLength = 5
+        Me.TextBox14.Name = "TextBox14"
+        Me.TextBox14.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox14.TabIndex = 1
+        Me.TextBox14.Text = "TEXTBOX14"
+        '
+        'Label19
+        '
+        Me.Label19.BackColor = System.Drawing.Color.Transparent
+        Me.Label19.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label19.Location = New System.Drawing.Point(-24, 33)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(160, 20)
+        Me.Label19.TabIndex = 160
+        Me.Label19.Text = "Label19"
+        Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.Transparent
+        Me.Label21.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label21.Location = New System.Drawing.Point(232, 33)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(456, 20)
+        Me.Label21.TabIndex = 161
+        Me.Label21.Text = "Label21"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox13
+        '
+        Me.TextBox13.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox13.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox13.Location = New System.Drawing.Point(144, 9)
+        Me.TextBox13.MaxLength = 5
+        Me.TextBox13.Name = "TextBox13"
+        Me.TextBox13.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox13.TabIndex = 0
+        Me.TextBox13.Text = "TEXTBOX13"
+        '
+        'Label13
+        '
+        Me.Label13.BackColor = System.Drawing.Color.Transparent
+        Me.Label13.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label13.Location = New System.Drawing.Point(-24, 9)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(160, 20)
+        Me.Label13.TabIndex = 157
+        Me.Label13.Text = "Label13"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label14
+        '
+        Me.Label14.BackColor = System.Drawing.Color.Transparent
+        Me.Label14.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label14.Location = New System.Drawing.Point(232, 9)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(456, 20)
+        Me.Label14.TabIndex = 158
+        Me.Label14.Text = "Label14"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TxtMoneda3
+        '
+        Me.TxtMoneda3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda3.Location = New System.Drawing.Point(144, 196)
+        Me.TxtMoneda3.Name = "TxtMoneda3"
+        Me.TxtMoneda3.TabIndex = 6
+        Me.TxtMoneda3.Text = "TXTMONEDA3"
+        Me.TxtMoneda3.TxtMonedaBase = "0"
+        Me.TxtMoneda3.TxtMonedaDecimales = Nothing
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label12.Location = New System.Drawing.Point(-24, 196)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(160, 20)
+        Me.Label12.TabIndex = 146
+        Me.Label12.Text = "Label12"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label11
+        '
+        Me.Label11.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label11.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label11.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label11.Location = New System.Drawing.Point(7, 224)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(704, 1)
+        Me.Label11.TabIndex = 144
+        '
+        'TxtMoneda2
+        '
+        Me.TxtMoneda2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda2.Location = New System.Drawing.Point(144, 172)
+        Me.TxtMoneda2.Name = "TxtMoneda2"
+        Me.TxtMoneda2.TabIndex = 5
+        Me.TxtMoneda2.Text = "TXTMONEDA2"
+        Me.TxtMoneda2.TxtMonedaBase = "0"
+        Me.TxtMoneda2.TxtMonedaDecimales = Nothing
+        '
+        'TxtMoneda1
+        '
+        Me.TxtMoneda1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TxtMoneda1.Location = New System.Drawing.Point(144, 148)
+        Me.TxtMoneda1.Name = "TxtMoneda1"
+        Me.TxtMoneda1.TabIndex = 4
+        Me.TxtMoneda1.Text = "TXTMONEDA1"
+        Me.TxtMoneda1.TxtMonedaBase = "0"
+        Me.TxtMoneda1.TxtMonedaDecimales = Nothing
+        '
+        'Label27
+        '
+        Me.Label27.BackColor = System.Drawing.Color.Transparent
+        Me.Label27.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label27.Location = New System.Drawing.Point(-24, 172)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(160, 20)
+        Me.Label27.TabIndex = 143
+        Me.Label27.Text = "Label27"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label26
+        '
+        Me.Label26.BackColor = System.Drawing.Color.Transparent
+        Me.Label26.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label26.Location = New System.Drawing.Point(-24, 148)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(160, 20)
+        Me.Label26.TabIndex = 141
+        Me.Label26.Text = "Label26"
+        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TxtConta1
+        '
+        Me.TxtConta1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtConta1.Cuenta = "1"
+        Me.TxtConta1.Location = New System.Drawing.Point(144, 232)
+        Me.TxtConta1.Mask = "#&##&##&##&###"
+        Me.TxtConta1.Name = "TxtConta1"
+        Me.TxtConta1.NivelCuenta = CType(1, Long)
+        Me.TxtConta1.Reset = False
+        Me.TxtConta1.Size = New System.Drawing.Size(168, 20)
+        Me.TxtConta1.TabIndex = 7
+        Me.TxtConta1.Text = "txtconta1"
+        '
+        'Label16
+        '
+        Me.Label16.BackColor = System.Drawing.Color.Transparent
+        Me.Label16.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label16.Location = New System.Drawing.Point(-24, 232)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(160, 20)
+        Me.Label16.TabIndex = 121
+        Me.Label16.Text = "Label16"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label31
+        '
+        Me.Label31.BackColor = System.Drawing.Color.Transparent
+        Me.Label31.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label31.Location = New System.Drawing.Point(320, 232)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(456, 20)
+        Me.Label31.TabIndex = 124
+        Me.Label31.Text = "Label31"
+        Me.Label31.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Panel2
+        '
+        Me.Panel2.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel2.BackColor = System.Drawing.Color.Transparent
+        Me.Panel2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel2.Controls.Add(Me.Label43)
+        Me.Panel2.Controls.Add(Me.TextBox15)
+        Me.Panel2.Controls.Add(Me.Label41)
+        Me.Panel2.Controls.Add(Me.TextBox22)
+        Me.Panel2.Controls.Add(Me.Label42)
+        Me.Panel2.Controls.Add(Me.TextBox11)
+        Me.Panel2.Controls.Add(Me.TextBox10)
+        Me.Panel2.Controls.Add(Me.Label10)
+        Me.Panel2.Controls.Add(Me.Label9)
+        Me.Panel2.Controls.Add(Me.TextBox9)
+        Me.Panel2.Controls.Add(Me.TextBox8)
+        Me.Panel2.Controls.Add(Me.Label8)
+        Me.Panel2.Controls.Add(Me.FlatComboBox1)
+        Me.Panel2.Controls.Add(Me.TextBox7)
+        Me.Panel2.Controls.Add(Me.Label7)
+        Me.Panel2.Controls.Add(Me.Label22)
+        Me.Panel2.Controls.Add(Me.TextBox12)
+        Me.Panel2.Controls.Add(Me.Label38)
+        Me.Panel2.Controls.Add(Me.Label20)
+        Me.Panel2.Controls.Add(Me.TextBox17)
+        Me.Panel2.Controls.Add(Me.Label32)
+        Me.Panel2.Controls.Add(Me.Label33)
+        Me.Panel2.Controls.Add(Me.Label35)
+        Me.Panel2.Location = New System.Drawing.Point(16, 192)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(720, 312)
+        Me.Panel2.TabIndex = 22
+        '
+        'Label43
+        '
+        Me.Label43.BackColor = System.Drawing.Color.Transparent
+        Me.Label43.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label43.Location = New System.Drawing.Point(328, 88)
+        Me.Label43.Name = "Label43"
+        Me.Label43.Size = New System.Drawing.Size(184, 20)
+        Me.Label43.TabIndex = 160
+        Me.Label43.Text = "Label43"
+        Me.Label43.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox15
+        '
+        Me.TextBox15.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox15.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox15.Location = New System.Drawing.Point(144, 112)
+        Me.TextBox15.MaxLength = 80
+        Me.TextBox15.Name = "TextBox15"
+        Me.TextBox15.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox15.TabIndex = 157
+        Me.TextBox15.Text = "TEXTBOX15"
+        '
+        'Label41
+        '
+        Me.Label41.BackColor = System.Drawing.Color.Transparent
+        Me.Label41.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label41.Location = New System.Drawing.Point(-24, 88)
+        Me.Label41.Name = "Label41"
+        Me.Label41.Size = New System.Drawing.Size(160, 20)
+        Me.Label41.TabIndex = 158
+        Me.Label41.Text = "Label41"
+        Me.Label41.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox22
+        '
+        Me.TextBox22.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox22.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox22.Location = New System.Drawing.Point(144, 88)
+        Me.TextBox22.MaxLength = 5
+        Me.TextBox22.Name = "TextBox22"
+        Me.TextBox22.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox22.TabIndex = 156
+        Me.TextBox22.Text = "TEXTBOX22"
+        '
+        'Label42
+        '
+        Me.Label42.BackColor = System.Drawing.Color.Transparent
+        Me.Label42.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label42.Location = New System.Drawing.Point(-24, 112)
+        Me.Label42.Name = "Label42"
+        Me.Label42.Size = New System.Drawing.Size(160, 20)
+        Me.Label42.TabIndex = 159
+        Me.Label42.Text = "Label42"
+        Me.Label42.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox11
+        '
+        Me.TextBox11.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox11.CharacterCasing = System.Windows.Forms.CharacterCasing.Lower
+        Me.TextBox11.Location = New System.Drawing.Point(144, 272)
+        Me.TextBox11.MaxLength = 150
+        Me.TextBox11.Name = "TextBox11"
+        Me.TextBox11.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox11.TabIndex = 7
+        Me.TextBox11.Text = "textbox11"
+        '
+        'TextBox10
+        '
+        Me.TextBox10.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox10.CharacterCasing = System.Windows.Forms.CharacterCasing.Lower
+        Me.TextBox10.Location = New System.Drawing.Point(144, 248)
+        Me.TextBox10.MaxLength = 50
+        Me.TextBox10.Name = "TextBox10"
+        Me.TextBox10.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox10.TabIndex = 6
+        Me.TextBox10.Text = "textbox10"
+        '
+        'Label10
+        '
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label10.Location = New System.Drawing.Point(-24, 272)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(160, 20)
+        Me.Label10.TabIndex = 155
+        Me.Label10.Text = "Label10"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label9
+        '
+        Me.Label9.BackColor = System.Drawing.Color.Transparent
+        Me.Label9.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label9.Location = New System.Drawing.Point(-24, 248)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(160, 20)
+        Me.Label9.TabIndex = 154
+        Me.Label9.Text = "Label9"
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox9
+        '
+        Me.TextBox9.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox9.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox9.Location = New System.Drawing.Point(144, 200)
+        Me.TextBox9.MaxLength = 25
+        Me.TextBox9.Name = "TextBox9"
+        Me.TextBox9.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox9.TabIndex = 5
+        Me.TextBox9.Text = "TEXTBOX9"
+        '
+        'TextBox8
+        '
+        Me.TextBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox8.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox8.Location = New System.Drawing.Point(144, 176)
+        Me.TextBox8.MaxLength = 25
+        Me.TextBox8.Name = "TextBox8"
+        Me.TextBox8.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox8.TabIndex = 4
+        Me.TextBox8.Text = "TEXTBOX8"
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label8.Location = New System.Drawing.Point(-24, 40)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(160, 20)
+        Me.Label8.TabIndex = 151
+        Me.Label8.Text = "Label8"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'FlatComboBox1
+        '
+        Me.FlatComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.FlatComboBox1.Location = New System.Drawing.Point(144, 64)
+        Me.FlatComboBox1.Name = "FlatComboBox1"
+        Me.FlatComboBox1.Size = New System.Drawing.Size(368, 21)
+        Me.FlatComboBox1.TabIndex = 2
+        '
+        'TextBox7
+        '
+        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox7.Location = New System.Drawing.Point(144, 40)
+        Me.TextBox7.MaxLength = 80
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox7.TabIndex = 1
+        Me.TextBox7.Text = "TEXTBOX7"
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label7.Location = New System.Drawing.Point(-24, 16)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(160, 20)
+        Me.Label7.TabIndex = 148
+        Me.Label7.Text = "Label7"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label22
+        '
+        Me.Label22.BackColor = System.Drawing.Color.Transparent
+        Me.Label22.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label22.Location = New System.Drawing.Point(-24, 152)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(160, 20)
+        Me.Label22.TabIndex = 129
+        Me.Label22.Text = "Label22"
+        Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox12
+        '
+        Me.TextBox12.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox12.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox12.Location = New System.Drawing.Point(144, 152)
+        Me.TextBox12.MaxLength = 25
+        Me.TextBox12.Name = "TextBox12"
+        Me.TextBox12.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox12.TabIndex = 3
+        Me.TextBox12.Text = "TEXTBOX12"
+        '
+        'Label38
+        '
+        Me.Label38.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label38.BackColor = System.Drawing.Color.Transparent
+        Me.Label38.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label38.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label38.Location = New System.Drawing.Point(8, 232)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(704, 1)
+        Me.Label38.TabIndex = 146
+        '
+        'Label20
+        '
+        Me.Label20.BackColor = System.Drawing.Color.Transparent
+        Me.Label20.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label20.Location = New System.Drawing.Point(-24, 64)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(160, 20)
+        Me.Label20.TabIndex = 125
+        Me.Label20.Text = "Label20"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox17
+        '
+        Me.TextBox17.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox17.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox17.Location = New System.Drawing.Point(144, 16)
+        Me.TextBox17.MaxLength = 80
+        Me.TextBox17.Name = "TextBox17"
+        Me.TextBox17.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox17.TabIndex = 0
+        Me.TextBox17.Text = "TEXTBOX17"
+        '
+        'Label32
+        '
+        Me.Label32.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label32.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label32.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label32.Location = New System.Drawing.Point(0, 136)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(704, 1)
+        Me.Label32.TabIndex = 139
+        '
+        'Label33
+        '
+        Me.Label33.BackColor = System.Drawing.Color.Transparent
+        Me.Label33.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label33.Location = New System.Drawing.Point(-24, 176)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(160, 20)
+        Me.Label33.TabIndex = 140
+        Me.Label33.Text = "Label33"
+        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label35
+        '
+        Me.Label35.BackColor = System.Drawing.Color.Transparent
+        Me.Label35.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label35.Location = New System.Drawing.Point(-24, 200)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(160, 20)
+        Me.Label35.TabIndex = 143
+        Me.Label35.Text = "Label35"
+        Me.Label35.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha1
+        '
+        Me.Fecha1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha1.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha1.Location = New System.Drawing.Point(144, 16)
+        Me.Fecha1.MaxLength = 10
+        Me.Fecha1.Name = "Fecha1"
+        Me.Fecha1.TabIndex = 0
+        Me.Fecha1.Text = "Fecha1"
+        '
+        'Label30
+        '
+        Me.Label30.BackColor = System.Drawing.Color.Transparent
+        Me.Label30.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label30.Location = New System.Drawing.Point(-24, 16)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(160, 20)
+        Me.Label30.TabIndex = 135
+        Me.Label30.Text = "Label30"
+        Me.Label30.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmdReporte
+        '
+        Me.cmdReporte.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdReporte.BackColor = System.Drawing.Color.Transparent
+        Me.cmdReporte.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdReporte.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdReporte.Location = New System.Drawing.Point(640, 136)
+        Me.cmdReporte.Name = "cmdReporte"
+        Me.cmdReporte.Size = New System.Drawing.Size(96, 23)
+        Me.cmdReporte.TabIndex = 10
+        Me.cmdReporte.Text = "&Reporte"
+        '
+        'cmdCancelar
+        '
+        Me.cmdCancelar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdCancelar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdCancelar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdCancelar.Location = New System.Drawing.Point(545, 88)
+        Me.cmdCancelar.Name = "cmdCancelar"
+        Me.cmdCancelar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdCancelar.TabIndex = 3
+        Me.cmdCancelar.Text = "&Cancelar"
+        '
+        'cmdModificar
+        '
+        Me.cmdModificar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdModificar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdModificar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdModificar.Location = New System.Drawing.Point(545, 40)
+        Me.cmdModificar.Name = "cmdModificar"
+        Me.cmdModificar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdModificar.TabIndex = 1
+        Me.cmdModificar.Text = "&Modificar"
+        '
+        'cmdBuscar
+        '
+        Me.cmdBuscar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdBuscar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdBuscar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdBuscar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdBuscar.Location = New System.Drawing.Point(640, 112)
+        Me.cmdBuscar.Name = "cmdBuscar"
+        Me.cmdBuscar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdBuscar.TabIndex = 9
+        Me.cmdBuscar.Text = "&Buscar"
+        '
+        'TextBox19
+        '
+        Me.TextBox19.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox19.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox19.Location = New System.Drawing.Point(160, 88)
+        Me.TextBox19.MaxLength = 5
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox19.TabIndex = 16
+        Me.TextBox19.Text = "TEXTBOX19"
+        '
+        'Label37
+        '
+        Me.Label37.BackColor = System.Drawing.Color.Transparent
+        Me.Label37.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label37.Location = New System.Drawing.Point(-8, 88)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(160, 20)
+        Me.Label37.TabIndex = 154
+        Me.Label37.Text = "Label37"
+        Me.Label37.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Panel0
+        '
+        Me.Panel0.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel0.BackColor = System.Drawing.Color.Transparent
+        Me.Panel0.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel0.Controls.Add(Me.Panel6)
+        Me.Panel0.Location = New System.Drawing.Point(16, 192)
+        Me.Panel0.Name = "Panel0"
+        Me.Panel0.Size = New System.Drawing.Size(720, 312)
+        Me.Panel0.TabIndex = 18
+        '
+        'Panel6
+        '
+        Me.Panel6.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel6.Controls.Add(Me.Label71)
+        Me.Panel6.Controls.Add(Me.Label70)
+        Me.Panel6.Controls.Add(Me.Label69)
+        Me.Panel6.Controls.Add(Me.Label68)
+        Me.Panel6.Controls.Add(Me.Label67)
+        Me.Panel6.Controls.Add(Me.Label66)
+        Me.Panel6.Controls.Add(Me.Label65)
+        Me.Panel6.Controls.Add(Me.Label64)
+        Me.Panel6.Controls.Add(Me.Label63)
+        Me.Panel6.Controls.Add(Me.Label62)
+        Me.Panel6.Controls.Add(Me.Label61)
+        Me.Panel6.Controls.Add(Me.Label60)
+        Me.Panel6.Controls.Add(Me.Label59)
+        Me.Panel6.Controls.Add(Me.Label58)
+        Me.Panel6.Controls.Add(Me.Label57)
+        Me.Panel6.Controls.Add(Me.Label56)
+        Me.Panel6.Controls.Add(Me.Label55)
+        Me.Panel6.Controls.Add(Me.Label54)
+        Me.Panel6.Controls.Add(Me.Label51)
+        Me.Panel6.Controls.Add(Me.Label50)
+        Me.Panel6.Controls.Add(Me.Label52)
+        Me.Panel6.Controls.Add(Me.Label53)
+        Me.Panel6.Location = New System.Drawing.Point(8, 16)
+        Me.Panel6.Name = "Panel6"
+        Me.Panel6.Size = New System.Drawing.Size(696, 280)
+        Me.Panel6.TabIndex = 125
+        '
+        'Label71
+        '
+        Me.Label71.BackColor = System.Drawing.Color.Transparent
+        Me.Label71.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label71.Location = New System.Drawing.Point(192, 256)
+        Me.Label71.Name = "Label71"
+        Me.Label71.Size = New System.Drawing.Size(496, 20)
+        Me.Label71.TabIndex = 142
+        Me.Label71.Text = "Label71"
+        Me.Label71.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label70
+        '
+        Me.Label70.BackColor = System.Drawing.Color.Transparent
+        Me.Label70.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label70.Location = New System.Drawing.Point(16, 256)
+        Me.Label70.Name = "Label70"
+        Me.Label70.Size = New System.Drawing.Size(168, 20)
+        Me.Label70.TabIndex = 141
+        Me.Label70.Text = "Label70"
+        Me.Label70.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label69
+        '
+        Me.Label69.BackColor = System.Drawing.Color.Transparent
+        Me.Label69.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label69.Location = New System.Drawing.Point(192, 232)
+        Me.Label69.Name = "Label69"
+        Me.Label69.Size = New System.Drawing.Size(496, 20)
+        Me.Label69.TabIndex = 140
+        Me.Label69.Text = "Label69"
+        Me.Label69.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label68
+        '
+        Me.Label68.BackColor = System.Drawing.Color.Transparent
+        Me.Label68.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label68.Location = New System.Drawing.Point(16, 232)
+        Me.Label68.Name = "Label68"
+        Me.Label68.Size = New System.Drawing.Size(168, 20)
+        Me.Label68.TabIndex = 139
+        Me.Label68.Text = "Label68"
+        Me.Label68.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label67
+        '
+        Me.Label67.BackColor = System.Drawing.Color.Transparent
+        Me.Label67.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label67.Location = New System.Drawing.Point(192, 208)
+        Me.Label67.Name = "Label67"
+        Me.Label67.Size = New System.Drawing.Size(496, 20)
+        Me.Label67.TabIndex = 138
+        Me.Label67.Text = "Label67"
+        Me.Label67.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label66
+        '
+        Me.Label66.BackColor = System.Drawing.Color.Transparent
+        Me.Label66.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label66.Location = New System.Drawing.Point(16, 208)
+        Me.Label66.Name = "Label66"
+        Me.Label66.Size = New System.Drawing.Size(168, 20)
+        Me.Label66.TabIndex = 137
+        Me.Label66.Text = "Label66"
+        Me.Label66.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label65
+        '
+        Me.Label65.BackColor = System.Drawing.Color.Transparent
+        Me.Label65.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label65.Location = New System.Drawing.Point(192, 184)
+        Me.Label65.Name = "Label65"
+        Me.Label65.Size = New System.Drawing.Size(496, 20)
+        Me.Label65.TabIndex = 136
+        Me.Label65.Text = "Label65"
+        Me.Label65.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label64
+        '
+        Me.Label64.BackColor = System.Drawing.Color.Transparent
+        Me.Label64.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label64.Location = New System.Drawing.Point(16, 184)
+        Me.Label64.Name = "Label64"
+        Me.Label64.Size = New System.Drawing.Size(168, 20)
+        Me.Label64.TabIndex = 135
+        Me.Label64.Text = "Label64"
+        Me.Label64.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label63
+        '
+        Me.Label63.BackColor = System.Drawing.Color.Transparent
+        Me.Label63.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label63.Location = New System.Drawing.Point(192, 160)
+        Me.Label63.Name = "Label63"
+        Me.Label63.Size = New System.Drawing.Size(496, 20)
+        Me.Label63.TabIndex = 134
+        Me.Label63.Text = "Label63"
+        Me.Label63.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label62
+        '
+        Me.Label62.BackColor = System.Drawing.Color.Transparent
+        Me.Label62.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label62.Location = New System.Drawing.Point(16, 160)
+        Me.Label62.Name = "Label62"
+        Me.Label62.Size = New System.Drawing.Size(168, 20)
+        Me.Label62.TabIndex = 133
+        Me.Label62.Text = "Label62"
+        Me.Label62.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label61
+        '
+        Me.Label61.BackColor = System.Drawing.Color.Transparent
+        Me.Label61.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label61.Location = New System.Drawing.Point(192, 136)
+        Me.Label61.Name = "Label61"
+        Me.Label61.Size = New System.Drawing.Size(496, 20)
+        Me.Label61.TabIndex = 132
+        Me.Label61.Text = "Label61"
+        Me.Label61.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label60
+        '
+        Me.Label60.BackColor = System.Drawing.Color.Transparent
+        Me.Label60.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label60.Location = New System.Drawing.Point(16, 136)
+        Me.Label60.Name = "Label60"
+        Me.Label60.Size = New System.Drawing.Size(168, 20)
+        Me.Label60.TabIndex = 131
+        Me.Label60.Text = "Label60"
+        Me.Label60.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label59
+        '
+        Me.Label59.BackColor = System.Drawing.Color.Transparent
+        Me.Label59.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label59.Location = New System.Drawing.Point(192, 112)
+        Me.Label59.Name = "Label59"
+        Me.Label59.Size = New System.Drawing.Size(496, 20)
+        Me.Label59.TabIndex = 130
+        Me.Label59.Text = "Label59"
+        Me.Label59.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label58
+        '
+        Me.Label58.BackColor = System.Drawing.Color.Transparent
+        Me.Label58.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label58.Location = New System.Drawing.Point(16, 112)
+        Me.Label58.Name = "Label58"
+        Me.Label58.Size = New System.Drawing.Size(168, 20)
+        Me.Label58.TabIndex = 129
+        Me.Label58.Text = "Label58"
+        Me.Label58.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label57
+        '
+        Me.Label57.BackColor = System.Drawing.Color.Transparent
+        Me.Label57.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label57.Location = New System.Drawing.Point(192, 88)
+        Me.Label57.Name = "Label57"
+        Me.Label57.Size = New System.Drawing.Size(496, 20)
+        Me.Label57.TabIndex = 128
+        Me.Label57.Text = "Label57"
+        Me.Label57.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label56
+        '
+        Me.Label56.BackColor = System.Drawing.Color.Transparent
+        Me.Label56.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label56.Location = New System.Drawing.Point(16, 88)
+        Me.Label56.Name = "Label56"
+        Me.Label56.Size = New System.Drawing.Size(168, 20)
+        Me.Label56.TabIndex = 127
+        Me.Label56.Text = "Label56"
+        Me.Label56.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label55
+        '
+        Me.Label55.BackColor = System.Drawing.Color.Transparent
+        Me.Label55.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label55.Location = New System.Drawing.Point(192, 64)
+        Me.Label55.Name = "Label55"
+        Me.Label55.Size = New System.Drawing.Size(496, 20)
+        Me.Label55.TabIndex = 126
+        Me.Label55.Text = "Label55"
+        Me.Label55.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label54
+        '
+        Me.Label54.BackColor = System.Drawing.Color.Transparent
+        Me.Label54.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label54.Location = New System.Drawing.Point(16, 64)
+        Me.Label54.Name = "Label54"
+        Me.Label54.Size = New System.Drawing.Size(168, 20)
+        Me.Label54.TabIndex = 125
+        Me.Label54.Text = "Label54"
+        Me.Label54.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label51
+        '
+        Me.Label51.BackColor = System.Drawing.Color.Transparent
+        Me.Label51.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label51.Location = New System.Drawing.Point(192, 16)
+        Me.Label51.Name = "Label51"
+        Me.Label51.Size = New System.Drawing.Size(496, 20)
+        Me.Label51.TabIndex = 122
+        Me.Label51.Text = "Label51"
+        Me.Label51.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label50
+        '
+        Me.Label50.BackColor = System.Drawing.Color.Transparent
+        Me.Label50.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label50.Location = New System.Drawing.Point(16, 16)
+        Me.Label50.Name = "Label50"
+        Me.Label50.Size = New System.Drawing.Size(168, 20)
+        Me.Label50.TabIndex = 121
+        Me.Label50.Text = "Label50"
+        Me.Label50.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label52
+        '
+        Me.Label52.BackColor = System.Drawing.Color.Transparent
+        Me.Label52.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label52.Location = New System.Drawing.Point(16, 40)
+        Me.Label52.Name = "Label52"
+        Me.Label52.Size = New System.Drawing.Size(168, 20)
+        Me.Label52.TabIndex = 123
+        Me.Label52.Text = "Label52"
+        Me.Label52.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label53
+        '
+        Me.Label53.BackColor = System.Drawing.Color.Transparent
+        Me.Label53.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label53.Location = New System.Drawing.Point(192, 40)
+        Me.Label53.Name = "Label53"
+        Me.Label53.Size = New System.Drawing.Size(496, 20)
+        Me.Label53.TabIndex = 124
+        Me.Label53.Text = "Label53"
+        Me.Label53.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdIdentificacion
+        '
+        Me.cmdIdentificacion.BackColor = System.Drawing.Color.Transparent
+        Me.cmdIdentificacion.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdIdentificacion.Location = New System.Drawing.Point(120, 164)
+        Me.cmdIdentificacion.Name = "cmdIdentificacion"
+        Me.cmdIdentificacion.Size = New System.Drawing.Size(100, 24)
+        Me.cmdIdentificacion.TabIndex = 19
+        Me.cmdIdentificacion.Text = "Identificación"
+        Me.cmdIdentificacion.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Panel1
+        '
+        Me.Panel1.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel1.BackColor = System.Drawing.Color.Transparent
+        Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel1.Controls.Add(Me.CheckBox5)
+        Me.Panel1.Controls.Add(Me.CheckBox4)
+        Me.Panel1.Controls.Add(Me.Label72)
+        Me.Panel1.Controls.Add(Me.CheckBox3)
+        Me.Panel1.Controls.Add(Me.Label25)
+        Me.Panel1.Controls.Add(Me.Label36)
+        Me.Panel1.Controls.Add(Me.Fecha2)
+        Me.Panel1.Controls.Add(Me.CheckBox1)
+        Me.Panel1.Controls.Add(Me.TextBox4)
+        Me.Panel1.Controls.Add(Me.TextBox5)
+        Me.Panel1.Controls.Add(Me.Label4)
+        Me.Panel1.Controls.Add(Me.Label18)
+        Me.Panel1.Controls.Add(Me.Label17)
+        Me.Panel1.Controls.Add(Me.Label5)
+        Me.Panel1.Controls.Add(Me.Label15)
+        Me.Panel1.Controls.Add(Me.Label30)
+        Me.Panel1.Controls.Add(Me.Fecha1)
+        Me.Panel1.Controls.Add(Me.Label76)
+        Me.Panel1.Location = New System.Drawing.Point(16, 192)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(720, 312)
+        Me.Panel1.TabIndex = 20
+        '
+        'CheckBox5
+        '
+        Me.CheckBox5.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CheckBox5.Location = New System.Drawing.Point(144, 232)
+        Me.CheckBox5.Name = "CheckBox5"
+        Me.CheckBox5.Size = New System.Drawing.Size(72, 20)
+        Me.CheckBox5.TabIndex = 146
+        Me.CheckBox5.Text = "Si"
+        '
+        'CheckBox4
+        '
+        Me.CheckBox4.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CheckBox4.Location = New System.Drawing.Point(144, 208)
+        Me.CheckBox4.Name = "CheckBox4"
+        Me.CheckBox4.Size = New System.Drawing.Size(72, 20)
+        Me.CheckBox4.TabIndex = 144
+        Me.CheckBox4.Text = "Si"
+        '
+        'Label72
+        '
+        Me.Label72.BackColor = System.Drawing.Color.Transparent
+        Me.Label72.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label72.Location = New System.Drawing.Point(-8, 208)
+        Me.Label72.Name = "Label72"
+        Me.Label72.Size = New System.Drawing.Size(144, 20)
+        Me.Label72.TabIndex = 145
+        Me.Label72.Text = "Label72"
+        Me.Label72.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'CheckBox3
+        '
+        Me.CheckBox3.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CheckBox3.Location = New System.Drawing.Point(144, 184)
+        Me.CheckBox3.Name = "CheckBox3"
+        Me.CheckBox3.Size = New System.Drawing.Size(72, 20)
+        Me.CheckBox3.TabIndex = 142
+        Me.CheckBox3.Text = "Si"
+        '
+        'Label25
+        '
+        Me.Label25.BackColor = System.Drawing.Color.Transparent
+        Me.Label25.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label25.Location = New System.Drawing.Point(-8, 184)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(144, 20)
+        Me.Label25.TabIndex = 143
+        Me.Label25.Text = "Label25"
+        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label36
+        '
+        Me.Label36.BackColor = System.Drawing.Color.Transparent
+        Me.Label36.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label36.Location = New System.Drawing.Point(-24, 40)
+        Me.Label36.Name = "Label36"
+        Me.Label36.Size = New System.Drawing.Size(160, 20)
+        Me.Label36.TabIndex = 141
+        Me.Label36.Text = "Label36"
+        Me.Label36.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha2
+        '
+        Me.Fecha2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha2.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha2.Location = New System.Drawing.Point(144, 40)
+        Me.Fecha2.MaxLength = 10
+        Me.Fecha2.Name = "Fecha2"
+        Me.Fecha2.TabIndex = 1
+        Me.Fecha2.Text = "Fecha2"
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CheckBox1.Location = New System.Drawing.Point(144, 160)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(72, 20)
+        Me.CheckBox1.TabIndex = 5
+        Me.CheckBox1.Text = "Si"
+        '
+        'TextBox4
+        '
+        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox4.Location = New System.Drawing.Point(144, 88)
+        Me.TextBox4.MaxLength = 30
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(176, 20)
+        Me.TextBox4.TabIndex = 2
+        Me.TextBox4.Text = "TEXTBOX4"
+        '
+        'TextBox5
+        '
+        Me.TextBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox5.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox5.Location = New System.Drawing.Point(144, 112)
+        Me.TextBox5.MaxLength = 20
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox5.TabIndex = 3
+        Me.TextBox5.Text = "TEXTBOX5"
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label4.Location = New System.Drawing.Point(-24, 88)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(160, 20)
+        Me.Label4.TabIndex = 118
+        Me.Label4.Text = "Label4"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label18
+        '
+        Me.Label18.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label18.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label18.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label18.Location = New System.Drawing.Point(8, 144)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(704, 1)
+        Me.Label18.TabIndex = 139
+        '
+        'Label17
+        '
+        Me.Label17.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Label17.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label17.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label17.Location = New System.Drawing.Point(8, 72)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(704, 1)
+        Me.Label17.TabIndex = 138
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.Transparent
+        Me.Label5.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label5.Location = New System.Drawing.Point(-24, 112)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(160, 20)
+        Me.Label5.TabIndex = 120
+        Me.Label5.Text = "Label5"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label15.Location = New System.Drawing.Point(-8, 160)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(144, 20)
+        Me.Label15.TabIndex = 135
+        Me.Label15.Text = "Label15"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label76
+        '
+        Me.Label76.BackColor = System.Drawing.Color.Transparent
+        Me.Label76.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label76.Location = New System.Drawing.Point(-8, 232)
+        Me.Label76.Name = "Label76"
+        Me.Label76.Size = New System.Drawing.Size(144, 20)
+        Me.Label76.TabIndex = 147
+        Me.Label76.Text = "Label76"
+        Me.Label76.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label74
+        '
+        Me.Label74.BackColor = System.Drawing.Color.Transparent
+        Me.Label74.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label74.Location = New System.Drawing.Point(248, 88)
+        Me.Label74.Name = "Label74"
+        Me.Label74.Size = New System.Drawing.Size(288, 20)
+        Me.Label74.TabIndex = 155
+        Me.Label74.Text = "Label74"
+        Me.Label74.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdVentas
+        '
+        Me.cmdVentas.BackColor = System.Drawing.Color.Transparent
+        Me.cmdVentas.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdVentas.Location = New System.Drawing.Point(328, 164)
+        Me.cmdVentas.Name = "cmdVentas"
+        Me.cmdVentas.Size = New System.Drawing.Size(100, 24)
+        Me.cmdVentas.TabIndex = 23
+        Me.cmdVentas.Text = "Ventas"
+        Me.cmdVentas.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Panel4
+        '
+        Me.Panel4.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel4.BackColor = System.Drawing.Color.Transparent
+        Me.Panel4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel4.Controls.Add(Me.dgcontacto)
+        Me.Panel4.Controls.Add(Me.TextBox20)
+        Me.Panel4.Location = New System.Drawing.Point(16, 192)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(720, 312)
+        Me.Panel4.TabIndex = 26
+        '
+        'dgcontacto
+        '
+        Me.dgcontacto.AlternatingBackColor = System.Drawing.Color.Honeydew
+        Me.dgcontacto.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left)
+        Me.dgcontacto.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.dgcontacto.BackgroundColor = System.Drawing.Color.WhiteSmoke
+        Me.dgcontacto.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.dgcontacto.CaptionBackColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgcontacto.CaptionForeColor = System.Drawing.Color.Black
+        Me.dgcontacto.CaptionText = "CONTACTOS"
+        Me.dgcontacto.DataMember = ""
+        Me.dgcontacto.FlatMode = True
+        Me.dgcontacto.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.dgcontacto.GridLineColor = System.Drawing.Color.Gainsboro
+        Me.dgcontacto.GridLineStyle = System.Windows.Forms.DataGridLineStyle.None
+        Me.dgcontacto.HeaderBackColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgcontacto.HeaderFont = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.dgcontacto.HeaderForeColor = System.Drawing.Color.Black
+        Me.dgcontacto.LinkColor = System.Drawing.Color.Teal
+        Me.dgcontacto.Location = New System.Drawing.Point(7, 120)
+        Me.dgcontacto.Name = "dgcontacto"
+        Me.dgcontacto.ParentRowsBackColor = System.Drawing.Color.Gainsboro
+        Me.dgcontacto.ParentRowsForeColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgcontacto.PreferredColumnWidth = 50
+        Me.dgcontacto.PreferredRowHeight = 30
+        Me.dgcontacto.ReadOnly = True
+        Me.dgcontacto.SelectionBackColor = System.Drawing.Color.CadetBlue
+        Me.dgcontacto.SelectionForeColor = System.Drawing.Color.WhiteSmoke
+        Me.dgcontacto.Size = New System.Drawing.Size(704, 176)
+        Me.dgcontacto.TabIndex = 31
+        '
+        'TextBox20
+        '
+        Me.TextBox20.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox20.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox20.Location = New System.Drawing.Point(7, 16)
+        Me.TextBox20.MaxLength = 200
+        Me.TextBox20.Multiline = True
+        Me.TextBox20.Name = "TextBox20"
+        Me.TextBox20.Size = New System.Drawing.Size(704, 88)
+        Me.TextBox20.TabIndex = 0
+        Me.TextBox20.Text = "TEXTBOX20"
+        '
+        'cmdObservacion
+        '
+        Me.cmdObservacion.BackColor = System.Drawing.Color.Transparent
+        Me.cmdObservacion.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdObservacion.Location = New System.Drawing.Point(432, 164)
+        Me.cmdObservacion.Name = "cmdObservacion"
+        Me.cmdObservacion.Size = New System.Drawing.Size(100, 24)
+        Me.cmdObservacion.TabIndex = 25
+        Me.cmdObservacion.Text = "Observación"
+        Me.cmdObservacion.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdVistaPrevia
+        '
+        Me.cmdVistaPrevia.BackColor = System.Drawing.Color.Transparent
+        Me.cmdVistaPrevia.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdVistaPrevia.Location = New System.Drawing.Point(16, 164)
+        Me.cmdVistaPrevia.Name = "cmdVistaPrevia"
+        Me.cmdVistaPrevia.Size = New System.Drawing.Size(100, 24)
+        Me.cmdVistaPrevia.TabIndex = 17
+        Me.cmdVistaPrevia.Text = "Vista Previa"
+        Me.cmdVistaPrevia.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdEliminar
+        '
+        Me.cmdEliminar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdEliminar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdEliminar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdEliminar.Location = New System.Drawing.Point(545, 112)
+        Me.cmdEliminar.Name = "cmdEliminar"
+        Me.cmdEliminar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdEliminar.TabIndex = 4
+        Me.cmdEliminar.Text = "&Eliminar"
+        '
+        'cmdNuevo
+        '
+        Me.cmdNuevo.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdNuevo.BackColor = System.Drawing.Color.Transparent
+        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdNuevo.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdNuevo.Location = New System.Drawing.Point(545, 16)
+        Me.cmdNuevo.Name = "cmdNuevo"
+        Me.cmdNuevo.Size = New System.Drawing.Size(96, 23)
+        Me.cmdNuevo.TabIndex = 0
+        Me.cmdNuevo.Text = "&Nuevo"
+        '
+        'cmdGrabar
+        '
+        Me.cmdGrabar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdGrabar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdGrabar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdGrabar.Location = New System.Drawing.Point(545, 64)
+        Me.cmdGrabar.Name = "cmdGrabar"
+        Me.cmdGrabar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdGrabar.TabIndex = 2
+        Me.cmdGrabar.Text = "&Grabar"
+        '
+        'cmdUltimo
+        '
+        Me.cmdUltimo.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdUltimo.BackColor = System.Drawing.Color.Transparent
+        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdUltimo.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdUltimo.Location = New System.Drawing.Point(640, 88)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Size = New System.Drawing.Size(96, 23)
+        Me.cmdUltimo.TabIndex = 8
+        Me.cmdUltimo.Text = "&Ultimo"
+        '
+        'cmdUbicacion
+        '
+        Me.cmdUbicacion.BackColor = System.Drawing.Color.Transparent
+        Me.cmdUbicacion.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdUbicacion.Location = New System.Drawing.Point(224, 164)
+        Me.cmdUbicacion.Name = "cmdUbicacion"
+        Me.cmdUbicacion.Size = New System.Drawing.Size(100, 24)
+        Me.cmdUbicacion.TabIndex = 21
+        Me.cmdUbicacion.Text = "Ubicación"
+        Me.cmdUbicacion.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'BottomRightColor
+        '
+        Me.BottomRightColor.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right)
+        Me.BottomRightColor.Color = System.Drawing.SystemColors.Control
+        Me.BottomRightColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.BottomRightColor.ForeColor = System.Drawing.Color.Cyan
+        Me.BottomRightColor.Location = New System.Drawing.Point(741, 505)
+        Me.BottomRightColor.Name = "BottomRightColor"
+        Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
+        Me.BottomRightColor.TabIndex = 11
+        Me.BottomRightColor.Text = "ColorPicker1"
+        Me.BottomRightColor.TextDisplayed = False
+        '
+        'TopLeftColor
+        '
+        Me.TopLeftColor.Color = System.Drawing.SystemColors.Control
+        Me.TopLeftColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.TopLeftColor.ForeColor = System.Drawing.Color.Cyan
+        Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
+        Me.TopLeftColor.Name = "TopLeftColor"
+        Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
+        Me.TopLeftColor.TabIndex = 12
+        Me.TopLeftColor.Text = "ColorPicker1"
+        Me.TopLeftColor.TextDisplayed = False
+        '
+        'CheckBox2
+        '
+        Me.CheckBox2.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.CheckBox2.BackColor = System.Drawing.Color.Transparent
+        Me.CheckBox2.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CheckBox2.Location = New System.Drawing.Point(632, 164)
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.CheckBox2.TabIndex = 156
+        Me.CheckBox2.Text = "CheckBox2"
+        Me.CheckBox2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox2
+        '
+        Me.TextBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox2.Location = New System.Drawing.Point(160, 40)
+        Me.TextBox2.MaxLength = 80
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox2.TabIndex = 14
+        Me.TextBox2.Text = "TEXTBOX2"
+        '
+        'TextBox3
+        '
+        Me.TextBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox3.Location = New System.Drawing.Point(160, 64)
+        Me.TextBox3.MaxLength = 80
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox3.TabIndex = 15
+        Me.TextBox3.Text = "TEXTBOX3"
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label3.Location = New System.Drawing.Point(-8, 64)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(160, 20)
+        Me.Label3.TabIndex = 153
+        Me.Label3.Text = "Label3"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox1
+        '
+        Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox1.Location = New System.Drawing.Point(160, 16)
+        Me.TextBox1.MaxLength = 30
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox1.TabIndex = 13
+        Me.TextBox1.Text = "TEXTBOX1"
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label1.Location = New System.Drawing.Point(-8, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(160, 20)
+        Me.Label1.TabIndex = 151
+        Me.Label1.Text = "Label1"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label2.Location = New System.Drawing.Point(-8, 40)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(160, 20)
+        Me.Label2.TabIndex = 152
+        Me.Label2.Text = "Label2"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox6
+        '
+        Me.TextBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox6.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox6.Location = New System.Drawing.Point(160, 112)
+        Me.TextBox6.MaxLength = 5
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox6.TabIndex = 157
+        Me.TextBox6.Text = "TEXTBOX6"
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label6.Location = New System.Drawing.Point(-8, 112)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(160, 20)
+        Me.Label6.TabIndex = 158
+        Me.Label6.Text = "Label6"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label24
+        '
+        Me.Label24.BackColor = System.Drawing.Color.Transparent
+        Me.Label24.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label24.Location = New System.Drawing.Point(248, 112)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(296, 20)
+        Me.Label24.TabIndex = 159
+        Me.Label24.Text = "Label24"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmddatosctacte
+        '
+        Me.cmddatosctacte.BackColor = System.Drawing.Color.Transparent
+        Me.cmddatosctacte.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmddatosctacte.Location = New System.Drawing.Point(536, 164)
+        Me.cmddatosctacte.Name = "cmddatosctacte"
+        Me.cmddatosctacte.Size = New System.Drawing.Size(100, 24)
+        Me.cmddatosctacte.TabIndex = 160
+        Me.cmddatosctacte.Text = "Datos Cta. Cte."
+        Me.cmddatosctacte.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Panel5
+        '
+        Me.Panel5.Anchor = (((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right)
+        Me.Panel5.BackColor = System.Drawing.Color.Transparent
+        Me.Panel5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel5.Controls.Add(Me.dgdatos)
+        Me.Panel5.Location = New System.Drawing.Point(16, 192)
+        Me.Panel5.Name = "Panel5"
+        Me.Panel5.Size = New System.Drawing.Size(720, 312)
+        Me.Panel5.TabIndex = 161
+        '
+        'dgdatos
+        '
+        Me.dgdatos.AlternatingBackColor = System.Drawing.Color.Honeydew
+        Me.dgdatos.Anchor = ((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left)
+        Me.dgdatos.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.dgdatos.BackgroundColor = System.Drawing.Color.WhiteSmoke
+        Me.dgdatos.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.dgdatos.CaptionBackColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgdatos.CaptionForeColor = System.Drawing.Color.Black
+        Me.dgdatos.CaptionText = "Datos Cta. Cte."
+        Me.dgdatos.DataMember = ""
+        Me.dgdatos.FlatMode = True
+        Me.dgdatos.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.dgdatos.GridLineColor = System.Drawing.Color.Gainsboro
+        Me.dgdatos.GridLineStyle = System.Windows.Forms.DataGridLineStyle.None
+        Me.dgdatos.HeaderBackColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgdatos.HeaderFont = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.dgdatos.HeaderForeColor = System.Drawing.Color.Black
+        Me.dgdatos.LinkColor = System.Drawing.Color.Teal
+        Me.dgdatos.Location = New System.Drawing.Point(7, 16)
+        Me.dgdatos.Name = "dgdatos"
+        Me.dgdatos.ParentRowsBackColor = System.Drawing.Color.Gainsboro
+        Me.dgdatos.ParentRowsForeColor = System.Drawing.Color.DarkSeaGreen
+        Me.dgdatos.PreferredColumnWidth = 50
+        Me.dgdatos.PreferredRowHeight = 30
+        Me.dgdatos.ReadOnly = True
+        Me.dgdatos.SelectionBackColor = System.Drawing.Color.CadetBlue
+        Me.dgdatos.SelectionForeColor = System.Drawing.Color.WhiteSmoke
+        Me.dgdatos.Size = New System.Drawing.Size(704, 176)
+        Me.dgdatos.TabIndex = 31
+        '
+        'TextBox25
+        '
+        Me.TextBox25.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox25.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox25.Location = New System.Drawing.Point(160, 136)
+        Me.TextBox25.MaxLength = 5
+        Me.TextBox25.Name = "TextBox25"
+        Me.TextBox25.Size = New System.Drawing.Size(72, 20)
+        Me.TextBox25.TabIndex = 162
+        Me.TextBox25.Text = "TEXTBOX25"
+        '
+        'Label48
+        '
+        Me.Label48.BackColor = System.Drawing.Color.Transparent
+        Me.Label48.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label48.Location = New System.Drawing.Point(0, 136)
+        Me.Label48.Name = "Label48"
+        Me.Label48.Size = New System.Drawing.Size(152, 20)
+        Me.Label48.TabIndex = 163
+        Me.Label48.Text = "Label48"
+        Me.Label48.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label49
+        '
+        Me.Label49.BackColor = System.Drawing.Color.Transparent
+        Me.Label49.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label49.Location = New System.Drawing.Point(248, 136)
+        Me.Label49.Name = "Label49"
+        Me.Label49.Size = New System.Drawing.Size(288, 20)
+        Me.Label49.TabIndex = 164
+        Me.Label49.Text = "Label49"
+        Me.Label49.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Cliente
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(752, 516)
+        Me.Controls.Add(Me.TextBox25)
+        Me.Controls.Add(Me.TextBox6)
+        Me.Controls.Add(Me.TextBox19)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Label48)
+        Me.Controls.Add(Me.Label49)
+        Me.Controls.Add(Me.cmddatosctacte)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.cmdCancelar)
+        Me.Controls.Add(Me.cmdModificar)
+        Me.Controls.Add(Me.cmdEliminar)
+        Me.Controls.Add(Me.cmdNuevo)
+        Me.Controls.Add(Me.cmdGrabar)
+        Me.Controls.Add(Me.cmdSiguiente)
+        Me.Controls.Add(Me.cmdPrimero)
+        Me.Controls.Add(Me.cmdReporte)
+        Me.Controls.Add(Me.cmdBuscar)
+        Me.Controls.Add(Me.Label37)
+        Me.Controls.Add(Me.cmdIdentificacion)
+        Me.Controls.Add(Me.cmdVentas)
+        Me.Controls.Add(Me.cmdObservacion)
+        Me.Controls.Add(Me.cmdVistaPrevia)
+        Me.Controls.Add(Me.cmdUltimo)
+        Me.Controls.Add(Me.cmdUbicacion)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.BottomRightColor)
+        Me.Controls.Add(Me.TopLeftColor)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.cmdAnterior)
+        Me.Controls.Add(Me.Label74)
+        Me.Controls.Add(Me.CheckBox2)
+        Me.Controls.Add(Me.Label24)
+        Me.Controls.Add(Me.Panel4)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.Panel3)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.Panel0)
+        Me.Controls.Add(Me.Panel5)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "Cliente"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Cliente"
+        Me.Panel3.ResumeLayout(False)
+        Me.Panel2.ResumeLayout(False)
+        Me.Panel0.ResumeLayout(False)
+        Me.Panel6.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel4.ResumeLayout(False)
+        CType(Me.dgcontacto, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel5.ResumeLayout(False)
+        CType(Me.dgdatos, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class Presupuesto
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdPrimero As System.Windows.Forms.Button
+    Friend WithEvents cmdBuscar As System.Windows.Forms.Button
+    Friend WithEvents cmdCancelar As System.Windows.Forms.Button
+    Friend WithEvents cmdGrabar As System.Windows.Forms.Button
+    Friend WithEvents cmdUltimo As System.Windows.Forms.Button
+    Friend WithEvents cmdSiguiente As System.Windows.Forms.Button
+    Friend WithEvents cmdAnterior As System.Windows.Forms.Button
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda17 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda18 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMoneda19 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda20 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda21 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda22 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda23 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMoneda24 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents CheckBox1 As vbWindowsUI.FlatCheckBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Fecha1 As Fecha.Fecha
+    Friend WithEvents TxtMoneda31 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda32 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
+    Friend WithEvents dgDetalle As System.Windows.Forms.DataGrid
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdImprimir As System.Windows.Forms.Button
+    Friend WithEvents CheckBox2 As vbWindowsUI.FlatCheckBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbtRechazado As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents lblEstadoPresupuesto As System.Windows.Forms.Label
+    Friend WithEvents rbtAceptado As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdModificar As System.Windows.Forms.Button
+    Friend WithEvents lblOrdenTrabajo As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,51 @@
+Partial Public Class Producto
+  Inherits System.Windows.Forms.Form
+
+  Friend WithEvents TxtConta3 As TextConta.TxtConta
+  Friend WithEvents Label16 As System.Windows.Forms.Label
+  Friend WithEvents Label23 As System.Windows.Forms.Label
+  Friend WithEvents Label29 As System.Windows.Forms.Label
+  Friend WithEvents Label31 As System.Windows.Forms.Label
+  Friend WithEvents Label36 As System.Windows.Forms.Label
+  Friend WithEvents Label40 As System.Windows.Forms.Label
+  Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
+  Friend WithEvents TxtMoneda2 As TxtMoneda.TxtMoneda
+  Friend WithEvents CheckBox2 As vbWindowsUI.FlatCheckBox
+  Friend WithEvents FlatComboBox1 As vbWindowsUI.FlatComboBox
+  Friend WithEvents TxtMoneda7 As TxtMoneda.TxtMoneda
+  Friend WithEvents TxtMoneda8 As TxtMoneda.TxtMoneda
+  Friend WithEvents Label41 As System.Windows.Forms.Label
+  Friend WithEvents Label42 As System.Windows.Forms.Label
+  Friend WithEvents Label43 As System.Windows.Forms.Label
+  Friend WithEvents Label44 As System.Windows.Forms.Label
+  Friend WithEvents TxtMoneda9 As TxtMoneda.TxtMoneda
+  Friend WithEvents Label45 As System.Windows.Forms.Label
+  Friend WithEvents FlatCheckBox1 As vbWindowsUI.FlatCheckBox
+  Friend WithEvents Label46 As System.Windows.Forms.Label
+  Friend WithEvents Label47 As System.Windows.Forms.Label
+  Friend WithEvents Label48 As System.Windows.Forms.Label
+  Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+  Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+  Friend WithEvents Label72 As System.Windows.Forms.Label
+  Friend WithEvents Label73 As System.Windows.Forms.Label
+  Friend WithEvents Label76 As System.Windows.Forms.Label
+  Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
+  Friend WithEvents Label77 As System.Windows.Forms.Label
+  Friend WithEvents TxtMoneda10 As TxtMoneda.TxtMoneda
+  Friend WithEvents Label78 As System.Windows.Forms.Label
+  Friend WithEvents TxtMoneda11 As TxtMoneda.TxtMoneda
+  Friend WithEvents Label79 As System.Windows.Forms.Label
+  Friend WithEvents Label80 As System.Windows.Forms.Label
+  Friend WithEvents Label81 As System.Windows.Forms.Label
+  Friend WithEvents TxtMoneda12 As TxtMoneda.TxtMoneda
+  Friend WithEvents cmdListaPrecio As System.Windows.Forms.Button
+  Friend WithEvents Panel5 As System.Windows.Forms.Panel
+  Friend WithEvents dglistaprecio As System.Windows.Forms.DataGrid
+  Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
+  Friend WithEvents Label82 As System.Windows.Forms.Label
+  Friend WithEvents Label83 As System.Windows.Forms.Label
+  Friend WithEvents Label84 As System.Windows.Forms.Label
+  Friend WithEvents Label86 As System.Windows.Forms.Label
+  Friend WithEvents Label85 As System.Windows.Forms.Label
+  Friend WithEvents FlatCheckBox2 As vbWindowsUI.FlatCheckBox
+End Class
