@@ -23,7 +23,7 @@ Partial Class Hora
 	Private Sub InitializeComponent()
 		Me.txtHora = New System.Windows.Forms.TextBox()
 		Me.txtHora.Location = New System.Drawing.Point(17, 17)
-		Me.txtHora.MaxLength = 5
+		Me.MaxLength = 5
 		Me.txtHora.Name = "txtHora"
 		Me.txtHora.TabIndex = 0
 		Me.txtHora.Text = ""
