@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
-# Starts what Servicios needs (the CUPS PDF printer, PostgreSQL and the SQL Server stand-in), then
-# Servicios.exe under Mono. --services starts only the services; --fresh reloads the database
-# from the shipped schema.
+# Starts what Servicios needs (the CUPS PDF printer, PostgreSQL with the SQL Server stand-in, the
+# SMTP stand-in), then Servicios.exe under Mono. --services starts only the services; --fresh
+# reloads the database from the shipped schema.
 set -euo pipefail
 cd "$(dirname "$0")"
 app=1; fresh=
@@ -11,6 +11,7 @@ done
 # The code checks printer names against the installed printers; the shipped ranges name "PDF".
 lpstat -r >/dev/null 2>&1 || service cups start >/dev/null
 lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+bash stubs/Smtp/start.sh
 [ -z "$app" ] && exit 0
 dotnet build 002_Servicios/src/Servicios.vbproj -v q -nologo
 cd 002_Servicios/src/bin/Debug/net48
