@@ -9,7 +9,8 @@ log=$(mktemp)
 set +e
 env LANG=es_AR.UTF-8 LC_ALL=es_AR.UTF-8 MONO_IOMAP=all xvfb-run -a \
   mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
-  tests/Servicios.Tests/bin/Debug/net48/Servicios.Tests.dll -noshadow 2>&1 | tee "$log"
+  tests/Servicios.Tests/bin/Debug/net48/Servicios.Tests.dll \
+  tests/AxWrappers.Tests/bin/Debug/net48/AxWrappers.Tests.dll -noshadow 2>&1 | tee "$log"
 status=${PIPESTATUS[0]}
 set -e
 # One closing line for all assemblies: "N passed, N failed".

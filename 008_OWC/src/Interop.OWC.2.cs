@@ -597,7 +597,7 @@ namespace OWC
 
         public void Dispose()
         {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // SuppressFinalize removes this instance from the finalization queue once Dispose has
             // run.
             System.GC.SuppressFinalize(this);

@@ -61,6 +61,60 @@ namespace OWC
         void LoadText([In, MarshalAs(UnmanagedType.BStr)] string File, [Optional, DefaultParameterValue(""), In, MarshalAs(UnmanagedType.BStr)] string Delimiters, [Optional, DefaultParameterValue(false), In] bool ConsecutiveDelimAsOne, [Optional, DefaultParameterValue("\\042"), In, MarshalAs(UnmanagedType.BStr)] string TextQualifier);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60020009)]
         void UpdatePropertyToolbox();
+        /// <summary>
+        /// The properties below and get_Range are the members AxSpreadsheet calls, each with the
+        /// DispId the wrapper's attributes give. The code does not show their vtable slots, so they
+        /// follow the wrapper's order after the methods above.
+        /// </summary>
+        Range ActiveCell { [DispId(0x6002000A)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        Pane ActivePane { [DispId(0x6002000B)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        Worksheet ActiveSheet { [DispId(0x6002000C)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        bool AllowPropertyToolbox { [DispId(0x404)] get; [DispId(0x404)] [param: In] set; }
+        Range Cells { [DispId(0x6002000F)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        Range Columns { [DispId(0x60020010)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        bool Dirty { [DispId(0x60020011)] get; [DispId(0x60020011)] [param: In] set; }
+        bool DisplayColHeaders { [DispId(0x3EC)] get; [DispId(0x3EC)] [param: In] set; }
+        bool DisplayGridlines { [DispId(0x3EA)] get; [DispId(0x3EA)] [param: In] set; }
+        bool DisplayHorizontalScrollBar { [DispId(0x3ED)] get; [DispId(0x3ED)] [param: In] set; }
+        bool DisplayPropertyToolbox { [DispId(0x409)] get; [DispId(0x409)] [param: In] set; }
+        bool DisplayRowHeaders { [DispId(0x3EB)] get; [DispId(0x3EB)] [param: In] set; }
+        bool DisplayTitleBar { [DispId(0x3EF)] get; [DispId(0x3EF)] [param: In] set; }
+        bool DisplayToolbar { [DispId(0x3F0)] get; [DispId(0x3F0)] [param: In] set; }
+        bool DisplayVerticalScrollBar { [DispId(0x3EE)] get; [DispId(0x3EE)] [param: In] set; }
+        bool AutoFit { [DispId(0x401)] get; [DispId(0x401)] [param: In] set; }
+        object MaxHeight { [DispId(0x407)] [return: MarshalAs(UnmanagedType.Struct)] get; [DispId(0x407)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        object MaxWidth { [DispId(0x408)] [return: MarshalAs(UnmanagedType.Struct)] get; [DispId(0x408)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        bool EnableAutoCalculate { [DispId(0x3F1)] get; [DispId(0x3F1)] [param: In] set; }
+        bool EnableEvents { [DispId(0x3F2)] get; [DispId(0x3F2)] [param: In] set; }
+        string HTMLData { [DispId(0x3F5)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x3F5)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        string HTMLURL { [DispId(0x3F6)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x3F6)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        string CSVData { [DispId(0x402)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x402)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        string CSVURL { [DispId(0x403)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x403)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        string DataType { [DispId(0x3F7)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x3F7)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        bool MoveAfterReturn { [DispId(0x3F8)] get; [DispId(0x3F8)] [param: In] set; }
+        SheetDirectionEnum MoveAfterReturnDirection { [DispId(0x3F9)] get; [DispId(0x3F9)] [param: In] set; }
+        bool RightToLeft { [DispId(0x405)] get; [DispId(0x405)] [param: In] set; }
+        Range Rows { [DispId(0x6002003E)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        bool ScreenUpdating { [DispId(0x3FD)] get; [DispId(0x3FD)] [param: In] set; }
+        Range Selection { [DispId(0x60020041)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        TitleBar TitleBar { [DispId(0x60020042)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        string ViewableRange { [DispId(0x3FE)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(0x3FE)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+        string Version { [DispId(0x60020045)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        bool EnableUndo { [DispId(0x406)] get; [DispId(0x406)] [param: In] set; }
+        bool CanUndo { [DispId(0x60020048)] get; }
+        object Constants { [DispId(0x60020049)] [return: MarshalAs(UnmanagedType.Struct)] get; }
+        int MajorVersion { [DispId(0x6002004A)] get; }
+        string MinorVersion { [DispId(0x6002004B)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string BuildNumber { [DispId(0x6002004C)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        string RevisionNumber { [DispId(0x6002004D)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        uint InstanceID { [DispId(0x40A)] get; }
+        bool AllowAboutDialog { [DispId(0x40B)] get; [DispId(0x40B)] [param: In] set; }
+        /// <summary>
+        /// Cell2 is optional: the wrapper's one-argument get_Range calls this by reflection with
+        /// Missing.Value in its place.
+        /// </summary>
+        [return: MarshalAs(UnmanagedType.Interface)]
+        Range get_Range([In, MarshalAs(UnmanagedType.Struct)] object Cell1, [Optional, In, MarshalAs(UnmanagedType.Struct)] object Cell2);
     }
 
     /// <summary>

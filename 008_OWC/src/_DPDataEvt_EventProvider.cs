@@ -534,7 +534,7 @@ namespace OWC
 
         public void Dispose()
         {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 
             GC.SuppressFinalize(this);
         }

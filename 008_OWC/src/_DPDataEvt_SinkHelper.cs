@@ -80,11 +80,12 @@ namespace OWC
         }
 
         /// <summary>
-        /// With no handler, connection keeps whatever value the caller passed in. With a handler,
-        /// the out parameter makes the handler assign a value, which replaces the caller's value.
+        /// With no handler, connection comes back null. With a handler, the out parameter makes
+        /// the handler assign the value that is returned.
         /// </summary>
-        public void GetSharedConnectionObject(string connectionString, ref object connection)
+        public void GetSharedConnectionObject(string connectionString, out object connection)
         {
+            connection = null;
             if (m_GetSharedConnectionObjectDelegate != null)
             {
                 m_GetSharedConnectionObjectDelegate(connectionString, out connection);
@@ -93,11 +94,12 @@ namespace OWC
         }
 
         /// <summary>
-        /// Same rule as GetSharedConnectionObject: persist is left untouched when there is no
-        /// handler, and the handler overwrites it when there is one.
+        /// Same rule as GetSharedConnectionObject: persist comes back false when there is no
+        /// handler, and the handler sets it when there is one.
         /// </summary>
-        public void PersistPassword(ref bool persist)
+        public void PersistPassword(out bool persist)
         {
+            persist = false;
             if (m_PersistPasswordDelegate != null)
             {
                 m_PersistPasswordDelegate(out persist);
