@@ -11,6 +11,7 @@ done
 # The code checks printer names against the installed printers; the shipped ranges name "PDF".
 lpstat -r >/dev/null 2>&1 || service cups start >/dev/null
 lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+bash stubs/SqlServer/start.sh $fresh
 bash stubs/Smtp/start.sh
 [ -z "$app" ] && exit 0
 dotnet build 002_Servicios/src/Servicios.vbproj -v q -nologo
