@@ -165,7 +165,7 @@ Partial Public Class OrdenTrabajo
         ' refetches once after each save, cancel or delete, not on every move.
         If CargarDatos = True Then
             dtCodigo.Rows.Clear()
-            dtCodigo = DsRecorrerCodigo(EmpCodigo)
+            dtCodigo = sentOrdenTrabajo.DsRecorrerCodigo(EmpCodigo)
             AsignarDataBinds()
             CargarDatos = False
         End If

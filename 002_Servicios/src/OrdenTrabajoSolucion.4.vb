@@ -682,7 +682,7 @@ Partial Public Class OrdenTrabajoSolucion
                 codigobarra = dsrecorrer.Rows(recorrer)("CODIGOBARRA")
                 ' Rounded to the same CANDECIMALESCANTIDAD decimals that the IVA lookup uses for
                 ' display. For example, 10.0000 with 2 decimals shows as 10.
-                TextBox11.Text = Math.Round(CDec(dsrecorrer.Rows(recorrer)("PORCENTAJEIVA")), CANDECIMALESCANTIDAD)
+                TextBox11.Text = Math.Round(CDec(dsrecorrer.Rows(recorrer)("PORCENTAJEIVA")), CInt(CANDECIMALESCANTIDAD))
                 precio = CDec(dsrecorrer.Rows(recorrer)("PRECIO"))
                 cantidad = CDec(dsrecorrer.Rows(recorrer)("CANTIDAD"))
                 ' As in TextBox10_Validated, DecimalMoneda follows setting the currency and comes

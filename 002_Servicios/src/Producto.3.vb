@@ -26,7 +26,7 @@ Partial Public Class Producto
 
 #Region "Declaraciones"
 
-    Private sentProducto As SentProducto.Producto
+    Private sentProducto As New SentProducto.Producto
 
     Private dtCodigo As DataTable
     Private dtDescripcion As DataTable

@@ -1,0 +1,135 @@
+Public Class MDIServicios
+
+    '<<Subrutina Abrir>>
+    '<<Descripción: Abre un formulario como hijo del MDI, para que ActualizaFormulario lo alcance>>
+    Private Sub Abrir(ByVal formulario As Form)
+        formulario.MdiParent = Me
+        formulario.Show()
+    End Sub
+
+    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Text = "Servicios - " & EmpDescripcion
+        lblEmpresa.Text = "Empresa: " & EmpDescripcion
+        lblSucursal.Text = "Sucursal: " & SucDescripcion
+        lblUsuario.Text = "Usuario: " & UsuDescripcion
+    End Sub
+
+#Region "Archivo"
+    Private Sub mnuVerificarModulos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVerificarModulos.Click
+        VerificarModulos()
+    End Sub
+
+    Private Sub mnuParametrosContables_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametrosContables.Click
+        CargarParametrosContables()
+    End Sub
+
+    Private Sub mnuActualizaFormulario_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuActualizaFormulario.Click
+        ActualizaFormulario()
+    End Sub
+
+    Private Sub mnuTexto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTexto.Click
+        Dim dlg As New OpenFileDialog
+        dlg.Filter = "Documentos (*.rtf;*.txt)|*.rtf;*.txt|Todos los archivos (*.*)|*.*"
+        dlg.Title = "Abrir documento"
+        If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            Dim frm As New Texto
+            frm.direccion = dlg.FileName
+            Abrir(frm)
+        End If
+        dlg.Dispose()
+    End Sub
+
+    Private Sub mnuSalir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSalir.Click
+        Me.Close()
+    End Sub
+#End Region
+
+#Region "Maestros"
+    Private Sub mnuCliente_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCliente.Click
+        Abrir(New Cliente)
+    End Sub
+
+    Private Sub mnuProducto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuProducto.Click
+        Abrir(New Producto)
+    End Sub
+
+    Private Sub mnuRangodeComprobantes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRangodeComprobantes.Click
+        Abrir(New RangodeComprobantes)
+    End Sub
+#End Region
+
+#Region "Servicios"
+    Private Sub mnuRecepcion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRecepcion.Click
+        Abrir(New Recepcion)
+    End Sub
+
+    Private Sub mnuOrdenTrabajo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOrdenTrabajo.Click
+        Abrir(New OrdenTrabajo)
+    End Sub
+
+    Private Sub mnuOrdenTrabajoSolucion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOrdenTrabajoSolucion.Click
+        Abrir(New OrdenTrabajoSolucion)
+    End Sub
+
+    Private Sub mnuOrdenTrabajoManoObra_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOrdenTrabajoManoObra.Click
+        Abrir(New OrdenTrabajoManoObra)
+    End Sub
+
+    Private Sub mnuCambiarEstadoOT_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCambiarEstadoOT.Click
+        Abrir(New CambiarEstadoOT)
+    End Sub
+
+    Private Sub mnuPresupuesto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPresupuesto.Click
+        Abrir(New Presupuesto)
+    End Sub
+
+    Private Sub mnuPedidoMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPedidoMateriales.Click
+        Abrir(New PedidoMateriales)
+    End Sub
+
+    Private Sub mnuDevolucionMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDevolucionMateriales.Click
+        Abrir(New DevolucionMateriales)
+    End Sub
+
+    Private Sub mnuVentaGarantia_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVentaGarantia.Click
+        Abrir(New VentaGarantia)
+    End Sub
+#End Region
+
+#Region "Informes"
+    Private Sub mnuRangoComprobante_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRangoComprobante.Click
+        Abrir(New RangoComprobante)
+    End Sub
+
+    Private Sub mnuRangoOrdenTrabajoEquiposTaller_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRangoOrdenTrabajoEquiposTaller.Click
+        Abrir(New RangoOrdenTrabajoEquiposTaller)
+    End Sub
+
+    Private Sub mnuMovimientoPresupuesto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMovimientoPresupuesto.Click
+        Abrir(New MovimientoPresupuesto)
+    End Sub
+
+    Private Sub mnuMovimientoPedidoMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMovimientoPedidoMateriales.Click
+        Abrir(New MovimientoPedidoMateriales)
+    End Sub
+
+    Private Sub mnuMovimientoDevolucionMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMovimientoDevolucionMateriales.Click
+        Abrir(New MovimientoDevolucionMateriales)
+    End Sub
+
+    Private Sub mnuControlCargaPedidoMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuControlCargaPedidoMateriales.Click
+        Abrir(New ControlCargaPedidoMateriales)
+    End Sub
+
+    Private Sub mnuControlCargaDevolucionMateriales_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuControlCargaDevolucionMateriales.Click
+        Abrir(New ControlCargaDevolucionMateriales)
+    End Sub
+#End Region
+
+    Private Sub mnuPresentacion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPresentacion.Click
+        Dim frm As New Presentacion
+        frm.ShowDialog(Me)
+        frm.Dispose()
+    End Sub
+
+End Class
