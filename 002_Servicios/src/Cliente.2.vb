@@ -9,8 +9,8 @@ Imports Reportes
 Partial Public Class Cliente
    Inherits System.Windows.Forms.Form
 
-   Dim sentCliente As SentClientes.Clientes
-   Dim sentFuncion As Funcion.Funcion
+   Dim sentCliente As New SentClientes.Clientes
+   Dim sentFuncion As New Funcion.Funcion
 
    Dim dtZona As DataTable
    Dim dtContacto As DataTable

@@ -3,12 +3,11 @@ Partial Public Class Cliente
 
     ''' <summary>
     ''' Carga el cliente de código parametro cuando el número tecleado ya existe (TextBox1_Validated):
-    ''' deja su código en TextBox1.Tag y su número en TextBox1,.
+    ''' deja su código en TextBox1.Tag y su número en TextBox1.
     ''' </summary>
     Private Sub AsignarDataBindsBuscar(ByVal parametro As Long)
-        Dim clientes As New SentClientes.Clientes
         Dim dt As DataTable
-        dt = clientes.DsRecorrerDescripcion(parametro)
+        dt = sentCliente.DsRecorrerDescripcion(parametro)
         If dt.Rows.Count > 0 Then
             TextBox1.Tag = dt.Rows(0).Item("CODCLIENTE")
             TextBox1.Text = dt.Rows(0).Item("NUMCLIENTE")

@@ -263,7 +263,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label1.Location = New System.Drawing.Point(8, 74)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(120, 16)
+        Me.Label1.Size = New System.Drawing.Size(120, 20)
         Me.Label1.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox1
@@ -278,14 +278,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label13.Location = New System.Drawing.Point(216, 72)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(200, 16)
+        Me.Label13.Size = New System.Drawing.Size(200, 20)
         Me.Label13.BackColor = System.Drawing.Color.Transparent
         '
         'Label3
         '
         Me.Label3.Location = New System.Drawing.Point(8, 98)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(120, 16)
+        Me.Label3.Size = New System.Drawing.Size(120, 20)
         Me.Label3.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox2
@@ -300,14 +300,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label2.Location = New System.Drawing.Point(216, 96)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(200, 16)
+        Me.Label2.Size = New System.Drawing.Size(200, 20)
         Me.Label2.BackColor = System.Drawing.Color.Transparent
         '
         'Label4
         '
         Me.Label4.Location = New System.Drawing.Point(8, 122)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(120, 16)
+        Me.Label4.Size = New System.Drawing.Size(120, 20)
         Me.Label4.BackColor = System.Drawing.Color.Transparent
         '
         'TextBoxNum16
@@ -322,7 +322,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label5.Location = New System.Drawing.Point(8, 146)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(120, 16)
+        Me.Label5.Size = New System.Drawing.Size(120, 20)
         Me.Label5.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha1
@@ -337,7 +337,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label7.Location = New System.Drawing.Point(8, 170)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(120, 16)
+        Me.Label7.Size = New System.Drawing.Size(120, 20)
         Me.Label7.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha2
@@ -352,7 +352,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label34.Location = New System.Drawing.Point(8, 194)
         Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(120, 16)
+        Me.Label34.Size = New System.Drawing.Size(120, 20)
         Me.Label34.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox13
@@ -367,14 +367,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label35.Location = New System.Drawing.Point(216, 192)
         Me.Label35.Name = "Label35"
-        Me.Label35.Size = New System.Drawing.Size(200, 16)
+        Me.Label35.Size = New System.Drawing.Size(200, 20)
         Me.Label35.BackColor = System.Drawing.Color.Transparent
         '
         'Label8
         '
         Me.Label8.Location = New System.Drawing.Point(8, 218)
         Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(120, 16)
+        Me.Label8.Size = New System.Drawing.Size(120, 20)
         Me.Label8.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox7
@@ -389,14 +389,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label15.Location = New System.Drawing.Point(216, 216)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(200, 16)
+        Me.Label15.Size = New System.Drawing.Size(200, 20)
         Me.Label15.BackColor = System.Drawing.Color.Transparent
         '
         'Label21
         '
         Me.Label21.Location = New System.Drawing.Point(8, 242)
         Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(120, 16)
+        Me.Label21.Size = New System.Drawing.Size(120, 20)
         Me.Label21.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha3
@@ -411,7 +411,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label22.Location = New System.Drawing.Point(8, 266)
         Me.Label22.Name = "Label22"
-        Me.Label22.Size = New System.Drawing.Size(120, 16)
+        Me.Label22.Size = New System.Drawing.Size(120, 20)
         Me.Label22.BackColor = System.Drawing.Color.Transparent
         '
         'DateTimePicker1
@@ -427,7 +427,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label17.Location = New System.Drawing.Point(8, 290)
         Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(120, 16)
+        Me.Label17.Size = New System.Drawing.Size(120, 20)
         Me.Label17.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox4
@@ -442,49 +442,49 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label18.Location = New System.Drawing.Point(216, 288)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(200, 16)
+        Me.Label18.Size = New System.Drawing.Size(200, 20)
         Me.Label18.BackColor = System.Drawing.Color.Transparent
         '
         'Label30
         '
         Me.Label30.Location = New System.Drawing.Point(8, 314)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(120, 16)
+        Me.Label30.Size = New System.Drawing.Size(120, 20)
         Me.Label30.BackColor = System.Drawing.Color.Transparent
         '
         'Label31
         '
         Me.Label31.Location = New System.Drawing.Point(132, 312)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(200, 16)
+        Me.Label31.Size = New System.Drawing.Size(200, 20)
         Me.Label31.BackColor = System.Drawing.Color.Transparent
         '
         'Label32
         '
         Me.Label32.Location = New System.Drawing.Point(8, 338)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(120, 16)
+        Me.Label32.Size = New System.Drawing.Size(120, 20)
         Me.Label32.BackColor = System.Drawing.Color.Transparent
         '
         'Label33
         '
         Me.Label33.Location = New System.Drawing.Point(132, 336)
         Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(200, 16)
+        Me.Label33.Size = New System.Drawing.Size(200, 20)
         Me.Label33.BackColor = System.Drawing.Color.Transparent
         '
         'Label11
         '
         Me.Label11.Location = New System.Drawing.Point(132, 360)
         Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(300, 16)
+        Me.Label11.Size = New System.Drawing.Size(300, 20)
         Me.Label11.BackColor = System.Drawing.Color.Transparent
         '
         'Label27
         '
         Me.Label27.Location = New System.Drawing.Point(448, 74)
         Me.Label27.Name = "Label27"
-        Me.Label27.Size = New System.Drawing.Size(120, 16)
+        Me.Label27.Size = New System.Drawing.Size(120, 20)
         Me.Label27.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox11
@@ -499,14 +499,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label26.Location = New System.Drawing.Point(656, 72)
         Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(200, 16)
+        Me.Label26.Size = New System.Drawing.Size(200, 20)
         Me.Label26.BackColor = System.Drawing.Color.Transparent
         '
         'Label6
         '
         Me.Label6.Location = New System.Drawing.Point(448, 98)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(120, 16)
+        Me.Label6.Size = New System.Drawing.Size(120, 20)
         Me.Label6.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox3
@@ -521,7 +521,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label9.Location = New System.Drawing.Point(448, 122)
         Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(120, 16)
+        Me.Label9.Size = New System.Drawing.Size(120, 20)
         Me.Label9.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox8
@@ -536,7 +536,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label10.Location = New System.Drawing.Point(448, 146)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(120, 16)
+        Me.Label10.Size = New System.Drawing.Size(120, 20)
         Me.Label10.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox9
@@ -559,7 +559,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label23.Location = New System.Drawing.Point(448, 170)
         Me.Label23.Name = "Label23"
-        Me.Label23.Size = New System.Drawing.Size(120, 16)
+        Me.Label23.Size = New System.Drawing.Size(120, 20)
         Me.Label23.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha4
@@ -574,7 +574,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label24.Location = New System.Drawing.Point(448, 194)
         Me.Label24.Name = "Label24"
-        Me.Label24.Size = New System.Drawing.Size(120, 16)
+        Me.Label24.Size = New System.Drawing.Size(120, 20)
         Me.Label24.BackColor = System.Drawing.Color.Transparent
         '
         'DateTimePicker2
@@ -590,14 +590,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label25.Location = New System.Drawing.Point(572, 216)
         Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(300, 16)
+        Me.Label25.Size = New System.Drawing.Size(300, 20)
         Me.Label25.BackColor = System.Drawing.Color.Transparent
         '
         'Label29
         '
         Me.Label29.Location = New System.Drawing.Point(448, 242)
         Me.Label29.Name = "Label29"
-        Me.Label29.Size = New System.Drawing.Size(120, 16)
+        Me.Label29.Size = New System.Drawing.Size(120, 20)
         Me.Label29.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox12
@@ -612,7 +612,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label28.Location = New System.Drawing.Point(656, 240)
         Me.Label28.Name = "Label28"
-        Me.Label28.Size = New System.Drawing.Size(200, 16)
+        Me.Label28.Size = New System.Drawing.Size(200, 20)
         Me.Label28.BackColor = System.Drawing.Color.Transparent
         '
         'rbnAvisado
@@ -637,7 +637,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label12.Location = New System.Drawing.Point(448, 290)
         Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(120, 16)
+        Me.Label12.Size = New System.Drawing.Size(120, 20)
         Me.Label12.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox5
@@ -653,7 +653,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label14.Location = New System.Drawing.Point(8, 394)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(120, 16)
+        Me.Label14.Size = New System.Drawing.Size(120, 20)
         Me.Label14.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox6
@@ -711,7 +711,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label36.Location = New System.Drawing.Point(8, 576)
         Me.Label36.Name = "Label36"
-        Me.Label36.Size = New System.Drawing.Size(120, 16)
+        Me.Label36.Size = New System.Drawing.Size(120, 20)
         Me.Label36.BackColor = System.Drawing.Color.Transparent
         Me.Label36.Text = "Nro. Bomba"
         '
@@ -727,7 +727,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label37.Location = New System.Drawing.Point(8, 600)
         Me.Label37.Name = "Label37"
-        Me.Label37.Size = New System.Drawing.Size(120, 16)
+        Me.Label37.Size = New System.Drawing.Size(120, 20)
         Me.Label37.BackColor = System.Drawing.Color.Transparent
         Me.Label37.Text = "Chofer"
         '
@@ -743,7 +743,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label38.Location = New System.Drawing.Point(8, 624)
         Me.Label38.Name = "Label38"
-        Me.Label38.Size = New System.Drawing.Size(120, 16)
+        Me.Label38.Size = New System.Drawing.Size(120, 20)
         Me.Label38.BackColor = System.Drawing.Color.Transparent
         Me.Label38.Text = "Nro. Turbo"
         '
@@ -759,7 +759,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label39.Location = New System.Drawing.Point(8, 648)
         Me.Label39.Name = "Label39"
-        Me.Label39.Size = New System.Drawing.Size(120, 16)
+        Me.Label39.Size = New System.Drawing.Size(120, 20)
         Me.Label39.BackColor = System.Drawing.Color.Transparent
         Me.Label39.Text = "Nro. Inyector"
         '
@@ -775,7 +775,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label40.Location = New System.Drawing.Point(448, 576)
         Me.Label40.Name = "Label40"
-        Me.Label40.Size = New System.Drawing.Size(120, 16)
+        Me.Label40.Size = New System.Drawing.Size(120, 20)
         Me.Label40.BackColor = System.Drawing.Color.Transparent
         Me.Label40.Text = "Tipo Vehículo"
         '
@@ -791,7 +791,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label41.Location = New System.Drawing.Point(448, 600)
         Me.Label41.Name = "Label41"
-        Me.Label41.Size = New System.Drawing.Size(120, 16)
+        Me.Label41.Size = New System.Drawing.Size(120, 20)
         Me.Label41.BackColor = System.Drawing.Color.Transparent
         Me.Label41.Text = "Marca Vehículo"
         '
@@ -807,7 +807,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label42.Location = New System.Drawing.Point(448, 624)
         Me.Label42.Name = "Label42"
-        Me.Label42.Size = New System.Drawing.Size(120, 16)
+        Me.Label42.Size = New System.Drawing.Size(120, 20)
         Me.Label42.BackColor = System.Drawing.Color.Transparent
         Me.Label42.Text = "Nro. Chapa"
         '
@@ -823,7 +823,7 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label43.Location = New System.Drawing.Point(448, 648)
         Me.Label43.Name = "Label43"
-        Me.Label43.Size = New System.Drawing.Size(120, 16)
+        Me.Label43.Size = New System.Drawing.Size(120, 20)
         Me.Label43.BackColor = System.Drawing.Color.Transparent
         Me.Label43.Text = "Total"
         '
@@ -847,14 +847,14 @@ Partial Public Class OrdenTrabajo
         '
         Me.Label19.Location = New System.Drawing.Point(92, 678)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(120, 16)
+        Me.Label19.Size = New System.Drawing.Size(120, 20)
         Me.Label19.BackColor = System.Drawing.Color.Transparent
         '
         'Label20
         '
         Me.Label20.Location = New System.Drawing.Point(216, 678)
         Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(120, 16)
+        Me.Label20.Size = New System.Drawing.Size(120, 20)
         Me.Label20.BackColor = System.Drawing.Color.Transparent
         '
         Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)

@@ -1,6 +1,6 @@
 Partial Public Class OrdenTrabajo
     Inherits System.Windows.Forms.Form
-    Dim sentRecepcion As SentRecepcion.SentRecepcion
+    Dim sentRecepcion As New SentRecepcion.SentRecepcion
 
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox

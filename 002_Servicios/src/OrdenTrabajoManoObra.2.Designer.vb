@@ -108,23 +108,23 @@ Partial Public Class OrdenTrabajoManoObra
         CType(Me.dgDetalle, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'cmdEliminar
+        'cmdNuevo
         '
-        Me.cmdEliminar.Location = New System.Drawing.Point(8, 8)
-        Me.cmdEliminar.Name = "cmdEliminar"
-        Me.cmdEliminar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdEliminar.TabIndex = 0
-        Me.cmdEliminar.Text = "&Eliminar"
-        Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdNuevo.Location = New System.Drawing.Point(8, 8)
+        Me.cmdNuevo.Name = "cmdNuevo"
+        Me.cmdNuevo.Size = New System.Drawing.Size(86, 24)
+        Me.cmdNuevo.TabIndex = 0
+        Me.cmdNuevo.Text = "&Nuevo"
+        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdCancelar
+        'cmdModificar
         '
-        Me.cmdCancelar.Location = New System.Drawing.Point(96, 8)
-        Me.cmdCancelar.Name = "cmdCancelar"
-        Me.cmdCancelar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdCancelar.TabIndex = 1
-        Me.cmdCancelar.Text = "&Cancelar"
-        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdModificar.Location = New System.Drawing.Point(96, 8)
+        Me.cmdModificar.Name = "cmdModificar"
+        Me.cmdModificar.Size = New System.Drawing.Size(86, 24)
+        Me.cmdModificar.TabIndex = 1
+        Me.cmdModificar.Text = "&Modificar"
+        Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdGrabar
         '
@@ -135,23 +135,23 @@ Partial Public Class OrdenTrabajoManoObra
         Me.cmdGrabar.Text = "&Grabar"
         Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdModificar
+        'cmdCancelar
         '
-        Me.cmdModificar.Location = New System.Drawing.Point(272, 8)
-        Me.cmdModificar.Name = "cmdModificar"
-        Me.cmdModificar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdModificar.TabIndex = 3
-        Me.cmdModificar.Text = "&Modificar"
-        Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdCancelar.Location = New System.Drawing.Point(272, 8)
+        Me.cmdCancelar.Name = "cmdCancelar"
+        Me.cmdCancelar.Size = New System.Drawing.Size(86, 24)
+        Me.cmdCancelar.TabIndex = 3
+        Me.cmdCancelar.Text = "&Cancelar"
+        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdPrimero
+        'cmdEliminar
         '
-        Me.cmdPrimero.Location = New System.Drawing.Point(360, 8)
-        Me.cmdPrimero.Name = "cmdPrimero"
-        Me.cmdPrimero.Size = New System.Drawing.Size(86, 24)
-        Me.cmdPrimero.TabIndex = 4
-        Me.cmdPrimero.Text = "<<"
-        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdEliminar.Location = New System.Drawing.Point(360, 8)
+        Me.cmdEliminar.Name = "cmdEliminar"
+        Me.cmdEliminar.Size = New System.Drawing.Size(86, 24)
+        Me.cmdEliminar.TabIndex = 4
+        Me.cmdEliminar.Text = "&Eliminar"
+        Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdBuscar
         '
@@ -162,41 +162,41 @@ Partial Public Class OrdenTrabajoManoObra
         Me.cmdBuscar.Text = "&Buscar"
         Me.cmdBuscar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdUltimo
+        'cmdPrimero
         '
-        Me.cmdUltimo.Location = New System.Drawing.Point(536, 8)
-        Me.cmdUltimo.Name = "cmdUltimo"
-        Me.cmdUltimo.Size = New System.Drawing.Size(86, 24)
-        Me.cmdUltimo.TabIndex = 6
-        Me.cmdUltimo.Text = ">>"
-        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        '
-        'cmdSiguiente
-        '
-        Me.cmdSiguiente.Location = New System.Drawing.Point(624, 8)
-        Me.cmdSiguiente.Name = "cmdSiguiente"
-        Me.cmdSiguiente.Size = New System.Drawing.Size(86, 24)
-        Me.cmdSiguiente.TabIndex = 7
-        Me.cmdSiguiente.Text = ">"
-        Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdPrimero.Location = New System.Drawing.Point(536, 8)
+        Me.cmdPrimero.Name = "cmdPrimero"
+        Me.cmdPrimero.Size = New System.Drawing.Size(86, 24)
+        Me.cmdPrimero.TabIndex = 6
+        Me.cmdPrimero.Text = "<<"
+        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdAnterior
         '
-        Me.cmdAnterior.Location = New System.Drawing.Point(712, 8)
+        Me.cmdAnterior.Location = New System.Drawing.Point(624, 8)
         Me.cmdAnterior.Name = "cmdAnterior"
         Me.cmdAnterior.Size = New System.Drawing.Size(86, 24)
-        Me.cmdAnterior.TabIndex = 8
+        Me.cmdAnterior.TabIndex = 7
         Me.cmdAnterior.Text = "<"
         Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdNuevo
+        'cmdSiguiente
         '
-        Me.cmdNuevo.Location = New System.Drawing.Point(800, 8)
-        Me.cmdNuevo.Name = "cmdNuevo"
-        Me.cmdNuevo.Size = New System.Drawing.Size(86, 24)
-        Me.cmdNuevo.TabIndex = 9
-        Me.cmdNuevo.Text = "&Nuevo"
-        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdSiguiente.Location = New System.Drawing.Point(712, 8)
+        Me.cmdSiguiente.Name = "cmdSiguiente"
+        Me.cmdSiguiente.Size = New System.Drawing.Size(86, 24)
+        Me.cmdSiguiente.TabIndex = 8
+        Me.cmdSiguiente.Text = ">"
+        Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        '
+        'cmdUltimo
+        '
+        Me.cmdUltimo.Location = New System.Drawing.Point(800, 8)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Size = New System.Drawing.Size(86, 24)
+        Me.cmdUltimo.TabIndex = 9
+        Me.cmdUltimo.Text = ">>"
+        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdManoObra
         '
@@ -229,7 +229,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label1.Location = New System.Drawing.Point(8, 74)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(120, 16)
+        Me.Label1.Size = New System.Drawing.Size(120, 20)
         Me.Label1.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox1
@@ -244,14 +244,14 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label13.Location = New System.Drawing.Point(216, 72)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(200, 16)
+        Me.Label13.Size = New System.Drawing.Size(200, 20)
         Me.Label13.BackColor = System.Drawing.Color.Transparent
         '
         'Label3
         '
         Me.Label3.Location = New System.Drawing.Point(8, 98)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(120, 16)
+        Me.Label3.Size = New System.Drawing.Size(120, 20)
         Me.Label3.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox2
@@ -266,28 +266,28 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label2.Location = New System.Drawing.Point(216, 96)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(200, 16)
+        Me.Label2.Size = New System.Drawing.Size(200, 20)
         Me.Label2.BackColor = System.Drawing.Color.Transparent
         '
         'Label4
         '
         Me.Label4.Location = New System.Drawing.Point(8, 122)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(120, 16)
+        Me.Label4.Size = New System.Drawing.Size(120, 20)
         Me.Label4.BackColor = System.Drawing.Color.Transparent
         '
         'Label16
         '
         Me.Label16.Location = New System.Drawing.Point(132, 120)
         Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(200, 16)
+        Me.Label16.Size = New System.Drawing.Size(200, 20)
         Me.Label16.BackColor = System.Drawing.Color.Transparent
         '
         'Label5
         '
         Me.Label5.Location = New System.Drawing.Point(8, 146)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(120, 16)
+        Me.Label5.Size = New System.Drawing.Size(120, 20)
         Me.Label5.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha1
@@ -302,7 +302,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label7.Location = New System.Drawing.Point(8, 170)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(120, 16)
+        Me.Label7.Size = New System.Drawing.Size(120, 20)
         Me.Label7.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha2
@@ -317,7 +317,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label8.Location = New System.Drawing.Point(8, 194)
         Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(120, 16)
+        Me.Label8.Size = New System.Drawing.Size(120, 20)
         Me.Label8.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox7
@@ -332,14 +332,14 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label15.Location = New System.Drawing.Point(216, 192)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(200, 16)
+        Me.Label15.Size = New System.Drawing.Size(200, 20)
         Me.Label15.BackColor = System.Drawing.Color.Transparent
         '
         'Label17
         '
         Me.Label17.Location = New System.Drawing.Point(8, 218)
         Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(120, 16)
+        Me.Label17.Size = New System.Drawing.Size(120, 20)
         Me.Label17.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox4
@@ -354,14 +354,14 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label18.Location = New System.Drawing.Point(216, 216)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(200, 16)
+        Me.Label18.Size = New System.Drawing.Size(200, 20)
         Me.Label18.BackColor = System.Drawing.Color.Transparent
         '
         'Label28
         '
         Me.Label28.Location = New System.Drawing.Point(8, 242)
         Me.Label28.Name = "Label28"
-        Me.Label28.Size = New System.Drawing.Size(120, 16)
+        Me.Label28.Size = New System.Drawing.Size(120, 20)
         Me.Label28.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox13
@@ -376,21 +376,21 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label29.Location = New System.Drawing.Point(216, 240)
         Me.Label29.Name = "Label29"
-        Me.Label29.Size = New System.Drawing.Size(200, 16)
+        Me.Label29.Size = New System.Drawing.Size(200, 20)
         Me.Label29.BackColor = System.Drawing.Color.Transparent
         '
         'Label11
         '
         Me.Label11.Location = New System.Drawing.Point(132, 264)
         Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(300, 16)
+        Me.Label11.Size = New System.Drawing.Size(300, 20)
         Me.Label11.BackColor = System.Drawing.Color.Transparent
         '
         'Label6
         '
         Me.Label6.Location = New System.Drawing.Point(448, 74)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(120, 16)
+        Me.Label6.Size = New System.Drawing.Size(120, 20)
         Me.Label6.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox3
@@ -405,7 +405,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label9.Location = New System.Drawing.Point(448, 98)
         Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(120, 16)
+        Me.Label9.Size = New System.Drawing.Size(120, 20)
         Me.Label9.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox8
@@ -420,7 +420,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label10.Location = New System.Drawing.Point(448, 122)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(120, 16)
+        Me.Label10.Size = New System.Drawing.Size(120, 20)
         Me.Label10.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox9
@@ -443,7 +443,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label26.Location = New System.Drawing.Point(448, 146)
         Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(120, 16)
+        Me.Label26.Size = New System.Drawing.Size(120, 20)
         Me.Label26.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha4
@@ -458,7 +458,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label27.Location = New System.Drawing.Point(448, 170)
         Me.Label27.Name = "Label27"
-        Me.Label27.Size = New System.Drawing.Size(120, 16)
+        Me.Label27.Size = New System.Drawing.Size(120, 20)
         Me.Label27.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox12
@@ -473,7 +473,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label30.Location = New System.Drawing.Point(448, 194)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(120, 16)
+        Me.Label30.Size = New System.Drawing.Size(120, 20)
         Me.Label30.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha5
@@ -488,7 +488,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label31.Location = New System.Drawing.Point(448, 218)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(120, 16)
+        Me.Label31.Size = New System.Drawing.Size(120, 20)
         Me.Label31.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox14
@@ -503,7 +503,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label12.Location = New System.Drawing.Point(448, 242)
         Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(120, 16)
+        Me.Label12.Size = New System.Drawing.Size(120, 20)
         Me.Label12.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox5
@@ -518,14 +518,14 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label23.Location = New System.Drawing.Point(656, 240)
         Me.Label23.Name = "Label23"
-        Me.Label23.Size = New System.Drawing.Size(200, 16)
+        Me.Label23.Size = New System.Drawing.Size(200, 20)
         Me.Label23.BackColor = System.Drawing.Color.Transparent
         '
         'Label32
         '
         Me.Label32.Location = New System.Drawing.Point(448, 266)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(120, 16)
+        Me.Label32.Size = New System.Drawing.Size(120, 20)
         Me.Label32.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox15
@@ -541,14 +541,14 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label22.Location = New System.Drawing.Point(8, 318)
         Me.Label22.Name = "Label22"
-        Me.Label22.Size = New System.Drawing.Size(120, 16)
+        Me.Label22.Size = New System.Drawing.Size(120, 20)
         Me.Label22.BackColor = System.Drawing.Color.Transparent
         '
         'Label19
         '
         Me.Label19.Location = New System.Drawing.Point(8, 342)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(120, 16)
+        Me.Label19.Size = New System.Drawing.Size(120, 20)
         Me.Label19.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha3
@@ -563,7 +563,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label20.Location = New System.Drawing.Point(216, 340)
         Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(40, 16)
+        Me.Label20.Size = New System.Drawing.Size(40, 20)
         Me.Label20.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda2
@@ -578,7 +578,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label21.Location = New System.Drawing.Point(354, 340)
         Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(50, 16)
+        Me.Label21.Size = New System.Drawing.Size(50, 20)
         Me.Label21.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda1
@@ -618,7 +618,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label14.Location = New System.Drawing.Point(8, 366)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(120, 16)
+        Me.Label14.Size = New System.Drawing.Size(120, 20)
         Me.Label14.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox6
@@ -676,7 +676,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label24.Location = New System.Drawing.Point(8, 548)
         Me.Label24.Name = "Label24"
-        Me.Label24.Size = New System.Drawing.Size(120, 16)
+        Me.Label24.Size = New System.Drawing.Size(120, 20)
         Me.Label24.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda3
@@ -691,7 +691,7 @@ Partial Public Class OrdenTrabajoManoObra
         '
         Me.Label25.Location = New System.Drawing.Point(448, 548)
         Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(120, 16)
+        Me.Label25.Size = New System.Drawing.Size(120, 20)
         Me.Label25.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda4

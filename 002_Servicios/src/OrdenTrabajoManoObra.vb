@@ -10,7 +10,7 @@ Partial Public Class OrdenTrabajoManoObra
     Inherits System.Windows.Forms.Form
     Public codOrdenTrabajo As Long
 
-    Private sentOrdenTrabajo As SentOrdenTrabajo.OrdenTrabajo
+    Private sentOrdenTrabajo As New SentOrdenTrabajo.OrdenTrabajo
 
     'Para Cargar los Datos cuando se actualizan
 

@@ -94,14 +94,14 @@ Partial Public Class OrdenTrabajoSolucion
         CType(Me.dgDetalle, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'cmdGrabar
+        'cmdNuevo
         '
-        Me.cmdGrabar.Location = New System.Drawing.Point(8, 8)
-        Me.cmdGrabar.Name = "cmdGrabar"
-        Me.cmdGrabar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdGrabar.TabIndex = 0
-        Me.cmdGrabar.Text = "&Grabar"
-        Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdNuevo.Location = New System.Drawing.Point(8, 8)
+        Me.cmdNuevo.Name = "cmdNuevo"
+        Me.cmdNuevo.Size = New System.Drawing.Size(86, 24)
+        Me.cmdNuevo.TabIndex = 0
+        Me.cmdNuevo.Text = "&Nuevo"
+        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdModificar
         '
@@ -112,32 +112,32 @@ Partial Public Class OrdenTrabajoSolucion
         Me.cmdModificar.Text = "&Modificar"
         Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
+        'cmdGrabar
+        '
+        Me.cmdGrabar.Location = New System.Drawing.Point(184, 8)
+        Me.cmdGrabar.Name = "cmdGrabar"
+        Me.cmdGrabar.Size = New System.Drawing.Size(86, 24)
+        Me.cmdGrabar.TabIndex = 2
+        Me.cmdGrabar.Text = "&Grabar"
+        Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        '
+        'cmdCancelar
+        '
+        Me.cmdCancelar.Location = New System.Drawing.Point(272, 8)
+        Me.cmdCancelar.Name = "cmdCancelar"
+        Me.cmdCancelar.Size = New System.Drawing.Size(86, 24)
+        Me.cmdCancelar.TabIndex = 3
+        Me.cmdCancelar.Text = "&Cancelar"
+        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        '
         'cmdEliminar
         '
-        Me.cmdEliminar.Location = New System.Drawing.Point(184, 8)
+        Me.cmdEliminar.Location = New System.Drawing.Point(360, 8)
         Me.cmdEliminar.Name = "cmdEliminar"
         Me.cmdEliminar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdEliminar.TabIndex = 2
+        Me.cmdEliminar.TabIndex = 4
         Me.cmdEliminar.Text = "&Eliminar"
         Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        '
-        'cmdNuevo
-        '
-        Me.cmdNuevo.Location = New System.Drawing.Point(272, 8)
-        Me.cmdNuevo.Name = "cmdNuevo"
-        Me.cmdNuevo.Size = New System.Drawing.Size(86, 24)
-        Me.cmdNuevo.TabIndex = 3
-        Me.cmdNuevo.Text = "&Nuevo"
-        Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        '
-        'cmdPrimero
-        '
-        Me.cmdPrimero.Location = New System.Drawing.Point(360, 8)
-        Me.cmdPrimero.Name = "cmdPrimero"
-        Me.cmdPrimero.Size = New System.Drawing.Size(86, 24)
-        Me.cmdPrimero.TabIndex = 4
-        Me.cmdPrimero.Text = "<<"
-        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdBuscar
         '
@@ -148,23 +148,23 @@ Partial Public Class OrdenTrabajoSolucion
         Me.cmdBuscar.Text = "&Buscar"
         Me.cmdBuscar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdCancelar
+        'cmdPrimero
         '
-        Me.cmdCancelar.Location = New System.Drawing.Point(536, 8)
-        Me.cmdCancelar.Name = "cmdCancelar"
-        Me.cmdCancelar.Size = New System.Drawing.Size(86, 24)
-        Me.cmdCancelar.TabIndex = 6
-        Me.cmdCancelar.Text = "&Cancelar"
-        Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdPrimero.Location = New System.Drawing.Point(536, 8)
+        Me.cmdPrimero.Name = "cmdPrimero"
+        Me.cmdPrimero.Size = New System.Drawing.Size(86, 24)
+        Me.cmdPrimero.TabIndex = 6
+        Me.cmdPrimero.Text = "<<"
+        Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdUltimo
+        'cmdAnterior
         '
-        Me.cmdUltimo.Location = New System.Drawing.Point(624, 8)
-        Me.cmdUltimo.Name = "cmdUltimo"
-        Me.cmdUltimo.Size = New System.Drawing.Size(86, 24)
-        Me.cmdUltimo.TabIndex = 7
-        Me.cmdUltimo.Text = ">>"
-        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdAnterior.Location = New System.Drawing.Point(624, 8)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Size = New System.Drawing.Size(86, 24)
+        Me.cmdAnterior.TabIndex = 7
+        Me.cmdAnterior.Text = "<"
+        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdSiguiente
         '
@@ -175,14 +175,14 @@ Partial Public Class OrdenTrabajoSolucion
         Me.cmdSiguiente.Text = ">"
         Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
-        'cmdAnterior
+        'cmdUltimo
         '
-        Me.cmdAnterior.Location = New System.Drawing.Point(800, 8)
-        Me.cmdAnterior.Name = "cmdAnterior"
-        Me.cmdAnterior.Size = New System.Drawing.Size(86, 24)
-        Me.cmdAnterior.TabIndex = 9
-        Me.cmdAnterior.Text = "<"
-        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdUltimo.Location = New System.Drawing.Point(800, 8)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Size = New System.Drawing.Size(86, 24)
+        Me.cmdUltimo.TabIndex = 9
+        Me.cmdUltimo.Text = ">>"
+        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         '
         'cmdSolucion
         '
@@ -224,7 +224,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label1.Location = New System.Drawing.Point(8, 74)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(120, 16)
+        Me.Label1.Size = New System.Drawing.Size(120, 20)
         Me.Label1.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox1
@@ -239,14 +239,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label13.Location = New System.Drawing.Point(216, 72)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(200, 16)
+        Me.Label13.Size = New System.Drawing.Size(200, 20)
         Me.Label13.BackColor = System.Drawing.Color.Transparent
         '
         'Label3
         '
         Me.Label3.Location = New System.Drawing.Point(8, 98)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(120, 16)
+        Me.Label3.Size = New System.Drawing.Size(120, 20)
         Me.Label3.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox2
@@ -261,28 +261,28 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label2.Location = New System.Drawing.Point(216, 96)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(200, 16)
+        Me.Label2.Size = New System.Drawing.Size(200, 20)
         Me.Label2.BackColor = System.Drawing.Color.Transparent
         '
         'Label4
         '
         Me.Label4.Location = New System.Drawing.Point(8, 122)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(120, 16)
+        Me.Label4.Size = New System.Drawing.Size(120, 20)
         Me.Label4.BackColor = System.Drawing.Color.Transparent
         '
         'Label16
         '
         Me.Label16.Location = New System.Drawing.Point(132, 120)
         Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(200, 16)
+        Me.Label16.Size = New System.Drawing.Size(200, 20)
         Me.Label16.BackColor = System.Drawing.Color.Transparent
         '
         'Label5
         '
         Me.Label5.Location = New System.Drawing.Point(8, 146)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(120, 16)
+        Me.Label5.Size = New System.Drawing.Size(120, 20)
         Me.Label5.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha1
@@ -297,7 +297,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label7.Location = New System.Drawing.Point(8, 170)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(120, 16)
+        Me.Label7.Size = New System.Drawing.Size(120, 20)
         Me.Label7.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha2
@@ -312,7 +312,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label8.Location = New System.Drawing.Point(8, 194)
         Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(120, 16)
+        Me.Label8.Size = New System.Drawing.Size(120, 20)
         Me.Label8.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox7
@@ -327,14 +327,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label15.Location = New System.Drawing.Point(216, 192)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(200, 16)
+        Me.Label15.Size = New System.Drawing.Size(200, 20)
         Me.Label15.BackColor = System.Drawing.Color.Transparent
         '
         'Label17
         '
         Me.Label17.Location = New System.Drawing.Point(8, 218)
         Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(120, 16)
+        Me.Label17.Size = New System.Drawing.Size(120, 20)
         Me.Label17.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox4
@@ -349,14 +349,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label18.Location = New System.Drawing.Point(216, 216)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(200, 16)
+        Me.Label18.Size = New System.Drawing.Size(200, 20)
         Me.Label18.BackColor = System.Drawing.Color.Transparent
         '
         'Label27
         '
         Me.Label27.Location = New System.Drawing.Point(8, 242)
         Me.Label27.Name = "Label27"
-        Me.Label27.Size = New System.Drawing.Size(120, 16)
+        Me.Label27.Size = New System.Drawing.Size(120, 20)
         Me.Label27.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox13
@@ -371,28 +371,28 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label26.Location = New System.Drawing.Point(216, 240)
         Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(200, 16)
+        Me.Label26.Size = New System.Drawing.Size(200, 20)
         Me.Label26.BackColor = System.Drawing.Color.Transparent
         '
         'Label34
         '
         Me.Label34.Location = New System.Drawing.Point(8, 266)
         Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(120, 16)
+        Me.Label34.Size = New System.Drawing.Size(120, 20)
         Me.Label34.BackColor = System.Drawing.Color.Transparent
         '
         'Label11
         '
         Me.Label11.Location = New System.Drawing.Point(132, 264)
         Me.Label11.Name = "Label11"
-        Me.Label11.Size = New System.Drawing.Size(300, 16)
+        Me.Label11.Size = New System.Drawing.Size(300, 20)
         Me.Label11.BackColor = System.Drawing.Color.Transparent
         '
         'Label6
         '
         Me.Label6.Location = New System.Drawing.Point(448, 74)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(120, 16)
+        Me.Label6.Size = New System.Drawing.Size(120, 20)
         Me.Label6.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox3
@@ -407,7 +407,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label9.Location = New System.Drawing.Point(448, 98)
         Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(120, 16)
+        Me.Label9.Size = New System.Drawing.Size(120, 20)
         Me.Label9.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox8
@@ -422,7 +422,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label10.Location = New System.Drawing.Point(448, 122)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(120, 16)
+        Me.Label10.Size = New System.Drawing.Size(120, 20)
         Me.Label10.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox9
@@ -445,7 +445,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label24.Location = New System.Drawing.Point(448, 146)
         Me.Label24.Name = "Label24"
-        Me.Label24.Size = New System.Drawing.Size(120, 16)
+        Me.Label24.Size = New System.Drawing.Size(120, 20)
         Me.Label24.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha3
@@ -460,7 +460,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label25.Location = New System.Drawing.Point(448, 170)
         Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(120, 16)
+        Me.Label25.Size = New System.Drawing.Size(120, 20)
         Me.Label25.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox12
@@ -475,7 +475,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label28.Location = New System.Drawing.Point(448, 194)
         Me.Label28.Name = "Label28"
-        Me.Label28.Size = New System.Drawing.Size(120, 16)
+        Me.Label28.Size = New System.Drawing.Size(120, 20)
         Me.Label28.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha4
@@ -490,7 +490,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label29.Location = New System.Drawing.Point(448, 218)
         Me.Label29.Name = "Label29"
-        Me.Label29.Size = New System.Drawing.Size(120, 16)
+        Me.Label29.Size = New System.Drawing.Size(120, 20)
         Me.Label29.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox14
@@ -505,7 +505,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label31.Location = New System.Drawing.Point(448, 242)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(120, 16)
+        Me.Label31.Size = New System.Drawing.Size(120, 20)
         Me.Label31.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox15
@@ -520,14 +520,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label30.Location = New System.Drawing.Point(656, 240)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(200, 16)
+        Me.Label30.Size = New System.Drawing.Size(200, 20)
         Me.Label30.BackColor = System.Drawing.Color.Transparent
         '
         'Label33
         '
         Me.Label33.Location = New System.Drawing.Point(448, 266)
         Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(120, 16)
+        Me.Label33.Size = New System.Drawing.Size(120, 20)
         Me.Label33.BackColor = System.Drawing.Color.Transparent
         '
         'Fecha5
@@ -542,7 +542,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label35.Location = New System.Drawing.Point(448, 290)
         Me.Label35.Name = "Label35"
-        Me.Label35.Size = New System.Drawing.Size(120, 16)
+        Me.Label35.Size = New System.Drawing.Size(120, 20)
         Me.Label35.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox17
@@ -557,14 +557,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label36.Location = New System.Drawing.Point(656, 288)
         Me.Label36.Name = "Label36"
-        Me.Label36.Size = New System.Drawing.Size(200, 16)
+        Me.Label36.Size = New System.Drawing.Size(200, 20)
         Me.Label36.BackColor = System.Drawing.Color.Transparent
         '
         'Label12
         '
         Me.Label12.Location = New System.Drawing.Point(448, 314)
         Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(120, 16)
+        Me.Label12.Size = New System.Drawing.Size(120, 20)
         Me.Label12.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox5
@@ -589,14 +589,14 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label22.Location = New System.Drawing.Point(8, 410)
         Me.Label22.Name = "Label22"
-        Me.Label22.Size = New System.Drawing.Size(120, 16)
+        Me.Label22.Size = New System.Drawing.Size(120, 20)
         Me.Label22.BackColor = System.Drawing.Color.Transparent
         '
         'Label14
         '
         Me.Label14.Location = New System.Drawing.Point(8, 434)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(120, 16)
+        Me.Label14.Size = New System.Drawing.Size(120, 20)
         Me.Label14.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox6
@@ -643,7 +643,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label19.Location = New System.Drawing.Point(8, 458)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(120, 16)
+        Me.Label19.Size = New System.Drawing.Size(120, 20)
         Me.Label19.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox10
@@ -658,7 +658,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label20.Location = New System.Drawing.Point(216, 456)
         Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(40, 16)
+        Me.Label20.Size = New System.Drawing.Size(40, 20)
         Me.Label20.BackColor = System.Drawing.Color.Transparent
         '
         'TextBox11
@@ -673,7 +673,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label21.Location = New System.Drawing.Point(344, 456)
         Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(50, 16)
+        Me.Label21.Size = New System.Drawing.Size(50, 20)
         Me.Label21.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda1
@@ -688,7 +688,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label32.Location = New System.Drawing.Point(492, 456)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(60, 16)
+        Me.Label32.Size = New System.Drawing.Size(60, 20)
         Me.Label32.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda4
@@ -703,7 +703,7 @@ Partial Public Class OrdenTrabajoSolucion
         '
         Me.Label23.Location = New System.Drawing.Point(8, 482)
         Me.Label23.Name = "Label23"
-        Me.Label23.Size = New System.Drawing.Size(120, 16)
+        Me.Label23.Size = New System.Drawing.Size(120, 20)
         Me.Label23.BackColor = System.Drawing.Color.Transparent
         '
         'TxtMoneda3
