@@ -427,13 +427,13 @@ Public Class Recepcion
         TableStyle1.GridColumnStyles.Add(TextColumn1)
 
         TextColumn1 = New DataGridTextBoxColumn
-        TextColumn1.MappingName = "CODIGOBARRA"
+        TextColumn1.MappingName = "NUMTIPOSERVICIO"
         TextColumn1.HeaderText = "CODIGO"
         TextColumn1.Width = 80
         TableStyle1.GridColumnStyles.Add(TextColumn1)
 
         TextColumn1 = New DataGridTextBoxColumn
-        TextColumn1.MappingName = "DESPRODUCTO"
+        TextColumn1.MappingName = "DESTIPOSERVICIO"
         TextColumn1.HeaderText = "Descripción"
         TextColumn1.Width = 255
         TableStyle1.GridColumnStyles.Add(TextColumn1)
@@ -1426,9 +1426,9 @@ Public Class Recepcion
     Private Sub EliminarDetalle()
         If linea >= 0 Then
 
-            ' Tag 0 means no line was loaded from the grid into the entry controls, so there is
-            ' nothing to delete.
-            If txtProducto.Tag = 0 Then
+            ' Tag 0, or no grid line picked (estadoDetalle not 2), means no line was loaded from
+            ' the grid into the entry controls, so there is nothing to delete.
+            If txtProducto.Tag = 0 Or estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception

@@ -127,7 +127,7 @@ Public Class SentRecepcion
             ' Each line gets its own work order. CODOT is recomputed on every pass, so it sees the
             ' order inserted on the previous pass inside this transaction. Every order takes the
             ' reception number as NUMOT and LINEARECEPCION = i + 1. The OT numbering counter is
-            ' set to that number.
+            ' raised to that number, never lowered.
             For i = 0 To detalle.Rows.Count - 1
                 sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, @CODIGO AS NUMERIC(18) " + vbCrLf + _
                       "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA) " + vbCrLf + _
@@ -143,7 +143,7 @@ Public Class SentRecepcion
                       "@CODTIPOSERVICIO,0, " & codigo & ", GETDATE(), " & codUsuario & ", " & i + 1 & ") " & vbCrLf & _
                       "UPDATE DETPC SET ULTIMO =  @NUMEROCOMPROBANTE " & vbCrLf & _
                       "WHERE IP = @IP AND CODEMPRESA = " & codEmpresa & "  " & vbCrLf & _
-                      "AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO LIKE 'OT') " & vbCrLf & _
+                      "AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO LIKE 'OT') AND ISNULL(ULTIMO, 0) < @NUMEROCOMPROBANTE " & vbCrLf & _
                       ""
 
                 ' Each work order gets one problem row holding that line's FALLA, numbered with
