@@ -231,7 +231,7 @@ Partial Public Class Cliente
                 TextBox4.Focus()
             End If
             If KeyAscii = 42 Then
-                Call Mensaje(Fecha1.Mensaje)
+                Call Mensaje(Fecha2.Mensaje)
             End If
         End If
         If KeyAscii = 0 Then e.Handled = True

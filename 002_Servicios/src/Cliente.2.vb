@@ -164,7 +164,7 @@ Partial Public Class Cliente
       Principal.Mensaje(Fecha1.Mensaje)
    End Sub
    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha2.Validated
-      Principal.Mensaje(Fecha1.Mensaje)
+      Principal.Mensaje(Fecha2.Mensaje)
    End Sub
    Private Sub TextBox19_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox19.Validated
       ' Each dependent-code check gets the save button, the code box and its description label,
