@@ -301,10 +301,11 @@ Public Class DevolucionMateriales
         TextBox1.Focus()
     End Sub
     ''' <summary>
-    ''' A voucher whose work order is closed cannot be changed. This is checked before asking for
-    ''' confirmation.
+    ''' Only a loaded voucher (Me.Tag not zero) can be changed, and not when its work order is
+    ''' closed. This is checked before asking for confirmation.
     ''' </summary>
     Private Sub Modificar()
+        If Val(Me.Tag) = 0 Then Exit Sub
         Dim codOt As Int64 = funcion.Validar_Tabla("CODOT", "OTPEDIDOCABECERA", "CODOTPEDIDO", TextBox4.Tag, EmpCodigo)
         If funcion.Descripcion_Tabla("ISNULL(CONVERT(VARCHAR(10), FECHACIERRE, 103), '')", "OTCABECERA", "CODOT", codOt, EmpCodigo) <> "" Then
             Mensaje("Este registro no puede ser modificado por que la Orden a la cual hace referencia está cerrada")
@@ -597,6 +598,13 @@ Public Class DevolucionMateriales
         End If
     End Sub
     Private Sub LimpiarDatabinds()
+        ' Under Mono a cleared binding still writes its control back on Validating and cancels the
+        ' focus change when that fails (an emptied code box), so the bindings stop writing first.
+        For Each c As Control In New Control() {Me, TextBox1, TextBox2, TextBox4, TextBox3, TxtMoneda1, TxtMoneda2, Fecha1}
+            For Each b As Binding In c.DataBindings
+                b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            Next
+        Next
         DataBindings.Clear()
         TextBox1.DataBindings.Clear()
         TextBox2.DataBindings.Clear()
@@ -713,7 +721,7 @@ Public Class DevolucionMateriales
                 Mensaje("Imprimiendo Comprobante")
                 Ver = New VerInformes
                 reporte = New Reportes.impOrdenTrabajo
-                reporte.SetDataSource(informe.ImpOrdenTrabajo(Val(Me.Tag)))
+                reporte.SetDataSource(informe.ImpOrdenTrabajo(funcion.Validar_Tabla("CODOT", "OTPEDIDOCABECERA", "CODOTPEDIDO", TextBox4.Tag, EmpCodigo)))
                 reporte.PrintOptions.PrinterName = nomImpresora
                 reporte.PrintToPrinter(1, False, 0, 0)
             End If
@@ -1443,12 +1451,12 @@ Public Class DevolucionMateriales
     End Sub
     ''' <summary>
     ''' Removes row "linea" and renumbers LIN from 1. Example: removing the 2nd of 4 rows leaves 1,
-    ''' 2, 3. With no line loaded in the entry fields, only the grid selection is cleared.
+    ''' 2, 3. With no line picked in the grid (estadoDetalle 2), only the grid selection is cleared.
     ''' </summary>
     Private Sub EliminarDetalle()
         If Not linea < 0 Then
 
-            If TextBox6.Text = "" Then
+            If TextBox6.Text = "" Or estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception

@@ -382,10 +382,11 @@ Public Class PedidoMateriales
 
     End Sub
     ''' <summary>
-    ''' A request whose order is closed cannot be changed. FECHACIERRE comes back as text and is
-    ''' empty only when NULL.
+    ''' Only a loaded record (Me.Tag not zero) can be changed, and not when its order is closed.
+    ''' FECHACIERRE comes back as text and is empty only when NULL.
     ''' </summary>
     Private Sub Modificar()
+        If Val(Me.Tag) = 0 Then Exit Sub
         Dim CODOT As Long = funcion.Validar_Tabla("CODOT", "OTPEDIDOCABECERA", "CODOTPEDIDO", Val(Me.Tag), EmpCodigo)
         If funcion.Descripcion_Tabla("ISNULL(CONVERT(VARCHAR(10), FECHACIERRE, 103), '')", "OTCABECERA", "CODOT", CODOT, EmpCodigo) <> "" Then
             Mensaje("Este registro no puede ser modificado por que la Orden a la cual hace referencia está cerrada")
@@ -720,6 +721,13 @@ Public Class PedidoMateriales
 
     Private Sub LimpiarDatabinds()
 
+        ' Under Mono a cleared binding still writes its control back on Validating and cancels the
+        ' focus change when that fails (an emptied code box), so the bindings stop writing first.
+        For Each c As Control In New Control() {Me, TextBox1, TextBox2, TextBox4, TextBox7, TextBox3, TxtMoneda1, TxtMoneda2, Fecha1}
+            For Each b As Binding In c.DataBindings
+                b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            Next
+        Next
         Me.DataBindings.Clear()
         TextBox1.DataBindings.Clear()
         TextBox2.DataBindings.Clear()
@@ -1476,8 +1484,7 @@ Public Class PedidoMateriales
     ''' <summary>
     ''' Rebuilds dtDetalle for the current record. The order's totals are read first, so the
     ''' limits used by maketotales belong to this order. Each stored line is pushed through the
-    ''' entry controls and MakeDatasetDetalle, so the same over-limit check runs on load and a
-    ''' failing line is dropped from the table.
+    ''' entry controls and MakeDatasetDetalle; outside editing maketotales drops none of them.
     ''' </summary>
     Private Sub CargarDetalle()
 
@@ -1618,16 +1625,15 @@ Public Class PedidoMateriales
 
         End If
 
-        ' maketotales may delete the row just written when its price exceeds the order's
-        ' quoted amount.
+        ' maketotales may delete the row just written when the lines exceed the order's quoted
+        ' amount.
         maketotales()
 
     End Sub
     ''' <summary>
-    ''' Recomputes the order total into TxtMoneda9 and checks each line against the order's
-    ''' quoted amount. The check uses the line's unit price, not the running total. With
-    ''' solucion 1000 and manoobra 300, a line priced 800 leaves -100 and is rejected, whatever
-    ''' its quantity.
+    ''' Recomputes the order total into TxtMoneda9 and, while editing, checks the running total of
+    ''' the lines against the order's quoted amount. With solucion 1000 and manoobra 300, lines
+    ''' of 2 × 200 and 1 × 400 leave -100 at the second line, which is rejected.
     ''' </summary>
     Private Sub maketotales()
         Dim i As Integer
@@ -1643,15 +1649,15 @@ Public Class PedidoMateriales
             cant = dtDetalle.Rows(i - 1).Item("CANTIDAD")
             ' Example: lines of 3 × 150 and 2 × 25 give a total of 500.
             preciodetalle += (preciod * cant)
-            ' When manoobra is zero, only the price itself is compared with solucion.
+            ' When manoobra is zero, only the lines are compared with solucion.
             If manoobra = 0 Then
-                resto = solucion - preciod
+                resto = solucion - preciodetalle
             ElseIf manoobra <> 0 Then
-                resto = solucion - (manoobra + preciod)
+                resto = solucion - (manoobra + preciodetalle)
             End If
             ' The first failing line is deleted and the loop stops, so TxtMoneda9 keeps its
-            ' previous total.
-            If resto < 0 Then
+            ' previous total. Saved lines loaded for display are not checked, so none is dropped.
+            If resto < 0 And cmdGrabar.Enabled Then
                 Mensaje("El monto del pedido supera al propuesto en la solución")
                 dtDetalle.Rows(i - 1).Delete()
                 TextBox6.Focus()
@@ -1817,14 +1823,14 @@ Public Class PedidoMateriales
 
     End Sub
     ''' <summary>
-    ''' An empty material box means no line is selected, so nothing is deleted.
+    ''' Only a line picked in the grid (estadoDetalle 2) is deleted. Otherwise nothing is.
     ''' </summary>
     Private Sub EliminarDetalle()
         Dim fdetalle As New DataSet, fila As Integer
 
         If linea >= 0 Then
 
-            If TextBox6.Text = "" Then
+            If TextBox6.Text = "" Or estadoDetalle <> 2 Then
 
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)

@@ -519,8 +519,8 @@ Public Class DevolucionMateriales
         dtDescripcion.Rows.Clear()
         ser.Abrir(sqlc)
         sql = ""
-        ' The date, both exchange rates and the currency come from the linked request header, not
-        ' the return header. Style 103 formats the date as dd/mm/yyyy.
+        ' The date, both exchange rates and the currency come from the return header, where
+        ' Insertar and Modificar write them. Style 103 formats the date as dd/mm/yyyy.
         sql = " SELECT S.CODSUCURSAL, " & _
               " RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, " & _
               " RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, " & _
@@ -531,13 +531,13 @@ Public Class DevolucionMateriales
               " OTPC.CODOTPEDIDO AS CODOTPEDIDO, OTPC.NUMOTPEDIDO AS NUMOTPEDIDO, " & _
               " M.CODMONEDA, RTRIM(M.NUMMONEDA) AS NUMMONEDA, RTRIM(M.DESMONEDA) AS DESMONEDA, " & _
               " OT.CODOT AS CODOT, OT.NUMOT AS NUMOT, " & _
-              " OTPC.COTIZACION1, OTPC.COTIZACION2, " & _
-              " CONVERT(VARCHAR(10), OTPC.FECHAMOV, 103) AS FECHAMOVIMIENTO " & _
+              " OTDC.COTIZACION1, OTDC.COTIZACION2, " & _
+              " CONVERT(VARCHAR(10), OTDC.FECHAMOVIMIENTO, 103) AS FECHAMOVIMIENTO " & _
               " FROM OTDEVOLUCIONCABECERA OTDC INNER JOIN SUCURSAL S ON OTDC.CODSUCURSAL = S.CODSUCURSAL " & _
               " INNER JOIN TIPOCOMPROBANTE TC ON OTDC.CODCOMPROBANTE = TC.CODCOMPROBANTE " & _
               " INNER JOIN OTPEDIDOCABECERA OTPC ON OTPC.CODOTPEDIDO = OTDC.CODOTPEDIDO " & _
               " INNER JOIN OTCABECERA OT ON OTPC.CODOT = OT.CODOT " & _
-              " INNER JOIN MONEDA M ON OTPC.CODMONEDA = M.CODMONEDA " & _
+              " INNER JOIN MONEDA M ON OTDC.CODMONEDA = M.CODMONEDA " & _
               " WHERE OTDC.CODOTDEVOLUCION = " & codigo & ""
         Try
             '--------------------------COMANDO DE TEXTO SENCILLO----------------------
