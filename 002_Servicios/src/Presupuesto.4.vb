@@ -253,7 +253,7 @@ Partial Public Class Presupuesto
         If Me.TextBox1.Text.Trim.Length = 0 Then
             Exit Sub
         ElseIf funcion.Validar_Tabla("ESTADO", "PRESUPUESTOVENTAS", "CODPRESUPUESTO", Val(Me.TextBox1.Text), EmpCodigo) = 1 Then
-            Mensaje("Este Presupuesto está anulado y no se puede eliminar")
+            Mensaje("Este Presupuesto está aceptado y no se puede eliminar")
             Exit Sub
         ElseIf funcion.Validar_Tabla_Sin_Empresa("CODVENTA", "VENTASPRESUPUESTO", "CODPRESUPUESTO", Me.TextBox1.Text) > 0 Then
             Mensaje("Este Presupuesto no se puede eliminar por que pertenece a una Venta")

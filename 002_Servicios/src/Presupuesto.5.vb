@@ -46,8 +46,8 @@ Partial Public Class Presupuesto
         If dtDescripcion.Rows.Count > 0 Then
             CheckBox1.Tag = dtDescripcion.Rows(0).Item("ESTADO")
         End If
-        ' 0 pending keeps the quote editable; 1 accepted and 2 rejected lock GroupBox1 and
-        ' cmdModificar. Any other value leaves the status controls as they were.
+        ' 0 pending keeps the quote editable; 1 accepted, 2 rejected and 3 invoiced lock GroupBox1
+        ' and cmdModificar. Any other value leaves the status controls as they were.
         Select Case CheckBox1.Tag
             Case 0
                 lblEstadoPresupuesto.Text = "PENDIENTE"
@@ -73,6 +73,12 @@ Partial Public Class Presupuesto
 
                 cmdModificar.Enabled = False
 
+            Case 3
+                lblEstadoPresupuesto.Text = "FACTURADO"
+                rbtAceptado.Checked = True
+                rbtRechazado.Checked = False
+                GroupBox1.Enabled = False
+                cmdModificar.Enabled = False
         End Select
 
         TextBox11.DataBindings.Add(New Binding("Text", dtDescripcion, "TIPOVENTA"))
@@ -83,8 +89,8 @@ Partial Public Class Presupuesto
 
         RadioButton1.DataBindings.Add(New Binding("Tag", dtDescripcion, "MODALIDADPAGO"))
 
-        ' Val of empty or non-numeric text is 0, so a missing payment mode selects RadioButton1.
-        If Val(RadioButton1.Tag) = 0 Then
+        ' Any value other than 1, including an empty one, selects RadioButton2.
+        If Val(RadioButton1.Tag) = 1 Then
             RadioButton1.Checked = True
         Else
             RadioButton2.Checked = True
@@ -266,8 +272,7 @@ Partial Public Class Presupuesto
         contador = 1
         ' Up to five passes over the same price rows, each looser than the last: list, currency
         ' and priority; list and currency; list with the currency in TextBox15.Tag; list with the
-        ' currency in TextBox16.Tag; list alone. A match sets contador to 5, and the increment
-        ' after the pass makes it 6, which ends the loop.
+        ' currency in TextBox16.Tag; list alone. The first match ends the search.
         Do
 
             For i = 0 To detPrecio.Rows.Count - 1
@@ -289,7 +294,7 @@ Partial Public Class Presupuesto
                             And detPrecio.Rows(i).Item("codprioridad") = TextBox14.Tag Then
                             txtPrecio.Text = detPrecio.Rows(i).Item("precioventa")
                             precio = CDec(txtPrecio.Text)
-                            contador = 5
+                            Exit Do
                         End If
 
                     Case 2  'Means Lista and Moneda son iguales que el presupuesto
@@ -297,7 +302,7 @@ Partial Public Class Presupuesto
                           And detPrecio.Rows(i).Item("codmoneda") = TextBox6.Tag Then
                             txtPrecio.Text = detPrecio.Rows(i).Item("precioventa")
                             precio = CDec(txtPrecio.Text)
-                            contador = 5
+                            Exit Do
                         End If
 
                     Case 3 'Means Lista  iguales y moneda diferente pero tengo la cotizacion de esa moneda
@@ -312,7 +317,7 @@ Partial Public Class Presupuesto
                             cotizacionListaPrecio = CDec(TxtMoneda24.Text)
                             txtPrecio.Text = funcion.Ajuste(precioventaDolar * cotizacionListaPrecio / cotizacionDocumento, canDecimales)
                             precio = CDec(txtPrecio.Text)
-                            contador = 5
+                            Exit Do
                         End If
                     Case 4 'Means Lista  iguales y moneda diferente pero tengo la cotizacion de esa moneda
                         If detPrecio.Rows(i).Item("CODLISTA") = COD_LISTA_PRECIO _
@@ -322,7 +327,7 @@ Partial Public Class Presupuesto
                             cotizacionListaPrecio = CDec(TxtMoneda24.Text)
                             txtPrecio.Text = funcion.Ajuste(precioventaDolar * cotizacionListaPrecio / cotizacionDocumento, canDecimales)
                             precio = CDec(txtPrecio.Text)
-                            contador = 5
+                            Exit Do
                         End If
                     Case 5
                         If detPrecio.Rows(i).Item("CODLISTA") = COD_LISTA_PRECIO Then
@@ -330,7 +335,7 @@ Partial Public Class Presupuesto
                             cotizacionListaPrecio = CDec(TxtMoneda24.Text)
                             txtPrecio.Text = funcion.Ajuste(precioventaDolar * cotizacionListaPrecio / cotizacionDocumento, canDecimales)
                             precio = CDec(txtPrecio.Text)
-                            contador = 5
+                            Exit Do
                         End If
                 End Select
             Next

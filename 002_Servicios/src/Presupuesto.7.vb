@@ -193,7 +193,9 @@ Partial Public Class Presupuesto
         Dim precioventabruto As Decimal
 
         ' The fields and the grid table are emptied first, so rows are never duplicated on reload.
+        ' limpiar zeroes the default IVA that MakeDataSet divides by when CALCIVA = 1.
         limpiarDetalle()
+        If CALCIVA = 1 Then IvaPredeterminado()
         detPres = sentPresupuesto.DsRecorrerDetalle(Val(TextBox1.Text))
         detPresupuesto.Rows.Clear()
         Try

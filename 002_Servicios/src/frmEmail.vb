@@ -40,9 +40,9 @@ Public Class frmEmail
 
 
             Try
-                ' ADJUNTO is Nothing until a file is chosen. Adding Nothing throws, and this Try
-                ' lets the mail go without an attachment.
-                MAIL.Attachments.Add(ADJUNTO)
+                ' ADJUNTO is Nothing until a file is chosen; then the mail goes without an attachment.
+                ' (Mono's collection takes Nothing without throwing and Send then fails on it.)
+                If Not ADJUNTO Is Nothing Then MAIL.Attachments.Add(ADJUNTO)
             Catch ex As Exception
 
             End Try
@@ -71,7 +71,7 @@ Public Class frmEmail
                 ' The port follows the same domain test as the host. Every other domain gets 587.
                 SMTP.Port = "25"
             ElseIf HOST = "empresa-dos.example" Then
-                SMTP.Port = "110"
+                SMTP.Port = "25"
             Else
                 SMTP.Port = "587"
             End If
