@@ -201,7 +201,7 @@ Partial Class ControlCargaDevolucionMateriales
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(70, 20)
         Me.TextBox19.TabIndex = 14
-        Me.TextBox19.Text = "TEXTBOX19"
+        Me.TextBox19.Text = ""
         '
         'TextBox1
         '

@@ -300,7 +300,7 @@ Public Class ControlCargaDevolucionMateriales
         Dim tecla As Short
         tecla = Asc(e.KeyChar)
         If tecla = 13 Then TextBox19.Focus()
-        If tecla = 42 Then Mensaje(Fecha1.Mensaje)
+        If tecla = 42 Then Mensaje(Fecha2.Mensaje)
     End Sub
     Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress
         Dim tecla As Short

@@ -175,7 +175,7 @@ Partial Class ControlCargaPedidoMateriales
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(70, 20)
         Me.TextBox19.TabIndex = 14
-        Me.TextBox19.Text = "TEXTBOX19"
+        Me.TextBox19.Text = ""
         Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
         Me.TextBox1.Cursor = System.Windows.Forms.Cursors.IBeam

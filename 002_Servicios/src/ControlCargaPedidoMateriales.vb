@@ -436,7 +436,7 @@ Public Class ControlCargaPedidoMateriales
             TextBox19.Focus()
         End If
         If tecla = 42 Then
-            Mensaje(Fecha1.Mensaje)
+            Mensaje(Fecha2.Mensaje)
         End If
     End Sub
     Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress

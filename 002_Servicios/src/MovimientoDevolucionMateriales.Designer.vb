@@ -344,7 +344,7 @@ Partial Class MovimientoDevolucionMateriales
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(70, 20)
         Me.TextBox19.TabIndex = 10
-        Me.TextBox19.Text = "TEXTBOX19"
+        Me.TextBox19.Text = ""
         '
         'Label38
         '
@@ -416,7 +416,7 @@ Partial Class MovimientoDevolucionMateriales
         Me.Name = "MovimientoPedidoMateriales"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Movimiento de Productos por Pedido de Materiales"
+        Me.Text = "Movimiento de Productos por Devolución de Materiales"
         Me.ResumeLayout(False)
 
     End Sub

@@ -314,7 +314,7 @@ Partial Class MovimientoPedidoMateriales
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(70, 20)
         Me.TextBox19.TabIndex = 10
-        Me.TextBox19.Text = "TEXTBOX19"
+        Me.TextBox19.Text = ""
         '
         'Label38
         '

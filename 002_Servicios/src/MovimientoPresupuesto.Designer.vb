@@ -280,7 +280,7 @@ Partial Class MovimientoPresupuesto
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(70, 20)
         Me.TextBox19.TabIndex = 329
-        Me.TextBox19.Text = "TEXTBOX19"
+        Me.TextBox19.Text = ""
         '
         'Label38
         '

@@ -324,10 +324,10 @@ Public Class RangoComprobante
         End If
     End Sub
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
-        Mensaje(funcion.descripcion_rango(Me.TextBox1, Me.Label2, "CODSUCURSAL", "SUCURSAL", "DESSUCURSAL", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(Me.TextBox1, Me.Label2, "NUMSUCURSAL", "SUCURSAL", "DESSUCURSAL", EmpCodigo))
     End Sub
     Private Sub TextBox2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox2.Validated
-        Mensaje(funcion.descripcion_rango(Me.TextBox2, Me.Label4, "CODSUCURSAL", "SUCURSAL", "DESSUCURSAL", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(Me.TextBox2, Me.Label4, "NUMSUCURSAL", "SUCURSAL", "DESSUCURSAL", EmpCodigo))
     End Sub
     Private Sub TextBox3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox3.Validated
         Mensaje(funcion.descripcion_rango(Me.TextBox3, Me.Label6, "IP", "PC", "NOMBRE", EmpCodigo))

@@ -439,7 +439,7 @@ Public Class RangoOrdenTrabajoEquiposTaller
 
         Dim dsDatos As New DataSet
 
-        If RadioButton3.Checked Then Fecha = 0 Else Fecha = 1
+        If RadioButton1.Checked Then Fecha = 0 Else Fecha = 1
 
         ' Ordenar follows the "Ordenar" group: 0 is Fecha Prometido, 1 is Fecha Recepción, 2 is
         ' Nro. Orden.

@@ -424,7 +424,7 @@ Public Class RangodeComprobantes
                     ' The save mode is carried only by cmdGrabar.Text: "&Grabar" inserts, "&Grabar
                     ' Mod." updates. Changing either caption changes which branch runs.
                     If cmdGrabar.Text = "&Grabar" Then
-                        If SentRangoComprobante.Insertar(TextBox1.Text, TextBox3.Text, TextBox2.Text, _
+                        If SentRangoComprobante.Insertar(TextBox1.Text, TextBox2.Text, TextBox3.Text, _
                             UsuCodigo, EmpCodigo, TextBox4.Tag) Then
                             Mensaje("Registro guardado correctamente")
                         Else
@@ -591,9 +591,8 @@ Public Class RangodeComprobantes
         dtDescripcion.Rows.Clear()
 
         ' TextBox4.Tag must already hold the bound branch key, so this call has to follow the
-        ' binding above. Val keeps only the leading numeric part of the IP text; for example,
-        ' "12AB" gives 12.
-        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, Val(TextBox1.Text), EmpCodigo)
+        ' binding above.
+        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, TextBox1.Text, EmpCodigo)
 
         TextBox2.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMBRE"))
         TextBox3.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCRIPCION"))
@@ -628,7 +627,7 @@ Public Class RangodeComprobantes
 
         dtDescripcion.Rows.Clear()
 
-        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, Val(TextBox1.Text), EmpCodigo)
+        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, TextBox1.Text, EmpCodigo)
 
         TextBox2.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMBRE"))
         TextBox3.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCRIPCION"))
@@ -897,6 +896,9 @@ Public Class RangodeComprobantes
         If dGCotizacion.Visible = True And TextBox1.Text <> "" Then
             If dt.Rows.Count <> 0 Then
                 DGStyle()
+                ' CargarDetPc refills the same table; Mono's DataGrid shows its new rows only when
+                ' bound again.
+                dGCotizacion.DataSource = Nothing
                 dGCotizacion.DataSource = dt
                 Dim count As Integer = dt.Rows.Count - 1
                 ' Puts the current cell on the last row, column 0.
@@ -1129,15 +1131,16 @@ Public Class RangodeComprobantes
     End Sub
 
     ''' <summary>
-    ''' True only when desde &lt;= último &lt; hasta. For example, with desde 1 and hasta 500,
-    ''' último may be 1 to 499; 0 and 500 are rejected. If any field is empty it returns Nothing,
+    ''' True only when desde - 1 &lt;= último &lt; hasta (último is the last number issued, so the
+    ''' next is último + 1). For example, with desde 1 and hasta 500, último may be 0 to 499; 500
+    ''' is rejected. If any field is empty it returns Nothing,
     ''' which is False. If any field is non-numeric the range checks are skipped and it returns
     ''' True.
     ''' </summary>
     Private Function validacion_numero_recibo() As Boolean
         If Me.TextBox6.Text.Trim.Length <> 0 And Me.TextBox7.Text.Trim.Length <> 0 And Me.TextBox9.Text.Trim().Trim.Length <> 0 Then
             If IsNumeric(Me.TextBox6.Text) And IsNumeric(Me.TextBox7.Text) And IsNumeric(Me.TextBox9.Text) Then
-                If Val(Me.TextBox9.Text.Trim) < Val(Me.TextBox6.Text.Trim) Then
+                If Val(Me.TextBox9.Text.Trim) < Val(Me.TextBox6.Text.Trim) - 1 Then
                     Return False
                 End If
                 If Val(Me.TextBox7.Text.Trim) = Val(Me.TextBox9.Text.Trim) Then
@@ -1163,7 +1166,7 @@ Public Class RangodeComprobantes
         Dim mensaje As String = "0"
         If textbox_desde.Text.Trim.Length <> 0 And textbox_hasta.Text.Trim.Length <> 0 And textbox_ultimonumero.Text.Trim.Length <> 0 Then
             If IsNumeric(textbox_desde.Text) And IsNumeric(textbox_hasta.Text) And IsNumeric(textbox_ultimonumero.Text) Then
-                If Val(textbox_ultimonumero.Text.Trim) < Val(textbox_desde.Text.Trim) Then
+                If Val(textbox_ultimonumero.Text.Trim) < Val(textbox_desde.Text.Trim) - 1 Then
                     mensaje = "El ultimo número no puede ser menor que el [DESDE]. Favor Verifique...."
                     textbox_ultimonumero.Text = ""
                     textbox_ultimonumero.Focus()

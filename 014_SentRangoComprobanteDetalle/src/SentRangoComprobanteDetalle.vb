@@ -209,7 +209,7 @@ Public Class SentRangoComprobanteDetalle
 
         Catch ex As Exception
         Finally
-            ser.Abrir(sqlc)
+            ser.Cerrar(sqlc)
         End Try
         Return dt
     End Function
