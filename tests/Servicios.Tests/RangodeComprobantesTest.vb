@@ -71,7 +71,7 @@ Public Class RangodeComprobantesTest
         f.cmdGrabar.PerformClick()
         Assert.Equal("Registro guardado correctamente", Popup())
         Assert.Equal("CAJA41|Caja de mostrador|1", Ejecutar("SELECT RTRIM(NOMBRE) + '|' + RTRIM(DESCRIPCION) + '|' + CAST(CODSUCURSAL AS VARCHAR) FROM PC WHERE IP = '10.41.0.1'"))
-        Using New Buscador("Caja de mostrador")
+        Using New BuscadorInformes("Caja de mostrador")
             f.cmdbuscar.PerformClick()
         End Using
         Assert.Equal("10.41.0.1 CAJA41 Caja de mostrador 1", String.Join(" ", f.TextBox1.Text, f.TextBox2.Text, f.TextBox3.Text, f.TextBox4.Text))
@@ -86,7 +86,7 @@ Public Class RangodeComprobantesTest
         ' Recorrer: la primera máquina de la lista, luego buscar la propia por su descripción.
         f.cmdPrimero.PerformClick()
         Assert.NotEqual("", f.TextBox2.Text)
-        Using New Buscador("Caja dos")
+        Using New BuscadorInformes("Caja dos")
             f.cmdbuscar.PerformClick()
         End Using
         Assert.Equal("10.41.0.1 CAJA41B Caja dos CASA CENTRAL", String.Join(" ", f.TextBox1.Text, f.TextBox2.Text, f.TextBox3.Text, f.Label5.Text))
@@ -105,7 +105,7 @@ Public Class RangodeComprobantesTest
         Dim d As New SentRangoComprobante.RangoComprobante
         Assert.True(d.Insertar("10.41.0.2", "CAJA42", "Caja rango", 1, 1, 1))
         Dim f As RangodeComprobantes = Abrir()
-        Using New Buscador("Caja rango")
+        Using New BuscadorInformes("Caja rango")
             f.cmdbuscar.PerformClick()
         End Using
         Assert.Equal("10.41.0.2", f.TextBox1.Text)
@@ -129,7 +129,7 @@ Public Class RangodeComprobantesTest
         Assert.Equal(1, CInt(Ejecutar("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE NUMOTPEDIDO = 7001 AND CODCOMPROBANTE = 2")))
 
         ' Clic en la fila (la grilla releída): se carga para editarla; cambia el hasta.
-        Using New Buscador("Caja rango")
+        Using New BuscadorInformes("Caja rango")
             f.cmdbuscar.PerformClick()
         End Using
         ClicFila(f, 0)
@@ -199,7 +199,7 @@ End Class
 ''' Mientras dura, contesta el buscador (BuscadoresGrilla) como el usuario: escribe el texto y
 ''' acepta la primera fila.
 ''' </summary>
-Friend Class Buscador
+Friend Class BuscadorInformes
     Implements IDisposable
 
     Private ReadOnly texto As String
