@@ -14,6 +14,7 @@ public sealed partial class Engine
     static readonly object schemaLock = new();
     static Dictionary<string, TableInfo> tables = new();
     static Dictionary<string, string> origNames = new();
+    static Dictionary<string, List<string>> keys = new();
     readonly List<List<Src>> scopes = new();
 
     // ---------------- schema cache ----------------
@@ -45,7 +46,18 @@ public sealed partial class Engine
                 ti.Cols.Add((r.GetString(1), SqlType.FromPg(r.GetString(2)), !r.IsDBNull(3)));
                 if (!r.IsDBNull(4)) o[r.GetString(1)] = r.GetString(4);
             }
-            tables = t; origNames = o;
+            r.Close();
+            var k = new Dictionary<string, List<string>>();
+            using var kc = new NpgsqlCommand("SELECT tc.table_name, u.column_name FROM information_schema.table_constraints tc JOIN information_schema.key_column_usage u " +
+                "ON u.constraint_name = tc.constraint_name AND u.table_schema = tc.table_schema WHERE tc.constraint_type = 'PRIMARY KEY' AND tc.table_schema = 'public' " +
+                "ORDER BY tc.table_name, u.ordinal_position", c);
+            using (var kr = kc.ExecuteReader())
+                while (kr.Read())
+                {
+                    if (!k.TryGetValue(kr.GetString(0), out var cols)) k[kr.GetString(0)] = cols = new();
+                    cols.Add(kr.GetString(1));
+                }
+            tables = t; origNames = o; keys = k;
         }
     }
 
@@ -175,7 +187,34 @@ public sealed partial class Engine
     {
         var names = new List<string>();
         var sql = Query(qe, names);
+        // SQL Server returns an unordered single-table read in clustered (primary) key order, and the
+        // forms' first/last navigation relies on it; PostgreSQL returns rows in storage order.
+        if (qe is QuerySpecification { OrderByClause: null, GroupByClause: null, UniqueRowFilter: not UniqueRowFilter.Distinct } qs
+            && qs.FromClause?.TableReferences.Count == 1 && Leftmost(qs.FromClause.TableReferences[0]) is NamedTableReference n
+            && keys.TryGetValue(TableName(n.SchemaObject), out var pk) && !HasAggregate(qs))
+        {
+            var order = " ORDER BY " + string.Join(", ", pk.Select(col => Q(n.Alias?.Value ?? TableName(n.SchemaObject)) + "." + Q(col)));
+            var limit = sql.LastIndexOf(" LIMIT ", StringComparison.Ordinal);
+            sql = qs.TopRowFilter != null && limit >= 0 ? sql.Insert(limit, order) : sql + order;
+        }
         return (sql, names.Contains(null) ? null : names);
+    }
+
+    static TableReference Leftmost(TableReference t) => t is QualifiedJoin j ? Leftmost(j.FirstTableReference) : t;
+
+    static bool HasAggregate(QuerySpecification qs)
+    {
+        var v = new AggregateFinder();
+        foreach (var e in qs.SelectElements) e.Accept(v);
+        return v.Found;
+    }
+
+    sealed class AggregateFinder : TSqlFragmentVisitor
+    {
+        public bool Found;
+        public override void Visit(FunctionCall f) =>
+            Found |= f.FunctionName.Value.ToUpperInvariant() is "MAX" or "MIN" or "SUM" or "COUNT" or "AVG" or "COUNT_BIG";
+        public override void ExplicitVisit(ScalarSubquery s) { }
     }
 
     string Query(QueryExpression qe, List<string> names = null)
