@@ -69,16 +69,21 @@ Public Class BuscadoresGrilla
         cmd.Parameters.Add("@CODEMPRESA", SqlDbType.Decimal).Value = EmpCodigo
         sql = sql & " WHERE " & condicion
 
+        ' Con GROUP BY las columnas son agregados (MAX(PRO.DESPRODUCTO)): lo escrito va al HAVING.
+        Dim filtro As String = ""
         If TxtBuscar.Text.Trim <> "" Then
             If opCodigo.Checked = True Then
-                sql = sql & " AND UPPER(" & Principal.NumCodigoBus & ") LIKE @BUSCAR"
+                filtro = "UPPER(" & Principal.NumCodigoBus & ") LIKE @BUSCAR"
             Else
-                sql = sql & " AND UPPER(" & Principal.DescripcionBus & ") LIKE @BUSCAR"
+                filtro = "UPPER(" & Principal.DescripcionBus & ") LIKE @BUSCAR"
             End If
             cmd.Parameters.Add("@BUSCAR", SqlDbType.VarChar, 200).Value = "%" & TxtBuscar.Text.Trim.ToUpper & "%"
         End If
+        Dim condicionGrupo As String = having.Trim
+        If filtro <> "" And group_by.Trim = "" Then sql = sql & " AND " & filtro
+        If filtro <> "" And group_by.Trim <> "" Then condicionGrupo = If(condicionGrupo = "", filtro, condicionGrupo & " AND " & filtro)
         If group_by.Trim <> "" Then sql = sql & " GROUP BY " & group_by
-        If having.Trim <> "" Then sql = sql & " HAVING " & having
+        If condicionGrupo <> "" Then sql = sql & " HAVING " & condicionGrupo
         sql = sql & " ORDER BY 3"
 
         Try
