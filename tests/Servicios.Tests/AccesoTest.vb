@@ -38,7 +38,7 @@ Public Class AccesoTest
         NumSistemas = 10
         Try
             ' La fila entregada no tiene fecha: no se pregunta nada.
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 VerificaVersion()
                 Assert.Empty(c.Textos)
             End Using
@@ -47,12 +47,12 @@ Public Class AccesoTest
             ' Con otra fecha se ofrece la actualización: Aceptar la pide (Main llama al actualizador),
             ' Cancelar sigue al acceso.
             Sql("UPDATE SISTEMAS SET FECHAACTUALIZACION = @p0 WHERE NUMSISTEMAS = '10'", "01/01/2001 0:00:00")
-            Using c As New Dialogos(DialogResult.OK)
+            Using c As New Contestador(DialogResult.OK)
                 VerificaVersion()
                 Assert.StartsWith("Existe una actualización disponible del sistema.", c.Textos.Single())
             End Using
             Assert.False(Verifica)
-            Using c As New Dialogos(DialogResult.Cancel)
+            Using c As New Contestador(DialogResult.Cancel)
                 VerificaVersion()
             End Using
             Assert.True(Verifica)
@@ -60,7 +60,7 @@ Public Class AccesoTest
             ' La fecha del ejecutable es la instalada.
             Dim exe As String = GetType(Acceso).Assembly.Location
             Sql("UPDATE SISTEMAS SET FECHAACTUALIZACION = @p0 WHERE NUMSISTEMAS = '10'", CStr(IO.File.GetLastWriteTime(exe)))
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 VerificaVersion()
                 Assert.Empty(c.Textos)
             End Using
@@ -83,7 +83,7 @@ Public Class AccesoTest
 
             a.TextBox1.Text = "ADMIN"
             a.TextBox2.Text = "admin"
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 a.btnAceptar.PerformClick()
                 Assert.Empty(c.Textos)
             End Using
@@ -124,13 +124,13 @@ Public Class AccesoTest
             a.TextBox1.Text = "ADMIN"
             a.TextBox2.Text = "admin"
             a.cbNombreEmpresa.SelectedIndex = -1
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 a.btnAceptar.PerformClick()
                 Assert.Equal("Debe seleccionar la empresa", c.Textos.Single())
             End Using
             a.cbNombreEmpresa.SelectedIndex = 0
             a.cbSucursal.SelectedIndex = -1
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 a.btnAceptar.PerformClick()
                 Assert.Equal("Debe seleccionar una sucursal", c.Textos.Single())
             End Using
@@ -141,7 +141,7 @@ Public Class AccesoTest
             For Each usuario As String() In {New String() {"ADMIN", "otra"}, New String() {"NADIE", "admin"}}
                 a.TextBox1.Text = usuario(0)
                 a.TextBox2.Text = usuario(1)
-                Using c As New Dialogos()
+                Using c As New Contestador()
                     a.btnAceptar.PerformClick()
                     Assert.Equal("Verifique su clave, vuelva a intentarlo", c.Textos.Single())
                 End Using
@@ -165,7 +165,7 @@ Public Class AccesoTest
             Dim abd As New BD.ABD
             abd.Leer()
             Dim antes As String = abd.Conect
-            Using c As Dialogos = (New Dialogos()).Escribir("127.0.0.1,1", "OTRABASE")
+            Using c As Contestador = (New Contestador()).Escribir("127.0.0.1,1", "OTRABASE")
                 a.Tecla(Keys.Control Or Keys.Alt Or Keys.S)
                 a.Tecla(Keys.Control Or Keys.Alt Or Keys.B)
                 Assert.Equal({"Ingrese el Nombre del Servidor", "Ingrese el Nombre de la Base de Datos"}, c.Textos)
@@ -174,7 +174,7 @@ Public Class AccesoTest
             abd.Leer()
             Assert.Equal(antes, abd.Conect)
 
-            Using c As New Dialogos()
+            Using c As New Contestador()
                 a.Tecla(Keys.Control Or Keys.Alt Or Keys.G)
                 ' La lista de empresas se vuelve a leer con la conexión nueva, que no llega a ningún servidor.
                 Assert.StartsWith("No se pudo realizar la Conexión.", c.Textos.Single())

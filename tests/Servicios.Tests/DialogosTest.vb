@@ -29,7 +29,7 @@ Public Class DialogosTest
         Try
             ' Escape cierra la grilla sin elegir: el campo sigue vacío.
             Dim filasAlAbrir As Integer
-            Using d As Dialogos = (New Dialogos()).Al(Of BuscadoresGrilla)(Sub(g)
+            Using d As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(g)
                                                                                  filasAlAbrir = g.dgBuscar.Rows.Count
                                                                                  Pulsar(g, Keys.Escape)
                                                                              End Sub)
@@ -42,7 +42,7 @@ Public Class DialogosTest
 
             ' Lo escrito achica la lista (sólo filas de la empresa); Aceptar devuelve la fila elegida.
             Dim filas As New List(Of Integer)
-            Using d As Dialogos = (New Dialogos()).Al(Of BuscadoresGrilla)(Sub(g)
+            Using d As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(g)
                                                                                  g.TxtBuscar.Text = apellido.ToLower()
                                                                                  filas.Add(g.dgBuscar.Rows.Count)
                                                                                  g.TxtBuscar.Text = apellido & "B"
@@ -69,7 +69,7 @@ Public Class DialogosTest
         NuevoCliente(1, "G" & u, "FILTRO" & u & "Y")
         Dim aviso As String = Nothing
         Dim filas As Integer
-        Using d As Dialogos = (New Dialogos()).Al(Of FiltroGarteRo)(Sub(fg)
+        Using d As Contestador = (New Contestador()).Al(Of FiltroGarteRo)(Sub(fg)
                                                                        fg.opDescripcion.Checked = True
                                                                        fg.cmdAceptar.PerformClick()
                                                                        aviso = MDI.WinPopup1.WinPopupMensaje
@@ -97,7 +97,7 @@ Public Class DialogosTest
             Dim titulo As String = Nothing
             Dim columnas As New List(Of String)
             Dim productos As New List(Of String)
-            Using d As Dialogos = (New Dialogos()).Al(Of BuscadorF9)(Sub(g)
+            Using d As Contestador = (New Contestador()).Al(Of BuscadorF9)(Sub(g)
                                                                            titulo = g.Text
                                                                            columnas.AddRange(g.dgBuscar.Columns.Cast(Of DataGridViewColumn).Where(Function(k) k.Visible).Select(Function(k) k.HeaderText))
                                                                            g.TxtBuscar.Text = "SERV"
@@ -124,8 +124,8 @@ Public Class DialogosTest
         Try
             Dim avisos As New List(Of String)
             Dim productos As New List(Of String)
-            Using d As Dialogos = (New Dialogos()).Al(Of BuscadoresGrilla)(Sub(g)
-                                                                                 Using c As New Dialogos()
+            Using d As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(g)
+                                                                                 Using c As New Contestador()
                                                                                      g.TxtBuscar.Text = "repu"
                                                                                      avisos.AddRange(c.Textos)
                                                                                  End Using
@@ -157,7 +157,7 @@ Public Class DialogosTest
             For Each boton As String In {"No", "Sí"}
                 f.TextBox1.Text = ip
                 f.TextBox2.Text = "CAJA PRUEBA"
-                Using d As Dialogos = (New Dialogos()).Al(Of frmMensaje)(Sub(m)
+                Using d As Contestador = (New Contestador()).Al(Of frmMensaje)(Sub(m)
                                                                             pregunta = m.lblMensaje.Text
                                                                             If boton = "No" Then m.cmdNo.PerformClick() Else m.cmdSi.PerformClick()
                                                                         End Sub)
@@ -191,7 +191,7 @@ Public Class DialogosTest
                 Dim propuesto As String = Nothing
                 Dim repetidoAceptado As Boolean
                 ' Un número repetido se rechaza en el diálogo, que sigue abierto.
-                Using d As Dialogos = (New Dialogos()).Al(Of ClienteMostrador)(Sub(m)
+                Using d As Contestador = (New Contestador()).Al(Of ClienteMostrador)(Sub(m)
                                                                                   propuesto = m.TextBox2.Text
                                                                                   m.TextBox2.Text = "1"
                                                                                   m.TextBox4.Text = "MOSTRADOR"
@@ -227,7 +227,7 @@ Public Class DialogosTest
         End Using
         Try
             Dim numero As String = Nothing
-            Using d As Dialogos = (New Dialogos()).Al(Of ClienteRapido)(Sub(r)
+            Using d As Contestador = (New Contestador()).Al(Of ClienteRapido)(Sub(r)
                                                                            numero = r.TextBox1.Text
                                                                            r.TextBox3.Text = "RAPIDO"
                                                                            r.TextBox2.Text = "LUIS"
@@ -267,10 +267,10 @@ Public Class DialogosTest
                 End Using
                 f.TxtMoneda3.Text = "1"
                 f.TxtMoneda4.Text = "-100"
-                Using d As Dialogos = (New Dialogos(DialogResult.OK)).Al(Of AccesoAdministrador)(Sub(a)
+                Using d As Contestador = (New Contestador(DialogResult.OK)).Al(Of AccesoAdministrador)(Sub(a)
                                                                                                     a.TextBox1.Text = "ADMIN"
                                                                                                     a.TextBox2.Text = clave
-                                                                                                    Using c As New Dialogos()
+                                                                                                    Using c As New Contestador()
                                                                                                         a.cmdAceptar.PerformClick()
                                                                                                         If c.Textos.Count > 0 Then rechazo = c.Textos(0)
                                                                                                     End Using
@@ -314,9 +314,9 @@ Public Class DialogosTest
             f.TextBox1.Text = "IMG1"
             Dim titulos As String = Nothing
             Dim brillo, contorno, original As Color
-            Using d As Dialogos = (New Dialogos()).Al(Of Imagen)(Sub(im)
+            Using d As Contestador = (New Contestador()).Al(Of Imagen)(Sub(im)
                                                                     titulos = im.Label1.Text & "/" & im.Label2.Text & "/" & im.TextBox1.Text
-                                                                    Using c As Dialogos = (New Dialogos()).Escribir(archivo)
+                                                                    Using c As Contestador = (New Contestador()).Escribir(archivo)
                                                                         im.cmdAbrir.PerformClick()
                                                                     End Using
                                                                     im.TrackBar1.Value = 30

@@ -44,12 +44,12 @@ Public Class MDIServiciosTest
         Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "servicios-documento.txt")
         IO.File.WriteAllText(archivo, "Garantia de seis meses")
         Dim antes() As Form = MDI.MdiChildren
-        Using c As New Dialogos(DialogResult.Cancel)
+        Using c As New Contestador(DialogResult.Cancel)
             MDI.mnuTexto.PerformClick()
         End Using
         Assert.Empty(MDI.MdiChildren.Except(antes))
 
-        Using d As Dialogos = (New Dialogos()).Escribir(archivo)
+        Using d As Contestador = (New Contestador()).Escribir(archivo)
             MDI.mnuTexto.PerformClick()
         End Using
         Dim texto As Texto = MDI.MdiChildren.Except(antes).OfType(Of Texto).Single()

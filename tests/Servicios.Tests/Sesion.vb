@@ -42,15 +42,21 @@ Public Module Sesion
 End Module
 
 ''' <summary>
-''' Mientras dura, contesta en orden las ventanas modales que se abren (la última respuesta se repite)
-''' y guarda sus textos: el de un MsgBox, el lblMensaje de frmMensaje, o el título de otra ventana.
+''' Mientras dura, contesta las ventanas modales que abre el código, la más nueva primero, y guarda
+''' sus textos (el de un MsgBox, el lblMensaje de frmMensaje, o el título): a la primera ventana de un
+''' tipo indicado con Al le aplica su acción (si la deja abierta, la cancela); en una caja de entrada
+''' (InputBox) o un diálogo de archivo escribe el siguiente texto de Escribir y la acepta; a las demás
+''' les da la siguiente respuesta de la cola (la última se repite).
 ''' </summary>
 Public Class Contestador
     Implements IDisposable
 
     Public ReadOnly Textos As New List(Of String)
+    Private ReadOnly acciones As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly escritos As New Queue(Of String)
     Private ReadOnly respuestas As New Queue(Of DialogResult)
     Private ultima As DialogResult = DialogResult.OK
+    Private ReadOnly atendidas As New HashSet(Of Form)
     Private WithEvents reloj As New Timer With {.Interval = 30}
 
     Public Sub New(ByVal ParamArray respuestas() As DialogResult)
@@ -60,16 +66,51 @@ Public Class Contestador
         reloj.Start()
     End Sub
 
+    ''' <summary>Lo que el usuario hace en la próxima ventana de tipo T.</summary>
+    Public Function Al(Of T As Form)(ByVal accion As Action(Of T)) As Contestador
+        acciones.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) accion(CType(f, T))))
+        Return Me
+    End Function
+
+    ''' <summary>Textos que se escriben, en orden, en las cajas de entrada y los diálogos de archivo.</summary>
+    Public Function Escribir(ByVal ParamArray textos() As String) As Contestador
+        For Each t As String In textos
+            escritos.Enqueue(t)
+        Next
+        Return Me
+    End Function
+
     Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+        ' La más nueva primero: una ventana abierta desde otra (un aviso) se atiende antes.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
+            If Not f.Modal OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None OrElse atendidas.Contains(f) Then Continue For
+            Dim i As Integer = acciones.FindIndex(Function(a) a.Key Is f.GetType())
+            If i >= 0 Then
+                Dim accion As Action(Of Form) = acciones(i).Value
+                acciones.RemoveAt(i)
+                atendidas.Add(f)
+                Textos.Add(f.Text)
+                accion(f)
+                ' Una ventana que la acción dejó abierta se cancela: la prueba no queda esperando.
+                If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
+            ElseIf escritos.Count > 0 AndAlso Not Caja(f) Is Nothing Then
+                Textos.Add(If(TypeOf Caja(f) Is TextBox, f.Controls.OfType(Of Label).First().Text, f.Text))
+                Caja(f).Text = escritos.Dequeue()
+                f.AcceptButton.PerformClick()
+            Else
                 Textos.Add(TextoDe(f))
                 If respuestas.Count > 0 Then ultima = respuestas.Dequeue()
                 f.DialogResult = ultima
-                Exit For
             End If
+            Exit For
         Next
     End Sub
+
+    ''' <summary>La caja de texto de un InputBox, o la del nombre de archivo del diálogo de archivos de Mono.</summary>
+    Private Shared Function Caja(ByVal f As Form) As Control
+        If f.GetType() Is GetType(Form) Then Return f.Controls.OfType(Of TextBox).FirstOrDefault()
+        Return f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+    End Function
 
     Private Shared Function TextoDe(ByVal f As Form) As String
         Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -92,3 +133,52 @@ Public Class Contestador
     End Sub
 
 End Class
+
+''' <summary>Lo que hace un usuario con el teclado y el ratón sobre un control.</summary>
+Friend Module Usuario
+
+    ''' <summary>Pulsa una tecla de carácter en el control (KeyPress), como al escribirla.</summary>
+    Public Sub Teclear(ByVal control As Control, ByVal tecla As Char)
+        Invocar(control, "OnKeyPress", New KeyPressEventArgs(tecla))
+    End Sub
+
+    ''' <summary>Suelta una tecla (KeyUp) en el control.</summary>
+    Public Sub Soltar(ByVal control As Control, ByVal tecla As Keys)
+        Invocar(control, "OnKeyUp", New KeyEventArgs(tecla))
+    End Sub
+
+    ''' <summary>Pulsa una tecla (KeyDown) en el control.</summary>
+    Public Sub Pulsar(ByVal control As Control, ByVal tecla As Keys)
+        Invocar(control, "OnKeyDown", New KeyEventArgs(tecla))
+    End Sub
+
+    ''' <summary>Deja el control como al salir de él con Tab (Validated).</summary>
+    Public Sub Validar(ByVal control As Control)
+        Invocar(control, "OnValidated", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Hace clic en un control que no es botón (una imagen).</summary>
+    Public Sub Cliquear(ByVal control As Control)
+        Invocar(control, "OnClick", EventArgs.Empty)
+    End Sub
+
+    Private Sub Invocar(ByVal control As Control, ByVal metodo As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {e})
+    End Sub
+
+    ''' <summary>Ejecuta una sentencia de la base del programa (preparar o devolver filas de prueba).</summary>
+    Public Function Sql(ByVal sentencia As String, ByVal ParamArray valores() As Object) As Object
+        Dim ser As New BD.ABD
+        Dim cn As SqlClient.SqlConnection = ser.Abrir()
+        Try
+            Dim cmd As New SqlClient.SqlCommand(sentencia, cn)
+            For i As Integer = 0 To valores.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, valores(i))
+            Next
+            Return cmd.ExecuteScalar()
+        Finally
+            ser.Cerrar(cn)
+        End Try
+    End Function
+
+End Module
