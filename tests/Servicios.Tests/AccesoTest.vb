@@ -13,7 +13,7 @@ Public Class AccesoTest
     ''' <summary>Acceso con las teclas del formulario a mano (Ctrl+Alt+S, B, G).</summary>
     Private Class AccesoPrueba
         Inherits Acceso
-        Public Sub Tecla(ByVal tecla As Keys)
+        Public Sub Teclear(ByVal tecla As Keys)
             OnKeyDown(New KeyEventArgs(tecla))
         End Sub
     End Class
@@ -166,8 +166,8 @@ Public Class AccesoTest
             abd.Leer()
             Dim antes As String = abd.Conect
             Using c As Contestador = (New Contestador()).Escribir("127.0.0.1,1", "OTRABASE")
-                a.Tecla(Keys.Control Or Keys.Alt Or Keys.S)
-                a.Tecla(Keys.Control Or Keys.Alt Or Keys.B)
+                a.Teclear(Keys.Control Or Keys.Alt Or Keys.S)
+                a.Teclear(Keys.Control Or Keys.Alt Or Keys.B)
                 Assert.Equal({"Ingrese el Nombre del Servidor", "Ingrese el Nombre de la Base de Datos"}, c.Textos)
             End Using
             ' Hasta grabar, el programa sigue con la conexión de antes.
@@ -175,7 +175,7 @@ Public Class AccesoTest
             Assert.Equal(antes, abd.Conect)
 
             Using c As New Contestador()
-                a.Tecla(Keys.Control Or Keys.Alt Or Keys.G)
+                a.Teclear(Keys.Control Or Keys.Alt Or Keys.G)
                 ' La lista de empresas se vuelve a leer con la conexión nueva, que no llega a ningún servidor.
                 Assert.StartsWith("No se pudo realizar la Conexión.", c.Textos.Single())
             End Using

@@ -22,29 +22,11 @@ Public Class ClienteTest
         Levantar(control, "OnValidated", EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Tecla(ByVal control As Control, ByVal c As Char)
-        Levantar(control, "OnKeyPress", New KeyPressEventArgs(c))
-    End Sub
-
     ''' <summary>"*" en la caja: en la búsqueda que se abre se elige la fila del número dado.</summary>
     Private Shared Sub Buscar(ByVal el As Elector, ByVal control As Control, ByVal numero As String)
         el.Numero = numero
-        Tecla(control, "*"c)
+        Teclear(control, "*"c)
     End Sub
-
-    Private Shared Function Escalar(ByVal sql As String, ByVal ParamArray valores() As Object) As Object
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Dim cmd As New SqlCommand(sql, cn)
-            For i As Integer = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@P" & i, valores(i))
-            Next
-            Return cmd.ExecuteScalar()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Function
 
     Private Shared Function Aviso() As String
         Return MDI.WinPopup1.WinPopupMensaje
@@ -121,7 +103,7 @@ Public Class ClienteTest
 
             f.cmdIdentificacion.PerformClick()
             Assert.True(f.Panel1.Visible)
-            Tecla(f.Fecha1, "*"c)
+            Teclear(f.Fecha1, "*"c)
             Escribir(f.Fecha2, "15/03/1980")
             f.TextBox4.Text = "80012345-6"
             f.TextBox5.Text = "2345678"
@@ -154,10 +136,10 @@ Public Class ClienteTest
         End Using
 
         Assert.Equal("Registro guardado correctamente", Aviso())
-        Dim codigo As Object = Escalar("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)
+        Dim codigo As Object = Sql("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)
         Assert.NotNull(codigo)
         Assert.Equal("GONZALEZ|ANA|1|1|1|1980-03-15|80012345-6|2345678|1|1|0|0|1|1|1|1|1|30|1|1500000|4|1|CLIENTE DE PRUEBA|" & Format(Today, "yyyy-MM-dd"), _
-            Escalar("SELECT RTRIM(APELLIDO)+'|'+RTRIM(NOMBRE)+'|'+STR(CODTIPOCLIENTE,1)+'|'+STR(CODLISTA,1)+'|'+STR(CODRUBROCLIENTE,1)+'|'" & _
+            Sql("SELECT RTRIM(APELLIDO)+'|'+RTRIM(NOMBRE)+'|'+STR(CODTIPOCLIENTE,1)+'|'+STR(CODLISTA,1)+'|'+STR(CODRUBROCLIENTE,1)+'|'" & _
                     "+CONVERT(VARCHAR(10),FECHANACIMIENTO,120)+'|'+RUC+'|'+NUMCEDULA+'|'+STR(CLIENTEACTIVO,1)+'|'+STR(CLIENTEEXENTO,1)+'|'" & _
                     "+STR(CONTROLLIMITE,1)+'|'+STR(MAYORISTA,1)+'|'+STR(CODZONA,1)+'|'+STR(CODZONAREPARTO,1)+'|'+STR(CODCOBRADOR,1)+'|'" & _
                     "+STR(CODVENDEDOR,1)+'|'+STR(CODCHOFER,1)+'|'+STR(DIASVENCIMIENTO,2)+'|'+STR(CODRUTA,1)+'|'+LTRIM(STR(LIMCREDITO,10))+'|'" & _
@@ -172,7 +154,7 @@ Public Class ClienteTest
 
     <Fact>
     Public Sub AbreRecorreYBuscaClientesConSusContactosYCuentas()
-        Escalar("INSERT INTO CLIENTESCTABANCARIA (CODCTABANCARIA, CODEMPRESA, CODCLIENTE, BANCO, TITULAR, CUENTA) " & _
+        Sql("INSERT INTO CLIENTESCTABANCARIA (CODCTABANCARIA, CODEMPRESA, CODCLIENTE, BANCO, TITULAR, CUENTA) " & _
                 "SELECT ISNULL(MAX(CODCTABANCARIA), 0) + 1, 1, 2, 'BANCO UNO', 'JUAN PEREZ', @P0 FROM CLIENTESCTABANCARIA", Unico())
         Dim f As Cliente = Sesion.Abrir(Of Cliente)()
         Using el As New Elector()
@@ -218,7 +200,7 @@ Public Class ClienteTest
         Dim f As Cliente = Sesion.Abrir(Of Cliente)()
         Using c As New Contestador(DialogResult.No, DialogResult.Yes)
             Dim numero As String = Alta(f, "ROMERO")
-            Dim codigo As Object = Escalar("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)
+            Dim codigo As Object = Sql("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)
 
             f.cmdModificar.PerformClick()
             Assert.True(f.TextBox1.ReadOnly)
@@ -226,16 +208,16 @@ Public Class ClienteTest
             f.TextBox20.Text = "MODIFICADO"
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro Modificado", Aviso())
-            Assert.Equal("LUIS|MODIFICADO", Escalar("SELECT RTRIM(NOMBRE)+'|'+OBSERVACION FROM CLIENTES WHERE CODCLIENTE = @P0", codigo))
+            Assert.Equal("LUIS|MODIFICADO", Sql("SELECT RTRIM(NOMBRE)+'|'+OBSERVACION FROM CLIENTES WHERE CODCLIENTE = @P0", codigo))
             Assert.Equal("&Grabar", f.cmdGrabar.Text)
 
             ' "No" en la confirmación no borra; "Sí" borra.
             f.cmdEliminar.PerformClick()
             Assert.Equal("¿Está seguro de eliminar este registro?", c.Ultimo)
-            Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CODCLIENTE = @P0", codigo)))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM CLIENTES WHERE CODCLIENTE = @P0", codigo)))
             f.cmdEliminar.PerformClick()
             Assert.Equal("Registro Eliminado", Aviso())
-            Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CODCLIENTE = @P0", codigo)))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM CLIENTES WHERE CODCLIENTE = @P0", codigo)))
         End Using
         f.Close()
     End Sub
@@ -256,7 +238,7 @@ Public Class ClienteTest
             Levantar(f.CheckBox5, "OnClick", EventArgs.Empty)
             Assert.True(f.CheckBox5.Checked)
             f.cmdGrabar.PerformClick()
-            Assert.Equal(1, CInt(Escalar("SELECT MAYORISTA FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)))
+            Assert.Equal(1, CInt(Sql("SELECT MAYORISTA FROM CLIENTES WHERE NUMCLIENTE = @P0", numero)))
         End Using
         f.Close()
     End Sub
@@ -300,7 +282,7 @@ Public Class ClienteTest
             MDI.WinPopup1.WinPopupMensaje = ""
             Escribir(f.Fecha2, "31/02/1980")
             Assert.Equal("Fecha no valida", Aviso())
-            Tecla(f.Fecha2, "*"c)
+            Teclear(f.Fecha2, "*"c)
             Assert.Equal("Fecha actual", Aviso())
             f.cmdCancelar.PerformClick()
         End Using

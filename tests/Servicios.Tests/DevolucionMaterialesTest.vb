@@ -18,7 +18,7 @@ Public Class DevolucionMaterialesTest
             PedidoMaterialesTest.Cargar(f, numot, cantidad)
             If servicio Then
                 Escribir(f.TextBox6, "SERVT", f.TxtMoneda3)
-                Tecla(f.TxtMoneda3, ChrW(13))
+                Teclear(f.TxtMoneda3, ChrW(13))
             End If
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro guardado correctamente", Aviso())
@@ -34,7 +34,7 @@ Public Class DevolucionMaterialesTest
         Escribir(f.TextBox4, numero, f.TextBox3)
         Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
         f.TxtMoneda3.Text = cantidad
-        Tecla(f.TxtMoneda3, ChrW(13))
+        Teclear(f.TxtMoneda3, ChrW(13))
     End Sub
 
     ''' <summary>Una devolución grabada desde el formulario (sin imprimir); devuelve su CODOTDEVOLUCION.</summary>
@@ -64,7 +64,7 @@ Public Class DevolucionMaterialesTest
             ' Propone lo pedido que falta devolver.
             Assert.Equal(3D, CDec(f.TxtMoneda3.Text))
             f.TxtMoneda3.Text = "2"
-            Tecla(f.TxtMoneda3, ChrW(13))
+            Teclear(f.TxtMoneda3, ChrW(13))
             Assert.Equal(1, Filas(f.dgDetalle))
             f.cmdGrabar.PerformClick()
             ' Grabada, pregunta si se imprime; la respuesta es no.
@@ -73,8 +73,8 @@ Public Class DevolucionMaterialesTest
             Assert.Equal(numero, f.TextBox4.Text)
             Assert.Equal(comprobante, f.Label16.Text)
             Assert.Equal(1, Filas(f.dgDetalle))
-            Assert.Equal(pedido, CLng(Escalar("SELECT CODOTPEDIDO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo & " AND CODCOMPROBANTE = 3 AND CODSUCURSAL = 1 AND CODMONEDA = 1 AND NUMOTDEVOLUCION = " & comprobante)))
-            Assert.Equal(2D, CDec(Escalar("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo & " AND CODPRODUCTO = 2")))
+            Assert.Equal(pedido, CLng(Sql("SELECT CODOTPEDIDO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo & " AND CODCOMPROBANTE = 3 AND CODSUCURSAL = 1 AND CODMONEDA = 1 AND NUMOTDEVOLUCION = " & comprobante)))
+            Assert.Equal(2D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo & " AND CODPRODUCTO = 2")))
             Assert.Equal(antes + 2, Stock())
             f.Close()
         End Using
@@ -93,18 +93,18 @@ Public Class DevolucionMaterialesTest
             ClicFila(f.dgDetalle, 0)
             Assert.Equal("REP001", f.TextBox6.Text)
             f.TxtMoneda3.Text = "1"
-            Tecla(f.TxtMoneda3, ChrW(13))
+            Teclear(f.TxtMoneda3, ChrW(13))
             f.cmdGrabar.PerformClick()
             Assert.Equal(New String() {"Desea modificar el Comprobante", "Desea imprimir este Comprobante"}, c.Textos.ToArray())
         End Using
-        Assert.Equal(1D, CDec(Escalar("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo)))
+        Assert.Equal(1D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo)))
         Assert.Equal(antes + 1, Stock())
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
         End Using
         Assert.Equal("Registro Eliminado", Aviso())
-        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo)))
-        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo)))
         Assert.Equal(antes, Stock())
         f.Close()
     End Sub
@@ -129,7 +129,7 @@ Public Class DevolucionMaterialesTest
             Assert.Equal("", f.TextBox4.Text)
             f.cmdCancelar.PerformClick()
         End Using
-        Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo)))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & codigo)))
         Assert.Equal(antes, Stock())
         f.Close()
     End Sub
@@ -151,7 +151,7 @@ Public Class DevolucionMaterialesTest
             f.cmdGrabar.PerformClick()
         End Using
         Dim segunda As Long = CLng(f.Tag)
-        Assert.Equal(ayer, CStr(Escalar("SELECT CONVERT(VARCHAR(10), FECHAMOVIMIENTO, 103) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & segunda)))
+        Assert.Equal(ayer, CStr(Sql("SELECT CONVERT(VARCHAR(10), FECHAMOVIMIENTO, 103) FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = " & segunda)))
 
         f.cmdPrimero.PerformClick()
         f.cmdUltimo.PerformClick()
@@ -244,20 +244,20 @@ Public Class DevolucionMaterialesTest
             ' Quedan 3 - 2 por devolver.
             Assert.Equal(1D, CDec(f.TxtMoneda3.Text))
             f.TxtMoneda3.Text = "2"
-            Tecla(f.TxtMoneda3, ChrW(13))
+            Teclear(f.TxtMoneda3, ChrW(13))
             Assert.Equal("La cantidad devuelta excede a la pedida", Aviso())
             Assert.Equal(0, Filas(f.dgDetalle))
             f.TxtMoneda3.Text = "0"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("La cantidad no puede ser 0", Aviso())
             f.TxtMoneda3.Text = "1"
-            Tecla(f.TxtMoneda3, ChrW(13))
+            Teclear(f.TxtMoneda3, ChrW(13))
             Assert.Equal(1, Filas(f.dgDetalle))
             Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
             Assert.Equal("Este material ya fue ingresado...", Aviso())
             ' Borrar sin haber elegido una línea de la grilla no borra ninguna.
             Escribir(f.TextBox6, "SERVT", f.TxtMoneda3)
-            Clic(f.Borrar2)
+            Cliquear(f.Borrar2)
             Assert.Equal(1, Filas(f.dgDetalle))
             f.cmdCancelar.PerformClick()
         End Using

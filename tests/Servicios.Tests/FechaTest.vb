@@ -2,30 +2,15 @@ Imports Xunit
 
 Public Class FechaTest
 
-    ' Teclea como lo haría el usuario: KeyPress y, si el control no lo consume, el carácter entra.
-    Private Class FechaTecleada
-        Inherits Fecha.Fecha
-        Public Sub Teclear(ByVal texto As String)
-            For Each c As Char In texto
-                Dim e As New KeyPressEventArgs(c)
-                OnKeyPress(e)
-                If Not e.Handled Then SelectedText = c
-            Next
-        End Sub
-        Public Sub Salir()
-            OnValidated(EventArgs.Empty)
-        End Sub
-    End Class
-
     <Fact>
     Public Sub TeclearUnaFechaYLaCadenaQueRecibeElSQL()
-        Using f As New Form, c As New FechaTecleada
+        Using f As New Form, c As New Fecha.Fecha
             f.Controls.Add(c)
             ' Como Principal.AsignarEventos con FORMATOFECHA "dd/MM/yyyy".
             c.Separador = "dd/MM/yyyy".Substring(2, 1)
             c.Refresh()
-            c.Teclear("15x0a32026")
-            c.Salir()
+            Digitar(c, "15x0a32026")
+            Validar(c)
             Assert.Equal("15/03/2026", c.Text)
             Assert.Equal("15/03/2026", c.FechaCadena)
             Assert.Equal(New Date(2026, 3, 15), Date.Parse(c.FechaCadena))
@@ -37,7 +22,7 @@ Public Class FechaTest
             Assert.Equal("05/01/2026", c.FechaCadena)
 
             ' El asterisco pone la fecha del día y lo avisa.
-            c.Teclear("*")
+            Digitar(c, "*")
             Assert.Equal(Date.Today, c.FechaDate)
             Assert.Equal("Fecha actual", c.Mensaje)
         End Using
@@ -45,12 +30,12 @@ Public Class FechaTest
 
     <Fact>
     Public Sub UnaFechaInvalidaSeBorraYAvisa()
-        Using f As New Form, c As New FechaTecleada
+        Using f As New Form, c As New Fecha.Fecha
             f.Controls.Add(c)
-            c.Teclear("31022026")
+            Digitar(c, "31022026")
             Assert.Equal("31/02/2026", c.Text)
             Assert.Equal("", c.FechaCadena)
-            c.Salir()
+            Validar(c)
             Assert.Equal("", c.Text)
             Assert.Equal("Fecha no valida", c.Mensaje)
 

@@ -10,24 +10,13 @@ Public Class FuncionTest
     Private ReadOnly funcion As New Funcion.Funcion
 
     Public Sub New()
-        Ejecutar("DELETE FROM SUCURSAL WHERE CODSUCURSAL IN (9101, 9102)")
-        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (9101, 'F1', 'Sucursal Prueba Uno', 3)")
-        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (9102, 'F2', 'Sucursal Prueba Dos', 4)")
+        Sql("DELETE FROM SUCURSAL WHERE CODSUCURSAL IN (9101, 9102)")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (9101, 'F1', 'Sucursal Prueba Uno', 3)")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (9102, 'F2', 'Sucursal Prueba Dos', 4)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Ejecutar("DELETE FROM SUCURSAL WHERE CODSUCURSAL IN (9101, 9102)")
-    End Sub
-
-    Private Shared Sub Ejecutar(ByVal sql As String)
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Dim cmd As New SqlCommand(sql, cn)
-            cmd.ExecuteNonQuery()
-        Finally
-            ser.Cerrar(cn)
-        End Try
+        Sql("DELETE FROM SUCURSAL WHERE CODSUCURSAL IN (9101, 9102)")
     End Sub
 
     <Fact>

@@ -330,7 +330,7 @@ Public Class InformesFormTest
             Dim fecha2 As Control = C(f, "Fecha2")
             fecha2.Text = ""
             MDI.WinPopup1.WinPopupMensaje = ""
-            RangodeComprobantesTest.Tecla(fecha2, "*"c)
+            Teclear(fecha2, "*"c)
             Assert.Equal(Now.ToString("dd/MM/yyyy"), fecha2.Text)
             Assert.True("Fecha actual" = Popup(), f.GetType().Name & ": " & Popup())
             f.Close()

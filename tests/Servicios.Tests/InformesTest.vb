@@ -11,7 +11,7 @@ Public Class InformesTest
     Public Sub New()
         informe.empCodigo = 1
         informe.empDescripcion = "Empresa de prueba"
-        Ejecutar("DELETE FROM DETPC WHERE CODSUCURSAL BETWEEN 92201 AND 92209; " & _
+        Sql("DELETE FROM DETPC WHERE CODSUCURSAL BETWEEN 92201 AND 92209; " & _
                  "DELETE FROM PC WHERE CODSUCURSAL BETWEEN 92201 AND 92209; " & _
                  "DELETE FROM OTPEDIDODETALLE WHERE CODOTPEDIDO IN (SELECT CODOTPEDIDO FROM OTPEDIDOCABECERA WHERE CODSUCURSAL = 92201); " & _
                  "DELETE FROM OTPEDIDOCABECERA WHERE CODSUCURSAL = 92201; " & _
@@ -21,29 +21,18 @@ Public Class InformesTest
                  "DELETE FROM TIPOCOMPROBANTE WHERE CODCOMPROBANTE = 92201; " & _
                  "DELETE FROM MONEDA WHERE CODMONEDA IN (92201, 92202); " & _
                  "DELETE FROM OTTECNICO WHERE CODTECNICO = 92201")
-        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (92201, 'I1', 'Informe Uno', 1); " & _
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (92201, 'I1', 'Informe Uno', 1); " & _
                  "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (92202, 'I2', 'Informe Dos', 1); " & _
                  "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (92203, 'I3', 'Informe Tres', 1); " & _
                  "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (92209, 'I9', 'Informe Otra', 2)")
     End Sub
 
-    Private Shared Sub Ejecutar(ByVal sql As String)
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Dim cmd As New SqlCommand(sql, cn)
-            cmd.ExecuteNonQuery()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Sub
-
     ' Una PC por sucursal, con un rango del comprobante 92201.
     Private Sub CargarPcs()
-        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (92201, 'IPR', 'Informe Prueba', 1)")
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (92201, 'IPR', 'Informe Prueba', 1)")
         For Each s As Integer In New Integer() {1, 2, 3, 9}
             Dim empresa As Integer = If(s = 9, 2, 1)
-            Ejecutar("INSERT INTO PC (IP, NOMBRE, DESCRIPCION, CODSUCURSAL, CODEMPRESA) VALUES ('10.22.0." & s & "', 'PC" & s & "', 'Caja', 9220" & s & ", " & empresa & "); " & _
+            Sql("INSERT INTO PC (IP, NOMBRE, DESCRIPCION, CODSUCURSAL, CODEMPRESA) VALUES ('10.22.0." & s & "', 'PC" & s & "', 'Caja', 9220" & s & ", " & empresa & "); " & _
                      "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA, ACTIVO) " & _
                      "VALUES (" & empresa & ", 9220" & s & ", '10.22.0." & s & "', 92201, 1, 100, 0, 'PDF', 1)")
         Next
@@ -82,7 +71,7 @@ Public Class InformesTest
     ' Pedidos de la sucursal 'I1' en las fechas dadas, grabados por el propio PedidoMateriales, en
     ' la moneda 92202 a 5.000 por unidad de la principal (92201); cada uno con 2 unidades a 10.
     Private Sub CargarPedidos(ByVal ParamArray fechas() As String)
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, DECIMALES, PRIORIDAD, CODEMPRESA) VALUES (92201, 'IP', 'Principal', 0, 0, 1); " & _
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, DECIMALES, PRIORIDAD, CODEMPRESA) VALUES (92201, 'IP', 'Principal', 0, 0, 1); " & _
                  "INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, DECIMALES, PRIORIDAD, CODEMPRESA) VALUES (92202, 'IE', 'Extranjera', 2, 0, 1); " & _
                  "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (92201, 'IPR', 'Informe Prueba', 1); " & _
                  "INSERT INTO OTTECNICO (CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODEMPRESA) VALUES (92201, 'IT', 'Tecnico Informe', 0, 1); " & _

@@ -10,19 +10,9 @@ Imports System.Reflection
 ''' </summary>
 Friend Module Materiales
 
-    Public Function Escalar(ByVal sql As String) As Object
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Return New SqlCommand(sql, cn).ExecuteScalar()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Function
-
     ''' <summary>Stock del repuesto REP001 (producto 2) en la sucursal 1.</summary>
     Public Function Stock() As Decimal
-        Return CDec(Escalar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 2 AND CODSUCURSAL = 1"))
+        Return CDec(Sql("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 2 AND CODSUCURSAL = 1"))
     End Function
 
     ''' <summary>
@@ -40,8 +30,8 @@ Friend Module Materiales
         Dim serie As String = "MAT" & Now.Ticks
         Assert.True(ot.Insertar(hoy, hoy, 1, 2, "MARCA", "MODELO", serie, 0, "", problemas, "127.0.0.1", 1, 6, 1, 1, _
                                 hoy, "10:00:00", hoy, "18:00:00", 1, 2, 0, "0"))
-        Dim codot As Long = CLng(Escalar("SELECT CODOT FROM OTCABECERA WHERE ESN = '" & serie & "'"))
-        numero = CStr(Escalar("SELECT NUMOT FROM OTCABECERA WHERE CODOT = " & codot))
+        Dim codot As Long = CLng(Sql("SELECT CODOT FROM OTCABECERA WHERE ESN = '" & serie & "'"))
+        numero = CStr(Sql("SELECT NUMOT FROM OTCABECERA WHERE CODOT = " & codot))
         If total <> "" Then CrearSolucion(codot, numero, total)
         Return codot
     End Function
@@ -66,18 +56,6 @@ Friend Module Materiales
         control.Focus()
         control.Text = texto
         siguiente.Focus()
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Una tecla como la recibe el control (su evento KeyPress).</summary>
-    Public Sub Tecla(ByVal control As Control, ByVal tecla As Char)
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {New KeyPressEventArgs(tecla)})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Un clic sobre un control que no es botón (los íconos de detalle).</summary>
-    Public Sub Clic(ByVal control As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 
@@ -156,7 +134,7 @@ Public Class PedidoMaterialesTest
         Escribir(f.TextBox4, numot, f.TextBox3)
         Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
         f.TxtMoneda3.Text = cantidad
-        Tecla(f.TxtMoneda3, ChrW(13))
+        Teclear(f.TxtMoneda3, ChrW(13))
     End Sub
 
     ''' <summary>Un pedido grabado desde el formulario; devuelve su CODOTPEDIDO.</summary>
@@ -190,11 +168,11 @@ Public Class PedidoMaterialesTest
             Assert.Equal(numot, f.TextBox4.Text)
             Assert.Equal(numero, f.Label16.Text)
             Assert.Equal(1, Filas(f.dgDetalle))
-            Assert.Equal(codot, CLng(Escalar("SELECT CODOT FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo & " AND CODTECNICO = 2 AND CODCOMPROBANTE = 2 AND CODSUCURSAL = 1 AND CODMONEDA = 1 AND NUMOTPEDIDO = " & numero)))
+            Assert.Equal(codot, CLng(Sql("SELECT CODOT FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo & " AND CODTECNICO = 2 AND CODCOMPROBANTE = 2 AND CODSUCURSAL = 1 AND CODMONEDA = 1 AND NUMOTPEDIDO = " & numero)))
             ' Precio de lista del cliente (50000) con IVA 10 %.
-            Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo & " AND CODPRODUCTO = 2 AND CANTIDAD = 3 AND PRECIO = 55000 AND COSTOULTIMO = 30000 AND PORCENTAJEIVA = 10")))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo & " AND CODPRODUCTO = 2 AND CANTIDAD = 3 AND PRECIO = 55000 AND COSTOULTIMO = 30000 AND PORCENTAJEIVA = 10")))
             Assert.Equal(antes - 3, Stock())
-            Assert.Equal(CInt(numero), CInt(Escalar("SELECT ULTIMO FROM DETPC WHERE CODSUCURSAL = 1 AND CODCOMPROBANTE = 2 AND IP = '127.0.0.1'")))
+            Assert.Equal(CInt(numero), CInt(Sql("SELECT ULTIMO FROM DETPC WHERE CODSUCURSAL = 1 AND CODCOMPROBANTE = 2 AND IP = '127.0.0.1'")))
             f.Close()
         End Using
     End Sub
@@ -212,16 +190,16 @@ Public Class PedidoMaterialesTest
             ClicFila(f.dgDetalle, 0)
             Assert.Equal("REP001", f.TextBox6.Text)
             f.TxtMoneda3.Text = "5"
-            Tecla(f.TxtMoneda3, ChrW(13))
+            Teclear(f.TxtMoneda3, ChrW(13))
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro Modificado", Aviso())
-            Assert.Equal(5D, CDec(Escalar("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
+            Assert.Equal(5D, CDec(Sql("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
             Assert.Equal(antes - 5, Stock())
 
             f.cmdEliminar.PerformClick()
             Assert.Equal("Registro Eliminado", Aviso())
-            Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
-            Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo)))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo)))
             Assert.Equal(antes, Stock())
             f.Close()
         End Using
@@ -242,7 +220,7 @@ Public Class PedidoMaterialesTest
             f.cmdEliminar.PerformClick()
             Assert.Equal("Este registro no puede ser eliminado por que la Orden a la cual hace referencia está cerrada", Aviso())
             Assert.Empty(c.Textos)
-            Assert.Equal(1, CInt(Escalar("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo)))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = " & codigo)))
             Assert.Equal(antes, Stock())
 
             f.cmdNuevo.PerformClick()
@@ -343,22 +321,22 @@ Public Class PedidoMaterialesTest
             Escribir(f.TextBox4, numot, f.TextBox3)
             Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
             f.TxtMoneda3.Text = "0"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("La cantidad no puede ser 0", Aviso())
             f.TxtMoneda3.Text = "2"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("El monto del pedido supera al propuesto en la solución", Aviso())
             Assert.Equal(0, Filas(f.dgDetalle))
             Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
             f.TxtMoneda3.Text = "1"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal(1, Filas(f.dgDetalle))
             Escribir(f.TextBox6, "REP001", f.TxtMoneda3)
             Assert.Equal("Este material ya fue ingresado...", Aviso())
             Assert.Equal("", f.TextBox6.Text)
             ' Borrar sin haber elegido una línea de la grilla no borra ninguna.
             Escribir(f.TextBox6, "SERVT", f.TxtMoneda3)
-            Clic(f.Borrar2)
+            Cliquear(f.Borrar2)
             Assert.Equal(1, Filas(f.dgDetalle))
             f.cmdCancelar.PerformClick()
             f.Close()
@@ -406,7 +384,7 @@ Public Class PedidoMaterialesTest
             Assert.False(New SentPedidoMateriales.PedidoMateriales().Modificar(codigo, "", 2, Now.ToString("dd/MM/yyyy"), 2, codot, 1, "1", "7000", detalle, 1, 1, 1))
         End Using
         Assert.Equal(antes, Stock())
-        Assert.Equal(3D, CDec(Escalar("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
+        Assert.Equal(3D, CDec(Sql("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = " & codigo)))
     End Sub
 
 End Class

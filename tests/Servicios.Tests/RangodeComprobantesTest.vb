@@ -36,15 +36,6 @@ Public Class RangodeComprobantesTest
     End Sub
 
     ' Una tecla como la recibe el control (sus manejadores y los del formulario).
-    Friend Shared Sub Tecla(ByVal caja As Control, ByVal c As Char)
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(caja, New Object() {New KeyPressEventArgs(c)})
-    End Sub
-
-    ' Los íconos de la grilla son PictureBox: un clic del usuario.
-    Private Shared Sub Clic(ByVal icono As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(icono, New Object() {EventArgs.Empty})
-    End Sub
-
     ' Clic sobre la fila de la grilla de rangos.
     Private Shared Sub ClicFila(ByVal f As RangodeComprobantes, ByVal fila As Integer)
         Application.DoEvents()
@@ -115,7 +106,7 @@ Public Class RangodeComprobantesTest
         Escribir(f.TextBox5, "PEDM", f.TextBox6)
         Assert.Equal("PEDIDO DE MATERIALES", f.Label13.Text)
         f.TextBox6.Text = "7001" : f.TextBox7.Text = "7999" : f.TextBox9.Text = "7000" : f.ComboBox1.Text = "PDF"
-        Clic(f.cmdGrabarCoti)
+        Cliquear(f.cmdGrabarCoti)
         Assert.Equal("Se ha guardado correctamente el Comprobante", Popup())
         Assert.Equal("7001|7999|7000|PDF", Ejecutar("SELECT CAST(RANGO1 AS VARCHAR) + '|' + CAST(RANGO2 AS VARCHAR) + '|' + CAST(ULTIMO AS VARCHAR) + '|' + RTRIM(IMPRESORA) FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2"))
         Assert.Equal(1, CType(f.dGCotizacion.DataSource, DataTable).Rows.Count)
@@ -135,7 +126,7 @@ Public Class RangodeComprobantesTest
         ClicFila(f, 0)
         Assert.Equal("PEDM 7001 7999 7001 PDF", String.Join(" ", f.TextBox5.Text, f.TextBox6.Text, f.TextBox7.Text, f.TextBox9.Text, f.ComboBox1.Text))
         f.TextBox7.Text = "8999"
-        Clic(f.cmdGrabarCoti)
+        Cliquear(f.cmdGrabarCoti)
         Assert.Equal("Se ha modificado correctamente", Popup())
         Assert.Equal(8999, CInt(Ejecutar("SELECT RANGO2 FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2")))
 
@@ -149,7 +140,7 @@ Public Class RangodeComprobantesTest
 
         ClicFila(f, 0)
         Using c As New Contestador(DialogResult.Yes)
-            Clic(f.cmdEliminarCoti)
+            Cliquear(f.cmdEliminarCoti)
             Assert.Equal("Desea eliminar el rango de Comprobante PEDIDO DE MATERIALES ?", c.Ultimo)
         End Using
         Assert.Equal("El comprobante se ha eliminado", Popup())
@@ -180,15 +171,15 @@ Public Class RangodeComprobantesTest
                 New String() {"20", "El Ultimo número no puede ser igual a [HASTA]. Favor Verifique...."},
                 New String() {"21", "El Último número no puede ser mayor que el [HASTA]"}}
             f.TextBox5.Text = "PRE" : f.TextBox6.Text = "10" : f.TextBox7.Text = "20" : f.TextBox9.Text = caso(0)
-            Clic(f.cmdGrabarCoti)
+            Cliquear(f.cmdGrabarCoti)
             Assert.Equal(caso(1), Popup())
             Assert.Equal("", f.TextBox9.Text)
         Next
         f.TextBox5.Text = "" : f.TextBox6.Text = "10" : f.TextBox7.Text = "20" : f.TextBox9.Text = "9"
-        Clic(f.cmdGrabarCoti)
+        Cliquear(f.cmdGrabarCoti)
         Assert.Equal("No se ha cargado un Tipo de Comprobante valido", Popup())
         f.TextBox5.Text = "PRE" : f.TextBox6.Text = "x"
-        Clic(f.cmdGrabarCoti)
+        Cliquear(f.cmdGrabarCoti)
         Assert.Equal("No se ha cargado un Valor de Comprobante valido", Popup())
         f.Close()
     End Sub

@@ -20,14 +20,6 @@ Public Class RecepcionTest
         Evento(t, "OnValidated", EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Tecla(ByVal c As Control, ByVal k As Char)
-        Evento(c, "OnKeyPress", New KeyPressEventArgs(k))
-    End Sub
-
-    Private Shared Sub Clic(ByVal c As Control)
-        Evento(c, "OnClick", EventArgs.Empty)
-    End Sub
-
     Private Shared Function Unico() As String
         Return "R" & Guid.NewGuid().ToString("N").Substring(0, 12)
     End Function
@@ -57,7 +49,7 @@ Public Class RecepcionTest
         f.txtCantidad.Text = "1"
         f.txtFalla.Text = falla
         f.txtObservacion.Text = "obs " & falla
-        Clic(f.Volcar2)
+        Cliquear(f.Volcar2)
     End Sub
 
     ' Abre el formulario desde el menú (abre con una recepción nueva) y la llena.
@@ -192,7 +184,7 @@ Public Class RecepcionTest
             f = Sesion.Abrir(Of Recepcion)()
         End Using
         Using d As New AlAbrir(Of BuscadoresGrilla)(Sub(b) Elegir(b, "NUMERO", "2"))
-            Tecla(f.txtCliente, "*"c)
+            Teclear(f.txtCliente, "*"c)
             Assert.True(d.Hecho)
         End Using
         Assert.Equal(2L, CLng(f.txtCliente.Tag))
@@ -206,7 +198,7 @@ Public Class RecepcionTest
                                                          m.TextBox5.Text = "ANA"
                                                          m.cmdAceptar.PerformClick()
                                                      End Sub)
-            Tecla(f.txtCliente, "+"c)
+            Teclear(f.txtCliente, "+"c)
             Assert.True(d.Hecho)
             Assert.Empty(d.Otras)
         End Using
@@ -242,15 +234,15 @@ Public Class RecepcionTest
             ' Cada línea pide servicio, cantidad y falla.
             f.txtCantidad.Text = "1"
             f.txtFalla.Text = "x"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("Ingrese un Servicio", Aviso())
             Escribir(f.txtProducto, "1")
             f.txtCantidad.Text = "0"
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("Ingrese una Cantidad", Aviso())
             f.txtCantidad.Text = "1"
             f.txtFalla.Text = " "
-            Clic(f.Volcar2)
+            Cliquear(f.Volcar2)
             Assert.Equal("Ingrese la Falla Aparente", Aviso())
             Assert.Null(f.dgDetalle.DataSource)
             Assert.Empty(c.Textos)
@@ -308,7 +300,7 @@ Public Class RecepcionTest
         Using c As New Contestador(DialogResult.Yes)
             ' Con un servicio escrito pero ninguna línea elegida, no se borra ninguna.
             Escribir(f.txtProducto, "2")
-            Clic(f.Borrar2)
+            Cliquear(f.Borrar2)
             Assert.Equal(3, CType(f.dgDetalle.DataSource, DataTable).Rows.Count)
             Assert.Equal("uno", Celda(f, 0, 4))
 
@@ -316,7 +308,7 @@ Public Class RecepcionTest
             Dim r As Rectangle = f.dgDetalle.GetCellBounds(1, 1)
             Evento(f.dgDetalle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
             Assert.Equal("dos", f.txtFalla.Text)
-            Clic(f.Borrar2)
+            Cliquear(f.Borrar2)
             Assert.Equal({"Desea eliminar este detalle?"}, c.Textos.ToArray())
         End Using
         Dim t As DataTable = CType(f.dgDetalle.DataSource, DataTable)

@@ -142,6 +142,15 @@ Friend Module Usuario
         Invocar(control, "OnKeyPress", New KeyPressEventArgs(tecla))
     End Sub
 
+    ''' <summary>Escribe un texto tecla a tecla: lo que el control no consume en KeyPress entra en la caja.</summary>
+    Public Sub Digitar(ByVal caja As TextBoxBase, ByVal texto As String)
+        For Each c As Char In texto
+            Dim e As New KeyPressEventArgs(c)
+            Invocar(caja, "OnKeyPress", e)
+            If Not e.Handled Then caja.SelectedText = c
+        Next
+    End Sub
+
     ''' <summary>Suelta una tecla (KeyUp) en el control.</summary>
     Public Sub Soltar(ByVal control As Control, ByVal tecla As Keys)
         Invocar(control, "OnKeyUp", New KeyEventArgs(tecla))
@@ -164,6 +173,7 @@ Friend Module Usuario
 
     Private Sub Invocar(ByVal control As Control, ByVal metodo As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {e})
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Ejecuta una sentencia de la base del programa (preparar o devolver filas de prueba).</summary>

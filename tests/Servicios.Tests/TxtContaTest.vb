@@ -2,24 +2,12 @@ Imports Xunit
 
 Public Class TxtContaTest
 
-    ' Teclea como lo haría el usuario: KeyPress y, si el control no lo consume, el carácter entra.
-    Private Class ContaTecleada
-        Inherits TextConta.TxtConta
-        Public Sub Teclear(ByVal texto As String)
-            For Each c As Char In texto
-                Dim e As New KeyPressEventArgs(c)
-                OnKeyPress(e)
-                If Not e.Handled Then SelectedText = c
-            Next
-        End Sub
-    End Class
-
     <Fact>
     Public Sub TeclearUnaCuentaPorSuMascara()
-        Using f As New Form, c As New ContaTecleada
+        Using f As New Form, c As New TextConta.TxtConta
             f.Controls.Add(c)
             c.Mask = "#&##&##&##&###"
-            c.Teclear("1x0101*01001")
+            Digitar(c, "1x0101*01001")
             Assert.Equal("1.01.01.01.001", c.Text)
             Assert.Equal("1010101001", c.Cuenta)
 

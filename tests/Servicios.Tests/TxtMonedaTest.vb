@@ -2,35 +2,20 @@ Imports Xunit
 
 Public Class TxtMonedaTest
 
-    ' Teclea como lo haría el usuario: KeyPress y, si el control no lo consume, el carácter entra.
-    Private Class MonedaTecleada
-        Inherits TxtMoneda.TxtMoneda
-        Public Sub Teclear(ByVal texto As String)
-            For Each c As Char In texto
-                Dim e As New KeyPressEventArgs(c)
-                OnKeyPress(e)
-                If Not e.Handled Then SelectedText = c
-            Next
-        End Sub
-        Public Sub Salir()
-            OnValidated(EventArgs.Empty)
-        End Sub
-    End Class
-
     <Fact>
     Public Sub TeclearUnImporteConLosDecimalesConfigurados()
-        Using f As New Form, c As New MonedaTecleada
+        Using f As New Form, c As New TxtMoneda.TxtMoneda
             f.Controls.Add(c)
             ' CANDECIMALESIMPORTE llega como texto.
             c.TxtMonedaDecimales = "2"
-            c.Teclear("12a3,4,56")
+            Digitar(c, "12a3,4,56")
             Assert.Equal("123,45", c.Text)
-            c.Salir()
+            Validar(c)
             Assert.Equal(123.45D, CDec(c.Text))
             Assert.Equal("123.45", c.TxtMonedaBase)
 
             c.Text = "7"
-            c.Salir()
+            Validar(c)
             Assert.Equal("7,00", c.Text)
             Assert.Equal("7.00", c.TxtMonedaBase)
         End Using
