@@ -419,7 +419,8 @@ Partial Public Class OrdenTrabajo
         Me.DateTimePicker1.Location = New System.Drawing.Point(132, 264)
         Me.DateTimePicker1.Name = "DateTimePicker1"
         Me.DateTimePicker1.Size = New System.Drawing.Size(90, 20)
-        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DateTimePicker1.CustomFormat = "HH:mm:ss"
         Me.DateTimePicker1.ShowUpDown = True
         Me.DateTimePicker1.TabIndex = 23
         '
@@ -582,7 +583,8 @@ Partial Public Class OrdenTrabajo
         Me.DateTimePicker2.Location = New System.Drawing.Point(572, 192)
         Me.DateTimePicker2.Name = "DateTimePicker2"
         Me.DateTimePicker2.Size = New System.Drawing.Size(90, 20)
-        Me.DateTimePicker2.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.DateTimePicker2.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DateTimePicker2.CustomFormat = "HH:mm:ss"
         Me.DateTimePicker2.ShowUpDown = True
         Me.DateTimePicker2.TabIndex = 31
         '

@@ -14,7 +14,7 @@ Partial Public Class OrdenTrabajoManoObra
 
     'Para Cargar los Datos cuando se actualizan
 
-    Private CargarDatos As Boolean
+    Private CargarDatos As Boolean = True
 
     ''' <summary>
     ''' This is the navigation list of order codes for the current company. VerificarDatos refills

@@ -529,7 +529,7 @@ Partial Public Class OrdenTrabajo
 
         If TextBox13.Tag > 0 Then
             ' On failure this exits before the product lookup, so the product fields stay empty.
-            If funcion.Validar_Tabla("RD.CODPRODUCTO", "OTRECEPCIONDETALLE RD INNER JOIN PRODUCTOS P ON RD.CODPRODUCTO = P.CODPRODUCTO", "RD.CODPRODUCTO = " & codProducto & " AND RD.CODRECEPCION", TextBox13.Tag, EmpCodigo) <= 0 Then
+            If funcion.Validar_Tabla("RD.CODTIPOSERVICIO", "OTRECEPCIONDETALLE RD INNER JOIN TIPOSERVICIO P ON RD.CODTIPOSERVICIO = P.CODTIPOSERVICIO", "RD.CODTIPOSERVICIO = " & codProducto & " AND RD.CODRECEPCION", TextBox13.Tag, EmpCodigo) <= 0 Then
                 Mensaje("El producto ingresado no existe en la recepción, verifique")
                 TextBox11.Tag = 0
                 TextBox11.Text = ""
@@ -539,11 +539,13 @@ Partial Public Class OrdenTrabajo
             End If
             ' The reception's fault and observation prefill TextBox6 and TextBox5. The fault then
             ' becomes the pending detail description.
-            Falla = funcion.Descripcion_Tabla("FALLA", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODPRODUCTO", codProducto, EmpCodigo)
-            Observacion = funcion.Descripcion_Tabla("OBSERVACION", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODPRODUCTO", codProducto, EmpCodigo)
+            Falla = funcion.Descripcion_Tabla("FALLA", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODTIPOSERVICIO", codProducto, EmpCodigo)
+            Observacion = funcion.Descripcion_Tabla("OBSERVACION", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODTIPOSERVICIO", codProducto, EmpCodigo)
         End If
         dt.Rows.Clear()
-        dt = Producto.DsRecorrerDescripcion(codProducto)
+        ' The service type already validated in TextBox11 is no product code; only the product of
+        ' a warranty sale (TextBox9) is looked up.
+        If Not TextBox11.Tag = codProducto Then dt = Producto.DsRecorrerDescripcion(codProducto)
         If dt.Rows.Count > 0 Then
             TextBox11.Tag = dt.Rows(0).Item("CODPRODUCTO")
             TextBox11.Text = dt.Rows(0).Item("CODIGOBARRA")

@@ -1,0 +1,334 @@
+Imports Xunit
+Imports System.Reflection
+Imports System.Data.SqlClient
+Imports Servicios
+
+' La orden de trabajo (OrdenTrabajo) abierta como la abre el menú, contra la base de prueba.
+Public Class OrdenTrabajoTest
+
+    <Fact>
+    Public Sub RegistraUnaOrdenNuevaConSuNumero()
+        Dim ultimo As Long = CLng(OT.Escalar("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'"))
+        Dim problema As String = "No enciende " & Now.Ticks
+        Dim f As OrdenTrabajo = OT.Grabada(problema)
+        Assert.Equal("Registro guardado correctamente", MDI.WinPopup1.WinPopupMensaje)
+        Dim codot As Long = CLng(OT.Escalar("SELECT CODOT FROM OTPROBLEMADETALLE WHERE DESCRIPCION = '" & problema & "'"))
+        Assert.Equal(codot, CLng(f.Tag))
+        Assert.Equal(ultimo + 1, CLng(OT.Escalar("SELECT NUMOT FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal(ultimo + 1, CLng(OT.Escalar("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'")))
+        Assert.Equal("1|2|2|1", OT.Escalar("SELECT CAST(CODTIPOSERVICIO AS VARCHAR) + '|' + CAST(CODCLIENTE AS VARCHAR) + '|' + CAST(CODTECNICOASIGNADO AS VARCHAR) + '|' + CAST(CODTECNICO AS VARCHAR) FROM OTCABECERA WHERE CODOT = " & codot))
+        ' La orden grabada vuelve a la pantalla con su número y el tipo de servicio.
+        Assert.Equal(CStr(ultimo + 1), f.TextBoxNum16.Text)
+        Assert.Equal("REPARACION", f.Label26.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ModificaLaOrdenSalvoCerrada()
+        Dim f As OrdenTrabajo = OT.Grabada("Ruido " & Now.Ticks)
+        Dim codot As Long = CLng(f.Tag)
+        Using c As New Contestador(DialogResult.Yes)
+            f.cmdModificar.PerformClick()
+            f.TextBox5.Text = "Cliente avisado"
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Desea modificar el Comprobante", c.Ultimo)
+        End Using
+        Assert.Equal("Registro Modificado", MDI.WinPopup1.WinPopupMensaje)
+        Assert.Equal("Cliente avisado", OT.Escalar("SELECT OBSERVACION FROM OTCABECERA WHERE CODOT = " & codot))
+        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        Using c As New Contestador(DialogResult.Yes)
+            f.cmdModificar.PerformClick()
+            Assert.Equal(0, c.Textos.Count)
+        End Using
+        Assert.Equal("Este registro no puede ser modificado por que está cerrado", MDI.WinPopup1.WinPopupMensaje)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EliminaLaOrdenSalvoAutorizadaOCerrada()
+        Dim f As OrdenTrabajo = OT.Grabada("Borrar " & Now.Ticks)
+        Dim codot As Long = CLng(f.Tag)
+        OT.Escalar("UPDATE OTCABECERA SET FECHAAUTORI = GETDATE() WHERE CODOT = " & codot)
+        f.cmdEliminar.PerformClick()
+        Assert.Equal("Este registro no puede ser eliminado por que está autorizado", MDI.WinPopup1.WinPopupMensaje)
+        OT.Escalar("UPDATE OTCABECERA SET FECHAAUTORI = NULL, FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        f.cmdEliminar.PerformClick()
+        Assert.Equal("Este registro no puede ser eliminado por que está cerrado", MDI.WinPopup1.WinPopupMensaje)
+        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
+        Using c As New Contestador(DialogResult.Yes)
+            f.cmdEliminar.PerformClick()
+            Assert.Equal("¿Está seguro de eliminar este registro?", c.Ultimo)
+        End Using
+        Assert.Equal("Registro Eliminado", MDI.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RecorreYBuscaLasOrdenes()
+        Dim f As OrdenTrabajo = OT.Grabada("Buscar " & Now.Ticks)
+        Dim codot As Long = CLng(f.Tag)
+        Dim numero As String = f.TextBoxNum16.Text
+        Dim prometidas As Integer = CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE CONVERT(VARCHAR(10), FECHAPROMETIDO, 103) = '" & Now.AddDays(1).ToString("dd/MM/yyyy") & "' AND FECHACIERRE IS NULL"))
+        f.cmdPrimero.PerformClick()
+        Assert.Equal(CLng(OT.Escalar("SELECT MIN(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
+        f.cmdUltimo.PerformClick()
+        f.cmdAnterior.PerformClick()
+        f.cmdSiguiente.PerformClick()
+        Assert.Equal(CLng(OT.Escalar("SELECT MAX(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
+        f.cmdPrimero.PerformClick()
+        Using b As New OT.Buscador(numero & " / OT")
+            f.cmdBuscar.PerformClick()
+        End Using
+        Assert.Equal(codot, CLng(f.Tag))
+        Assert.Equal(numero, f.TextBoxNum16.Text)
+        Assert.Equal(1, CType(f.dgDetalle.DataSource, DataTable).Rows.Count)
+        Assert.Equal("Cant. de Servicio para la Fecha Prometida: " & prometidas, f.Label25.Text)
+        Assert.StartsWith("Presupuestado: No      -----      Autorizado: No", f.Label11.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImprimeLaOrdenYSusRotulos()
+        Dim f As OrdenTrabajo = OT.Grabada("Imprimir " & Now.Ticks)
+        Dim numero As String = f.TextBoxNum16.Text
+        f.cmdReporte.PerformClick()
+        Assert.True(Ver.Visible)
+        Assert.Equal(numero, CStr(OT.Filas(Ver)(0)("NUMOT")))
+        Ver.Close()
+        f.cmdRotulos.PerformClick()
+        Assert.Equal(numero, CStr(OT.Filas(Ver)(0)("NUMOT")))
+        Ver.Close()
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub F2TraeLaSerieDeLaGarantia()
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+        End Using
+        OT.Tecla(f, Keys.F2)
+        Assert.Equal("Primero debe especificar un cliente", MDI.WinPopup1.WinPopupMensaje)
+        OT.Escribir(f.TextBox4, "2")
+        OT.Tecla(f, Keys.F2)
+        Assert.Equal("Primero debe especificar un producto", MDI.WinPopup1.WinPopupMensaje)
+        OT.Escribir(f.TextBox11, "1")
+        Using m As New OT.Modales(Function(d As Form)
+                                      CType(d, VentaGarantia).serie = "SN-F2"
+                                      d.DialogResult = DialogResult.OK
+                                      Return True
+                                  End Function)
+            OT.Tecla(f, Keys.F2)
+            Assert.Equal("VentaGarantia", m.Abiertos.Single)
+        End Using
+        Assert.Equal("SN-F2", f.TextBox9.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub F3YF4AbrenSolucionYManoDeObraDeLaOrden()
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+        End Using
+        OT.Tecla(f, Keys.F3)
+        Assert.Equal("Primero debe grabar esta Orden de Trabajo", MDI.WinPopup1.WinPopupMensaje)
+        f.Close()
+        f = OT.Grabada("F3 " & Now.Ticks)
+        Dim numeros As New List(Of String)
+        Using m As New OT.Modales(Function(d As Form)
+                                      If TypeOf d Is OrdenTrabajoSolucion Then numeros.Add(CType(d, OrdenTrabajoSolucion).Label16.Text)
+                                      If TypeOf d Is OrdenTrabajoManoObra Then numeros.Add(CType(d, OrdenTrabajoManoObra).Label16.Text)
+                                      d.DialogResult = DialogResult.Cancel
+                                      Return True
+                                  End Function)
+            OT.Tecla(f, Keys.F3)
+            OT.Tecla(f, Keys.F4)
+            Assert.Equal({"OrdenTrabajoSolucion", "OrdenTrabajoManoObra"}, m.Abiertos)
+        End Using
+        Assert.Equal({f.TextBoxNum16.Text, f.TextBoxNum16.Text}, numeros)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GrabarPideCadaDatoEnOrden()
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+            Dim esperar = Sub(mensaje As String)
+                              f.cmdGrabar.PerformClick()
+                              Assert.Equal(mensaje, MDI.WinPopup1.WinPopupMensaje)
+                          End Sub
+            f.TextBox1.Text = ""
+            esperar("Ingrese una Sucursal")
+            OT.Escribir(f.TextBox1, "1")
+            f.TextBox2.Text = ""
+            esperar("Ingrese un Tipo de Comprobante")
+            f.TextBox2.Text = "OT"
+            esperar("Este comprobante no tiene un rango asignado")
+            OT.Escribir(f.TextBox2, "OT")
+            esperar("Ingrese un encargado de la recepción")
+            OT.Escribir(f.TextBox7, "1")
+            esperar("Ingrese un Cliente")
+            OT.Escribir(f.TextBox4, "1")
+            Assert.Equal("No puede cargar la Orden de Trabajo para este cliente", MDI.WinPopup1.WinPopupMensaje)
+            Assert.Equal("", f.TextBox4.Text)
+            OT.Escribir(f.TextBox4, "2")
+            esperar("Ingrese un Producto")
+            OT.Escribir(f.TextBox11, "1")
+            esperar("Ingrese una fecha de Prometido")
+            f.Fecha4.Text = Now.AddDays(-1).ToShortDateString
+            esperar("La fecha de Prometido debe ser mayor o igual a la fecha de Recepción")
+            f.Fecha4.Text = Now.AddDays(1).ToShortDateString
+            esperar("Ingrese la hora de Prometido")
+            f.DateTimePicker2.Value = Now.Date.AddHours(9)
+            esperar("Ingrese el Técnico Asignado")
+            OT.Escribir(f.TextBox12, "2")
+            esperar("Ingrese el detalle de Orden de Trabajo")
+            OT.Tecla(f.TextBox6, ChrW(13))
+            Assert.Equal(0, c.Textos.Count)
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LaSerieSeControlaContraTallerYGarantia()
+        Dim taller As OrdenTrabajo = OT.Grabada("Taller " & Now.Ticks, "SN-TALLER")
+        taller.Close()
+        OT.Escalar("DELETE FROM VENTASGARANTIA WHERE SERIE IN ('SN-VENCIDA', 'SN-SINFIN')")
+        OT.Escalar("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE, FECINIGARANTIA, FECFINGARANTIA) VALUES (9301, 1, 1, 2, 'SN-VENCIDA', '20200101', '20200601')")
+        OT.Escalar("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE) VALUES (9302, 1, 1, 2, 'SN-SINFIN')")
+        Dim f As OrdenTrabajo
+        Using c As New Contestador(DialogResult.Yes)
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+            OT.Escribir(f.TextBox4, "2")
+            OT.Escribir(f.TextBox9, "SN-TALLER")
+            Assert.Equal("El producto sigue en el taller", MDI.WinPopup1.WinPopupMensaje)
+            OT.Escribir(f.TextBox9, "SN-NINGUNA")
+            Assert.Equal("Nro. de Serie No Existe!!!", MDI.WinPopup1.WinPopupMensaje)
+            Assert.Equal("", f.TextBox9.Text)
+            OT.Escribir(f.TextBox9, "SN-VENCIDA")
+            Assert.Equal("Ya ha vencido la garantia para este producto", MDI.WinPopup1.WinPopupMensaje)
+            Assert.Equal("SN-VENCIDA", f.TextBox9.Tag)
+            OT.Escribir(f.TextBox9, "SN-SINFIN")
+            Assert.Equal("No se ha definido el periodo de garantía para este producto", MDI.WinPopup1.WinPopupMensaje)
+        End Using
+        f.Close()
+    End Sub
+
+End Class
+
+''' <summary>Lo que comparten las pruebas de la familia de órdenes de trabajo.</summary>
+Friend Module OT
+
+    Public Function Escalar(ByVal sql As String) As Object
+        Dim ser As New BD.ABD
+        Dim cn As SqlConnection = ser.Abrir()
+        Try
+            Return New SqlCommand(sql, cn).ExecuteScalar()
+        Finally
+            ser.Cerrar(cn)
+        End Try
+    End Function
+
+    ''' <summary>Como al dejar el campo: el código lo valida.</summary>
+    Public Sub Validar(ByVal c As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Un carácter escrito en el campo.</summary>
+    Public Sub Tecla(ByVal c As Control, ByVal k As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
+    End Sub
+
+    ''' <summary>Una tecla de función sobre el formulario.</summary>
+    Public Sub Tecla(ByVal c As Control, ByVal k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    Public Sub Escribir(ByVal c As Control, ByVal texto As String)
+        c.Text = texto
+        Validar(c)
+    End Sub
+
+    ''' <summary>Las filas de la primera tabla del informe que muestra el visor.</summary>
+    Public Function Filas(ByVal v As VerInformes) As DataRowCollection
+        Dim pestanas As TabControl = CType(v.MyCrystalReportViewer1.Controls(0), TabControl)
+        Return CType(CType(pestanas.TabPages(0).Controls(0), DataGridView).DataSource, DataTable).Rows
+    End Function
+
+    ''' <summary>
+    ''' Una orden nueva grabada desde el formulario como la carga el usuario: sucursal 1, tipo OT,
+    ''' técnico 1, cliente 2, servicio 1, prometida mañana a las 10, técnico asignado 2 y una línea.
+    ''' </summary>
+    Public Function Grabada(ByVal problema As String, Optional ByVal serie As String = "") As OrdenTrabajo
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+            Escribir(f.TextBox1, "1")
+            Escribir(f.TextBox2, "OT")
+            Escribir(f.TextBox7, "1")
+            Escribir(f.TextBox4, "2")
+            Escribir(f.TextBox11, "1")
+            f.TextBox9.Text = serie
+            f.TextBox9.Tag = serie
+            f.Fecha4.Text = Now.AddDays(1).ToShortDateString
+            f.DateTimePicker2.Value = Now.Date.AddHours(10)
+            Escribir(f.TextBox12, "2")
+            f.TextBox6.Text = problema
+            Tecla(f.TextBox6, ChrW(13))
+            f.cmdGrabar.PerformClick()
+            Assert.Equal(0, c.Textos.Count)
+        End Using
+        Return f
+    End Function
+
+    ''' <summary>Mientras dura, contesta cada ventana modal con la función dada y guarda sus nombres.</summary>
+    Public Class Modales
+        Implements IDisposable
+        Public ReadOnly Abiertos As New List(Of String)
+        Private ReadOnly atender As Func(Of Form, Boolean)
+        Private WithEvents reloj As New Timer With {.Interval = 30}
+
+        Public Sub New(ByVal atender As Func(Of Form, Boolean))
+            Me.atender = atender
+            reloj.Start()
+        End Sub
+
+        Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                    Abiertos.Add(f.Name)
+                    reloj.Stop()
+                    If Not atender(f) Then f.DialogResult = DialogResult.Cancel
+                    reloj.Start()
+                    Exit For
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            reloj.Stop()
+            reloj.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Elige en la grilla de búsqueda la primera fila que tiene el texto dado.</summary>
+    Public Class Buscador
+        Inherits Modales
+        Public Sub New(ByVal texto As String)
+            MyBase.New(Function(d As Form)
+                           Dim b As BuscadoresGrilla = TryCast(d, BuscadoresGrilla)
+                           If b Is Nothing Then Return False
+                           b.TxtBuscar.Text = texto
+                           If b.dgBuscar.Rows.Count = 0 Then Return False
+                           b.dgBuscar.CurrentCell = b.dgBuscar.Rows(0).Cells(1)
+                           b.cmdAceptar.PerformClick()
+                           Return True
+                       End Function)
+        End Sub
+    End Class
+
+End Module
