@@ -319,6 +319,8 @@ Partial Public Class OrdenTrabajoManoObra
                 TxtMoneda2.TextoSQL(Hechas)
 
                 MakeDatasetDetalleManoObra()
+                ' A stored line keeps its own technician, not the one shown in TextBox5.
+                dtDetalleManoObra.Rows(i).Item("CODTECNICO") = dt.Rows(i).Item("CODTECNICO") : dtDetalleManoObra.Rows(i).Item("TECNICO") = dt.Rows(i).Item("DESTECNICO")
                 AgregarNuevoDetalle()
             Next
         Catch ex As Exception

@@ -25,7 +25,7 @@ Partial Public Class OrdenTrabajoSolucion
                     ' Products in the "INTERNOS" family keep whatever price is already in the
                     ' field. No list price is loaded for them.
                     If DESFAMILIA <> "INTERNOS" Then
-                        cargarprecio(3, Campo_clave_tablas)
+                        cargarprecio(listaprecio, Campo_clave_tablas)
                     End If
                     ' The line's currency is copied from TextBox17, overwriting any currency
                     ' chosen earlier for this line.

@@ -588,7 +588,7 @@ Partial Public Class OrdenTrabajoSolucion
             ' Products in the INTERNOS family get no price loaded. TxtMoneda1 keeps what
             ' AgregarNuevoDetalle left, which is blank, so the user must type the price.
             If DESFAMILIA <> "INTERNOS" Then
-                cargarprecio(3, MdBuscador.Campo_clave_tablas)
+                cargarprecio(listaprecio, MdBuscador.Campo_clave_tablas)
             End If
 
             ' The currency comes from the product's PRECIO record, and VAT from the product

@@ -547,7 +547,7 @@ Public Class OrdenTrabajo
 
                 sql = sql & "INSERT INTO OTMANOOBRA(CODDETALLE, CODOT, CODTECNICO, " & _
                             "DESCRIPCION, HORASTRAB, IMPORTE, FECHAMOV, ESTADO, CODUSUARIO, " & _
-                            "CODEMPRESA, FECGRA) VALUES(" & (i + 1) & ", " & codigo & ", " & codTecnico & ", " & _
+                            "CODEMPRESA, FECGRA) VALUES(" & (i + 1) & ", " & codigo & ", " & detalle.Rows(i).Item("CODTECNICO") & ", " & _
                             "@DESCRIPCION" & i & ", @HORA" & i & ", " & _
                             "@IMPORTE" & i & ", " & "@FECHA" & i & ", " & estado & ", " & _
                             "" & codUsuario & ", " & codEmpresa & ", GETDATE())" & vbCrLf
@@ -660,9 +660,10 @@ Public Class OrdenTrabajo
         da = New SqlDataAdapter
 
         sql = ""
+        ' ORDER BY: the stand-in's PostgreSQL returns rows in storage order, not in key order.
         sql = "SELECT CODOT " & _
               "FROM OTCABECERA " & _
-              "WHERE CODEMPRESA = " & codigo & " "
+              "WHERE CODEMPRESA = " & codigo & " ORDER BY CODOT"
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql

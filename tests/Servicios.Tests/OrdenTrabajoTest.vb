@@ -233,6 +233,17 @@ Friend Module OT
         End Try
     End Function
 
+    ''' <summary>
+    ''' Un repuesto propio (REP9310, 50000 en la lista 1) con un IVA cuyo número es su porcentaje
+    ''' ('10'), como lo muestra y lo graba la pantalla de solución.
+    ''' </summary>
+    Public Sub Repuesto()
+        If CInt(Escalar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODPRODUCTO = 9310")) > 0 Then Exit Sub
+        Escalar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD) VALUES (9310, 1, '10', 'IVA 10 %', 10, 1.1, 0); " & _
+                "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9310, 1, 'REP9310', 'REPUESTO 9310', 1, 9310, 1, 1, 0); " & _
+                "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9310, 1, 1, 1, 1, 1, 50000)")
+    End Sub
+
     ''' <summary>Como al dejar el campo: el código lo valida.</summary>
     Public Sub Validar(ByVal c As Control)
         GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
@@ -285,25 +296,38 @@ Friend Module OT
         Return f
     End Function
 
-    ''' <summary>Mientras dura, contesta cada ventana modal con la función dada y guarda sus nombres.</summary>
+    ''' <summary>
+    ''' Mientras dura, contesta cada ventana modal con la función dada (las que no atiende, y las que
+    ''' se abren mientras atiende una, con Cancel) y guarda sus nombres o los textos de los MsgBox.
+    ''' </summary>
     Public Class Modales
         Implements IDisposable
         Public ReadOnly Abiertos As New List(Of String)
-        Private ReadOnly atender As Func(Of Form, Boolean)
+        Private ReadOnly funcion As Func(Of Form, Boolean)
+        Private atendiendo As Form
         Private WithEvents reloj As New Timer With {.Interval = 30}
 
         Public Sub New(ByVal atender As Func(Of Form, Boolean))
-            Me.atender = atender
+            funcion = atender
             reloj.Start()
         End Sub
 
+        Protected Overridable Function Atender(ByVal d As Form) As Boolean
+            Return funcion(d)
+        End Function
+
         Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                    Abiertos.Add(f.Name)
-                    reloj.Stop()
-                    If Not atender(f) Then f.DialogResult = DialogResult.Cancel
-                    reloj.Start()
+                If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None AndAlso Not f Is atendiendo Then
+                    Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Abiertos.Add(If(texto Is Nothing, f.Name, CStr(texto.GetValue(f))))
+                    If Not atendiendo Is Nothing Then
+                        f.DialogResult = DialogResult.Cancel
+                    Else
+                        atendiendo = f
+                        If Not Atender(f) Then f.DialogResult = DialogResult.Cancel
+                        atendiendo = Nothing
+                    End If
                     Exit For
                 End If
             Next
@@ -315,20 +339,51 @@ Friend Module OT
         End Sub
     End Class
 
-    ''' <summary>Elige en la grilla de búsqueda la primera fila que tiene el texto dado.</summary>
+    ''' <summary>Elige en la grilla de búsqueda la fila cuyo número o descripción empieza con el texto dado.</summary>
     Public Class Buscador
         Inherits Modales
+        Private ReadOnly texto As String
+        Private intentos As Integer
+
         Public Sub New(ByVal texto As String)
-            MyBase.New(Function(d As Form)
-                           Dim b As BuscadoresGrilla = TryCast(d, BuscadoresGrilla)
-                           If b Is Nothing Then Return False
-                           b.TxtBuscar.Text = texto
-                           If b.dgBuscar.Rows.Count = 0 Then Return False
-                           b.dgBuscar.CurrentCell = b.dgBuscar.Rows(0).Cells(1)
-                           b.cmdAceptar.PerformClick()
-                           Return True
-                       End Function)
+            MyBase.New(Nothing)
+            Me.texto = texto
         End Sub
+
+        Protected Overrides Function Atender(ByVal d As Form) As Boolean
+            If Elegir(d, texto) Then Return True
+            ' La grilla puede llenarse después de mostrarse: se vuelve a mirar en los ticks siguientes.
+            intentos += 1
+            Return TypeOf d Is BuscadoresGrilla AndAlso intentos < 30
+        End Function
+
+        Public Shared Function Elegir(ByVal d As Form, ByVal texto As String) As Boolean
+            Dim b As BuscadoresGrilla = TryCast(d, BuscadoresGrilla)
+            If b Is Nothing Then Return False
+            For Each fila As DataGridViewRow In b.dgBuscar.Rows
+                If CStr(fila.Cells("NUMERO").Value).StartsWith(texto) OrElse CStr(fila.Cells("DESCRIPCION").Value).StartsWith(texto) Then
+                    b.dgBuscar.CurrentCell = fila.Cells("NUMERO")
+                    b.cmdAceptar.PerformClick()
+                    Return True
+                End If
+            Next
+            Return False
+        End Function
     End Class
+
+    ''' <summary>Cuántos PDF dejó la impresora PDF en ~/PDF.</summary>
+    Public Function Pdfs() As Integer
+        Dim carpeta As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Return If(IO.Directory.Exists(carpeta), IO.Directory.GetFiles(carpeta, "*.pdf").Length, 0)
+    End Function
+
+    ''' <summary>Espera (hasta 30 s) a que la impresora PDF deje un archivo más.</summary>
+    Public Sub EsperarPdf(ByVal antes As Integer)
+        Dim hasta As Date = Now.AddSeconds(30)
+        Do While Pdfs() <= antes AndAlso Now < hasta
+            Threading.Thread.Sleep(200)
+        Loop
+        Assert.True(Pdfs() > antes, "La impresora PDF no dejó ningún archivo")
+    End Sub
 
 End Module

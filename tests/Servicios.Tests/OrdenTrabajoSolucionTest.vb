@@ -1,0 +1,111 @@
+Imports Xunit
+Imports Servicios
+
+' La solución de una orden (OrdenTrabajoSolucion) abierta desde el menú, contra la base de prueba.
+Public Class OrdenTrabajoSolucionTest
+
+    ''' <summary>Abre la pantalla desde el menú y busca la orden por su número.</summary>
+    Private Shared Function Abierta(ByVal orden As OrdenTrabajo) As OrdenTrabajoSolucion
+        Dim f As OrdenTrabajoSolucion
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajoSolucion)()
+        End Using
+        Using b As New OT.Buscador(orden.TextBoxNum16.Text & " / OT")
+            f.cmdBuscar.PerformClick()
+        End Using
+        Assert.Equal(CLng(orden.Tag), CLng(f.Tag))
+        orden.Close()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub GrabaElDiagnosticoYLaSolucionConPrecioDeLaLista()
+        OT.Repuesto()
+        Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Sin imagen " & Now.Ticks))
+        Dim codot As Long = CLng(f.Tag)
+        f.cmdModificar.PerformClick()
+        ' Diagnóstico: una línea más de problema.
+        f.cmdProblema.PerformClick()
+        f.TextBox6.Text = "Fuente quemada"
+        OT.Tecla(f.TextBox6, ChrW(13))
+        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        ' Solución: el repuesto con el precio bruto de la lista del cliente, dos unidades.
+        f.cmdSolucion.PerformClick()
+        Using b As New OT.Buscador("REP9310")
+            OT.Tecla(f.TextBox6, "*"c)
+        End Using
+        Assert.Equal("55000", f.TxtMoneda1.Text)
+        f.TxtMoneda4.Text = "2"
+        OT.Tecla(f.TxtMoneda4, ChrW(13))
+        Assert.Equal("110000", f.TxtMoneda3.Text)
+        f.TextBox16.Text = "Se cambia la fuente"
+        f.Fecha5.Text = Now.ToShortDateString
+        f.cmdGrabar.PerformClick()
+        Assert.Equal("Registro Modificado", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(2, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
+        Assert.Equal("REPUESTO 9310|55000|2|1", OT.Escalar("SELECT RTRIM(DESCRIPCION) + '|' + CAST(CAST(PRECIO AS INT) AS VARCHAR) + '|' + CAST(CAST(CANTIDAD AS INT) AS VARCHAR) + '|' + CAST(CODMONEDA AS VARCHAR) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot))
+        Assert.Equal(110000D, CDec(OT.Escalar("SELECT TOTALOT FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal("Se cambia la fuente", OT.Escalar("SELECT INFORMECLIENTE FROM OTCABECERA WHERE CODOT = " & codot))
+        f.cmdReporte.PerformClick()
+        Assert.Equal("REPUESTO 9310", CStr(OT.Filas(Ver)(0)("SOLUCION")))
+        Ver.Close()
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EliminaLaSolucionSalvoCerrada()
+        Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Eliminar solución " & Now.Ticks))
+        Dim codot As Long = CLng(f.Tag)
+        OT.Escalar("DELETE FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot & "; INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CANTIDAD) VALUES (1, " & codot & ", 'MANO DE OBRA', 1000, 10, 1, 1)")
+        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        f.cmdEliminar.PerformClick()
+        Assert.Equal("Este registro no puede ser eliminado por que está cerrado", f.WinPopup1.WinPopupMensaje)
+        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
+        Using c As New Contestador(DialogResult.Yes)
+            f.cmdEliminar.PerformClick()
+            Assert.Equal("¿Está seguro de eliminar todos los registros?", c.Ultimo)
+        End Using
+        Assert.Equal("Registros Eliminados", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PideLosDatosDeCadaLineaYNoModificaLaFacturada()
+        Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Validar " & Now.Ticks))
+        Dim codot As Long = CLng(f.Tag)
+        f.cmdModificar.PerformClick()
+        ' Una línea de solución elegida de la lista necesita moneda, IVA, precio y cantidad.
+        f.cmdSolucion.PerformClick()
+        OT.Tecla(f.TxtMoneda4, ChrW(13))
+        f.TextBox6.Tag = 2 : f.TextBox6.Text = "REPUESTO"
+        f.TextBox10.Text = ""
+        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Assert.Equal("Ingrese una Moneda", f.WinPopup1.WinPopupMensaje)
+        f.TextBox10.Text = "GS" : f.TextBox11.Text = ""
+        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Assert.Equal("Ingrese un porcentaje de IVA", f.WinPopup1.WinPopupMensaje)
+        f.TextBox11.Text = "10" : f.TxtMoneda1.Text = ""
+        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Assert.Equal("Ingrese un precio", f.WinPopup1.WinPopupMensaje)
+        f.TxtMoneda1.Text = "100" : f.TxtMoneda4.Text = "0"
+        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Assert.Equal("Ingrese una cantidad", f.WinPopup1.WinPopupMensaje)
+        ' Sin líneas de problema no se graba; facturada no se modifica.
+        f.cmdProblema.PerformClick()
+        Using c As New Contestador(DialogResult.Yes)
+            f.TextBox6.Text = ""
+            OT.Tecla(f.TxtMoneda1, ChrW(13))
+            Assert.Equal("Ingrese una Descripción", f.WinPopup1.WinPopupMensaje)
+            f.dgDetalle.CurrentCell = New DataGridCell(0, 1)
+            f.TextBox6.Text = "x"
+        End Using
+        f.cmdCancelar.PerformClick()
+        OT.Escalar("UPDATE OTCABECERA SET CODVENTAS = 1 WHERE CODOT = " & codot)
+        f.Tag = codot
+        f.cmdModificar.PerformClick()
+        Assert.Equal("Este registro no puede ser modificado por que está cerrado", f.WinPopup1.WinPopupMensaje)
+        f.Close()
+    End Sub
+
+End Class
