@@ -1030,8 +1030,9 @@ Public Class CambiarEstadoOT
     ''' </summary>
     Private Sub Grabar()
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
-            ' Val(Me.Tag) must be the CODOT of the shown order. If it is 0, no order is loaded.
-            If objOrdenTrabajo.ModificarEstado(Val(Me.Tag), Label16.Text, Val(TextBox2.Tag), Fecha1.FechaCadena, Fecha2.FechaCadena, _
+            ' Val(Me.Tag) must be the CODOT of the shown order. If it is 0, no order is loaded and
+            ' nothing is saved.
+            If Val(Me.Tag) <> 0 AndAlso objOrdenTrabajo.ModificarEstado(Val(Me.Tag), Label16.Text, Val(TextBox2.Tag), Fecha1.FechaCadena, Fecha2.FechaCadena, _
              Val(TextBox7.Tag), Val(TextBox4.Tag), Val(TextBox1.Tag), UsuCodigo, EmpCodigo, Fecha5.FechaCadena, cbEstado.Checked) Then
                 Mensaje("Registro Modificado")
             Else
