@@ -22,6 +22,23 @@ Partial Public Class OrdenTrabajo
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
 
+    ''' <summary>
+    ''' Selector de hora. Mono solo lee en Text una hora escrita en el formato que muestra; aquí, como
+    ''' en .NET, Text acepta cualquier hora que se pueda leer (la de la pantalla o la de
+    ''' CONVERT(TIME, GETDATE()) que graba la recepción, "09:16:03.1234567").
+    ''' </summary>
+    Private Class Hora
+        Inherits System.Windows.Forms.DateTimePicker
+        Public Overrides Property Text() As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                If value Is Nothing OrElse value.Trim = "" Then MyBase.Text = value Else Me.Value = Date.Parse(value)
+            End Set
+        End Property
+    End Class
+
     'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
@@ -80,8 +97,8 @@ Partial Public Class OrdenTrabajo
         Me.Label22 = New System.Windows.Forms.Label
         Me.Label23 = New System.Windows.Forms.Label
         Me.Label24 = New System.Windows.Forms.Label
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
-        Me.DateTimePicker2 = New System.Windows.Forms.DateTimePicker
+        Me.DateTimePicker1 = New Hora
+        Me.DateTimePicker2 = New Hora
         Me.Fecha3 = New Fecha.Fecha
         Me.Fecha4 = New Fecha.Fecha
         Me.Fecha2 = New Fecha.Fecha

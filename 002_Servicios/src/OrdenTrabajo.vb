@@ -386,7 +386,7 @@ Partial Public Class OrdenTrabajo
         Fecha3.Text = Now.ToShortDateString
         ' Presets the reception time to the current time, so the midnight check in Grabar does not
         ' reject it.
-        DateTimePicker1.Value = Now
+        DateTimePicker1.Text = Now.ToLongTimeString
         TextBox1.Focus()
     End Sub
 

@@ -78,11 +78,14 @@ Public Class OrdenTrabajoTest
         f.cmdSiguiente.PerformClick()
         Assert.Equal(CLng(OT.Escalar("SELECT MAX(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
         f.cmdPrimero.PerformClick()
+        ' La hora como la graba la recepción (CONVERT(TIME, GETDATE())).
+        OT.Escalar("UPDATE OTCABECERA SET HORARECEPCION = '09:16:03.1234567' WHERE CODOT = " & codot)
         Using b As New OT.Buscador(numero & " / OT")
             f.cmdBuscar.PerformClick()
         End Using
         Assert.Equal(codot, CLng(f.Tag))
         Assert.Equal(numero, f.TextBoxNum16.Text)
+        Assert.Equal("09:16:03", f.DateTimePicker1.Text)
         Assert.Equal(1, CType(f.dgDetalle.DataSource, DataTable).Rows.Count)
         Assert.Equal("Cant. de Servicio para la Fecha Prometida: " & prometidas, f.Label25.Text)
         Assert.StartsWith("Presupuestado: No      -----      Autorizado: No", f.Label11.Text)
@@ -124,6 +127,30 @@ Public Class OrdenTrabajoTest
             Assert.Equal("VentaGarantia", m.Abiertos.Single)
         End Using
         Assert.Equal("SN-F2", f.TextBox9.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MasDaDeAltaUnClienteDeMostrador()
+        Dim numero As String = "M" & (Now.Ticks Mod 100000000)
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+        End Using
+        f.TextBox4.Text = numero
+        Using m As New OT.Modales(Function(d As Form)
+                                      Dim alta As ClienteMostrador = CType(d, ClienteMostrador)
+                                      alta.TextBox4.Text = "GOMEZ"
+                                      alta.TextBox5.Text = "LUIS"
+                                      alta.cmdAceptar.PerformClick()
+                                      Return True
+                                  End Function)
+            OT.Tecla(f.TextBox4, "+"c)
+            Assert.Equal("ClienteMostrador", m.Abiertos.Single)
+        End Using
+        Assert.Equal(numero, f.TextBox4.Text)
+        Assert.Equal("GOMEZ LUIS", f.Label18.Text)
+        Assert.Equal(CLng(OT.Escalar("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '" & numero & "'")), CLng(f.TextBox4.Tag))
         f.Close()
     End Sub
 
@@ -188,6 +215,27 @@ Public Class OrdenTrabajoTest
             OT.Escribir(f.TextBox12, "2")
             esperar("Ingrese el detalle de Orden de Trabajo")
             OT.Tecla(f.TextBox6, ChrW(13))
+            Assert.Equal(0, c.Textos.Count)
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LaRecepcionLlenaTecnicoClienteYVehiculoYControlaElServicio()
+        OT.Escalar("DELETE FROM OTRECEPCIONDETALLE WHERE CODRECEPCION = 9320; DELETE FROM OTRECEPCION WHERE CODRECEPCION = 9320; " & _
+                   "INSERT INTO OTRECEPCION (CODRECEPCION, CODEMPRESA, NUMRECEPCION, CODCLIENTE, CODCOMPROBANTE, CODSUCURSAL, CODTECNICO, CONTACTO, FECHARECEPCION, NROCHAPA, MARCAVEHICULO, TIPOVEHICULO, NROINYECTOR, NROTURBO, CHOFER, NROBOMBA) " & _
+                   "VALUES (9320, 1, 9320, 2, 5, 1, 1, 'ANA', GETDATE(), 'ABC 123', 'TOYOTA', 'CAMION', 'I-1', 'T-1', 'PEDRO', 'B-1'); " & _
+                   "INSERT INTO OTRECEPCIONDETALLE (CODRECEPCION, LINEA, CANTIDAD, CODTIPOSERVICIO, FALLA, OBSERVACION) VALUES (9320, 1, 1, 1, 'No arranca', 'Urgente')")
+        Dim f As OrdenTrabajo
+        Using c As New Contestador()
+            f = Sesion.Abrir(Of OrdenTrabajo)()
+            OT.Escribir(f.TextBox13, "9320")
+            Assert.Equal("1|TECNICO DE RECEPCION|2|PEREZ JUAN|ANA|ABC 123|TOYOTA|PEDRO", String.Join("|", f.TextBox7.Text, f.Label15.Text, f.TextBox4.Text, f.Label18.Text, f.Label33.Text, f.TextBox20.Text, f.TextBox19.Text, f.TextBox15.Text))
+            OT.Escribir(f.TextBox11, "2")
+            Assert.Equal("El producto ingresado no existe en la recepción, verifique", MDI.WinPopup1.WinPopupMensaje)
+            Assert.Equal("", f.TextBox11.Text)
+            OT.Escribir(f.TextBox11, "1")
+            Assert.Equal("REPARACION", f.Label26.Text)
             Assert.Equal(0, c.Textos.Count)
         End Using
         f.Close()
