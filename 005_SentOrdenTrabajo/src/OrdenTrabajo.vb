@@ -79,14 +79,14 @@ Public Class OrdenTrabajo
                   "INSERT INTO OTCABECERA(CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, " & vbCrLf & _
                   "NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, CODUSUARIO, " & vbCrLf & _
                   "CODEMPRESA, FECGRA, TOTALOT, FECHARECEPCION, HORARECEPCION, FECHAPROMETIDO, HORAPROMETIDO, " & vbCrLf & _
-                  "CODTIPOSERVICIO, CODTECNICOASIGNADO, AVISADO, CODRECEPCION) " & vbCrLf & _
+                  "CODPRODUCTO, CODTIPOSERVICIO, CODTECNICOASIGNADO, AVISADO, CODRECEPCION) " & vbCrLf & _
                   "VALUES(@CODIGO, " & codSucursal & ", " & codComprobante & ", " & codTecnico & ", " & vbCrLf & _
                   codCliente & ", @NUMEROCOMPROBANTE, @FECHAMOVIMIENTO, @FECHAPROCESO, " & vbCrLf & _
                   "@MARCA, @MODELO, @ESN, " & vbCrLf & _
                   "@OBSERVACION, " & garantia & ", " & codUsuario & ", " & vbCrLf & _
                   codEmpresa & ", GETDATE(), 0, @FECHARECEPCION, " & vbCrLf & _
                   "@HORARECEPCION, @FECHAPROMETIDO, @HORAPROMETIDO, " & vbCrLf & _
-                  codProducto & ", " & codTecnicoAsignado & ", " & avisado & ", @CODRECEPCION) " & vbCrLf & _
+                  codProducto & ", " & codProducto & ", " & codTecnicoAsignado & ", " & avisado & ", @CODRECEPCION) " & vbCrLf & _
                   "UPDATE DETPC SET ULTIMO =  @NUMEROCOMPROBANTE " & vbCrLf & _
                   "WHERE IP = @IP AND CODEMPRESA = " & codEmpresa & " " & vbCrLf & _
                   "AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = " & codComprobante & " " & vbCrLf & _
@@ -192,7 +192,7 @@ Public Class OrdenTrabajo
                   "HORARECEPCION = @HORARECEPCION, " & _
                   "FECHAPROMETIDO = @FECHAPROMETIDO, " & _
                   "HORAPROMETIDO = @HORAPROMETIDO, " & _
-                  "CODTIPOSERVICIO = " & codProducto & ", " & _
+                  "CODPRODUCTO = " & codProducto & ", CODTIPOSERVICIO = " & codProducto & ", " & _
                   "CODTECNICOASIGNADO = " & codTecnicoAsignado & ", " & _
                   "AVISADO = " & avisado & ", " & _
                   "CODRECEPCION = @CODRECEPCION " & _
@@ -660,10 +660,9 @@ Public Class OrdenTrabajo
         da = New SqlDataAdapter
 
         sql = ""
-        ' ORDER BY: the stand-in's PostgreSQL returns rows in storage order, not in key order.
         sql = "SELECT CODOT " & _
               "FROM OTCABECERA " & _
-              "WHERE CODEMPRESA = " & codigo & " ORDER BY CODOT"
+              "WHERE CODEMPRESA = " & codigo & " "
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql

@@ -15,8 +15,9 @@ Public Class CambiarEstadoOTTest
             f = Sesion.Abrir(Of CambiarEstadoOT)()
         End Using
         ' Al abrir muestra la primera orden de la empresa.
-        Assert.Equal(CLng(OT.Escalar("SELECT MIN(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
-        Using b As New OT.Buscador(numero & " / OT")
+        Assert.Equal(CLng(Sql("SELECT MIN(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, numero & " / OT"))
             f.cmdBuscar.PerformClick()
         End Using
         Assert.Equal(codot, CLng(f.Tag))
@@ -31,10 +32,11 @@ Public Class CambiarEstadoOTTest
         f.cmdGrabar.PerformClick()
         Assert.Equal("Registro Modificado", f.WinPopup1.WinPopupMensaje)
         Assert.Equal("&Modificar", f.cmdGrabar.Text)
-        Assert.Equal(1, CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE FECHACIERRE IS NOT NULL AND CODOT = " & codot)))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTCABECERA WHERE FECHACIERRE IS NOT NULL AND CODOT = " & codot)))
         ' Reabrir la desliga del presupuesto y de la venta.
-        OT.Escalar("UPDATE OTCABECERA SET CODVENTAS = 1 WHERE CODOT = " & codot)
-        Using b As New OT.Buscador(numero & " / OT")
+        Sql("UPDATE OTCABECERA SET CODVENTAS = 1 WHERE CODOT = " & codot)
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, numero & " / OT"))
             f.cmdBuscar.PerformClick()
         End Using
         Assert.True(f.cbEstado.Checked)
@@ -42,7 +44,7 @@ Public Class CambiarEstadoOTTest
         f.cmdGrabar.PerformClick()
         f.cmdGrabar.PerformClick()
         Assert.Equal("Registro Modificado", f.WinPopup1.WinPopupMensaje)
-        Assert.Equal(1, CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE FECHACIERRE IS NULL AND CODVENTAS IS NULL AND CODPRESUPUESTO IS NULL AND CODOT = " & codot)))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTCABECERA WHERE FECHACIERRE IS NULL AND CODVENTAS IS NULL AND CODPRESUPUESTO IS NULL AND CODOT = " & codot)))
         f.Close()
     End Sub
 

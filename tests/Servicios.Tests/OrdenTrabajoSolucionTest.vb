@@ -10,7 +10,8 @@ Public Class OrdenTrabajoSolucionTest
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajoSolucion)()
         End Using
-        Using b As New OT.Buscador(orden.TextBoxNum16.Text & " / OT")
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, orden.TextBoxNum16.Text & " / OT"))
             f.cmdBuscar.PerformClick()
         End Using
         Assert.Equal(CLng(orden.Tag), CLng(f.Tag))
@@ -27,25 +28,26 @@ Public Class OrdenTrabajoSolucionTest
         ' Diagnóstico: una línea más de problema.
         f.cmdProblema.PerformClick()
         f.TextBox6.Text = "Fuente quemada"
-        OT.Tecla(f.TextBox6, ChrW(13))
-        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Teclear(f.TextBox6, ChrW(13))
+        Teclear(f.TxtMoneda1, ChrW(13))
         ' Solución: el repuesto con el precio bruto de la lista del cliente, dos unidades.
         f.cmdSolucion.PerformClick()
-        Using b As New OT.Buscador("REP9310")
-            OT.Tecla(f.TextBox6, "*"c)
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, "REP9310"))
+            Teclear(f.TextBox6, "*"c)
         End Using
         Assert.Equal("55000", f.TxtMoneda1.Text)
         f.TxtMoneda4.Text = "2"
-        OT.Tecla(f.TxtMoneda4, ChrW(13))
+        Teclear(f.TxtMoneda4, ChrW(13))
         Assert.Equal("110000", f.TxtMoneda3.Text)
         f.TextBox16.Text = "Se cambia la fuente"
         f.Fecha5.Text = Now.ToShortDateString
         f.cmdGrabar.PerformClick()
         Assert.Equal("Registro Modificado", f.WinPopup1.WinPopupMensaje)
-        Assert.Equal(2, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
-        Assert.Equal("REPUESTO 9310|55000|2|1", OT.Escalar("SELECT RTRIM(DESCRIPCION) + '|' + CAST(CAST(PRECIO AS INT) AS VARCHAR) + '|' + CAST(CAST(CANTIDAD AS INT) AS VARCHAR) + '|' + CAST(CODMONEDA AS VARCHAR) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot))
-        Assert.Equal(110000D, CDec(OT.Escalar("SELECT TOTALOT FROM OTCABECERA WHERE CODOT = " & codot)))
-        Assert.Equal("Se cambia la fuente", OT.Escalar("SELECT INFORMECLIENTE FROM OTCABECERA WHERE CODOT = " & codot))
+        Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
+        Assert.Equal("REPUESTO 9310|55000|2|1", Sql("SELECT RTRIM(DESCRIPCION) + '|' + CAST(CAST(PRECIO AS INT) AS VARCHAR) + '|' + CAST(CAST(CANTIDAD AS INT) AS VARCHAR) + '|' + CAST(CODMONEDA AS VARCHAR) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot))
+        Assert.Equal(110000D, CDec(Sql("SELECT TOTALOT FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal("Se cambia la fuente", Sql("SELECT INFORMECLIENTE FROM OTCABECERA WHERE CODOT = " & codot))
         f.cmdReporte.PerformClick()
         Assert.Equal("REPUESTO 9310", CStr(OT.Filas(Ver)(0)("SOLUCION")))
         Ver.Close()
@@ -56,17 +58,17 @@ Public Class OrdenTrabajoSolucionTest
     Public Sub EliminaLaSolucionSalvoCerrada()
         Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Eliminar solución " & Now.Ticks))
         Dim codot As Long = CLng(f.Tag)
-        OT.Escalar("DELETE FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot & "; INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CANTIDAD) VALUES (1, " & codot & ", 'MANO DE OBRA', 1000, 10, 1, 1)")
-        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        Sql("DELETE FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot & "; INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CANTIDAD) VALUES (1, " & codot & ", 'MANO DE OBRA', 1000, 10, 1, 1)")
+        Sql("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
         f.cmdEliminar.PerformClick()
         Assert.Equal("Este registro no puede ser eliminado por que está cerrado", f.WinPopup1.WinPopupMensaje)
-        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
+        Sql("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
             Assert.Equal("¿Está seguro de eliminar todos los registros?", c.Ultimo)
         End Using
         Assert.Equal("Registros Eliminados", f.WinPopup1.WinPopupMensaje)
-        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTPROBLEMASOLUCION WHERE CODOT = " & codot)))
         f.Close()
     End Sub
 
@@ -77,31 +79,31 @@ Public Class OrdenTrabajoSolucionTest
         f.cmdModificar.PerformClick()
         ' Una línea de solución elegida de la lista necesita moneda, IVA, precio y cantidad.
         f.cmdSolucion.PerformClick()
-        OT.Tecla(f.TxtMoneda4, ChrW(13))
+        Teclear(f.TxtMoneda4, ChrW(13))
         f.TextBox6.Tag = 2 : f.TextBox6.Text = "REPUESTO"
         f.TextBox10.Text = ""
-        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Teclear(f.TxtMoneda1, ChrW(13))
         Assert.Equal("Ingrese una Moneda", f.WinPopup1.WinPopupMensaje)
         f.TextBox10.Text = "GS" : f.TextBox11.Text = ""
-        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Teclear(f.TxtMoneda1, ChrW(13))
         Assert.Equal("Ingrese un porcentaje de IVA", f.WinPopup1.WinPopupMensaje)
         f.TextBox11.Text = "10" : f.TxtMoneda1.Text = ""
-        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Teclear(f.TxtMoneda1, ChrW(13))
         Assert.Equal("Ingrese un precio", f.WinPopup1.WinPopupMensaje)
         f.TxtMoneda1.Text = "100" : f.TxtMoneda4.Text = "0"
-        OT.Tecla(f.TxtMoneda1, ChrW(13))
+        Teclear(f.TxtMoneda1, ChrW(13))
         Assert.Equal("Ingrese una cantidad", f.WinPopup1.WinPopupMensaje)
         ' Sin líneas de problema no se graba; facturada no se modifica.
         f.cmdProblema.PerformClick()
         Using c As New Contestador(DialogResult.Yes)
             f.TextBox6.Text = ""
-            OT.Tecla(f.TxtMoneda1, ChrW(13))
+            Teclear(f.TxtMoneda1, ChrW(13))
             Assert.Equal("Ingrese una Descripción", f.WinPopup1.WinPopupMensaje)
             f.dgDetalle.CurrentCell = New DataGridCell(0, 1)
             f.TextBox6.Text = "x"
         End Using
         f.cmdCancelar.PerformClick()
-        OT.Escalar("UPDATE OTCABECERA SET CODVENTAS = 1 WHERE CODOT = " & codot)
+        Sql("UPDATE OTCABECERA SET CODVENTAS = 1 WHERE CODOT = " & codot)
         f.Tag = codot
         f.cmdModificar.PerformClick()
         Assert.Equal("Este registro no puede ser modificado por que está cerrado", f.WinPopup1.WinPopupMensaje)

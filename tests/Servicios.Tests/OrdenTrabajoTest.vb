@@ -1,6 +1,4 @@
 Imports Xunit
-Imports System.Reflection
-Imports System.Data.SqlClient
 Imports Servicios
 
 ' La orden de trabajo (OrdenTrabajo) abierta como la abre el menú, contra la base de prueba.
@@ -8,15 +6,15 @@ Public Class OrdenTrabajoTest
 
     <Fact>
     Public Sub RegistraUnaOrdenNuevaConSuNumero()
-        Dim ultimo As Long = CLng(OT.Escalar("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'"))
+        Dim ultimo As Long = CLng(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'"))
         Dim problema As String = "No enciende " & Now.Ticks
         Dim f As OrdenTrabajo = OT.Grabada(problema)
         Assert.Equal("Registro guardado correctamente", MDI.WinPopup1.WinPopupMensaje)
-        Dim codot As Long = CLng(OT.Escalar("SELECT CODOT FROM OTPROBLEMADETALLE WHERE DESCRIPCION = '" & problema & "'"))
+        Dim codot As Long = CLng(Sql("SELECT CODOT FROM OTPROBLEMADETALLE WHERE DESCRIPCION = '" & problema & "'"))
         Assert.Equal(codot, CLng(f.Tag))
-        Assert.Equal(ultimo + 1, CLng(OT.Escalar("SELECT NUMOT FROM OTCABECERA WHERE CODOT = " & codot)))
-        Assert.Equal(ultimo + 1, CLng(OT.Escalar("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'")))
-        Assert.Equal("1|2|2|1", OT.Escalar("SELECT CAST(CODTIPOSERVICIO AS VARCHAR) + '|' + CAST(CODCLIENTE AS VARCHAR) + '|' + CAST(CODTECNICOASIGNADO AS VARCHAR) + '|' + CAST(CODTECNICO AS VARCHAR) FROM OTCABECERA WHERE CODOT = " & codot))
+        Assert.Equal(ultimo + 1, CLng(Sql("SELECT NUMOT FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal(ultimo + 1, CLng(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 6 AND IP = '127.0.0.1'")))
+        Assert.Equal("1|2|2|1", Sql("SELECT CAST(CODTIPOSERVICIO AS VARCHAR) + '|' + CAST(CODCLIENTE AS VARCHAR) + '|' + CAST(CODTECNICOASIGNADO AS VARCHAR) + '|' + CAST(CODTECNICO AS VARCHAR) FROM OTCABECERA WHERE CODOT = " & codot))
         ' La orden grabada vuelve a la pantalla con su número y el tipo de servicio.
         Assert.Equal(CStr(ultimo + 1), f.TextBoxNum16.Text)
         Assert.Equal("REPARACION", f.Label26.Text)
@@ -34,8 +32,8 @@ Public Class OrdenTrabajoTest
             Assert.Equal("Desea modificar el Comprobante", c.Ultimo)
         End Using
         Assert.Equal("Registro Modificado", MDI.WinPopup1.WinPopupMensaje)
-        Assert.Equal("Cliente avisado", OT.Escalar("SELECT OBSERVACION FROM OTCABECERA WHERE CODOT = " & codot))
-        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        Assert.Equal("Cliente avisado", Sql("SELECT OBSERVACION FROM OTCABECERA WHERE CODOT = " & codot))
+        Sql("UPDATE OTCABECERA SET FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
         Using c As New Contestador(DialogResult.Yes)
             f.cmdModificar.PerformClick()
             Assert.Equal(0, c.Textos.Count)
@@ -48,20 +46,20 @@ Public Class OrdenTrabajoTest
     Public Sub EliminaLaOrdenSalvoAutorizadaOCerrada()
         Dim f As OrdenTrabajo = OT.Grabada("Borrar " & Now.Ticks)
         Dim codot As Long = CLng(f.Tag)
-        OT.Escalar("UPDATE OTCABECERA SET FECHAAUTORI = GETDATE() WHERE CODOT = " & codot)
+        Sql("UPDATE OTCABECERA SET FECHAAUTORI = GETDATE() WHERE CODOT = " & codot)
         f.cmdEliminar.PerformClick()
         Assert.Equal("Este registro no puede ser eliminado por que está autorizado", MDI.WinPopup1.WinPopupMensaje)
-        OT.Escalar("UPDATE OTCABECERA SET FECHAAUTORI = NULL, FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
+        Sql("UPDATE OTCABECERA SET FECHAAUTORI = NULL, FECHACIERRE = GETDATE() WHERE CODOT = " & codot)
         f.cmdEliminar.PerformClick()
         Assert.Equal("Este registro no puede ser eliminado por que está cerrado", MDI.WinPopup1.WinPopupMensaje)
-        OT.Escalar("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
+        Sql("UPDATE OTCABECERA SET FECHACIERRE = NULL WHERE CODOT = " & codot)
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
             Assert.Equal("¿Está seguro de eliminar este registro?", c.Ultimo)
         End Using
         Assert.Equal("Registro Eliminado", MDI.WinPopup1.WinPopupMensaje)
-        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE CODOT = " & codot)))
-        Assert.Equal(0, CInt(OT.Escalar("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTCABECERA WHERE CODOT = " & codot)))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM OTPROBLEMADETALLE WHERE CODOT = " & codot)))
         f.Close()
     End Sub
 
@@ -70,17 +68,18 @@ Public Class OrdenTrabajoTest
         Dim f As OrdenTrabajo = OT.Grabada("Buscar " & Now.Ticks)
         Dim codot As Long = CLng(f.Tag)
         Dim numero As String = f.TextBoxNum16.Text
-        Dim prometidas As Integer = CInt(OT.Escalar("SELECT COUNT(*) FROM OTCABECERA WHERE CONVERT(VARCHAR(10), FECHAPROMETIDO, 103) = '" & Now.AddDays(1).ToString("dd/MM/yyyy") & "' AND FECHACIERRE IS NULL"))
+        Dim prometidas As Integer = CInt(Sql("SELECT COUNT(*) FROM OTCABECERA WHERE CONVERT(VARCHAR(10), FECHAPROMETIDO, 103) = '" & Now.AddDays(1).ToString("dd/MM/yyyy") & "' AND FECHACIERRE IS NULL"))
         f.cmdPrimero.PerformClick()
-        Assert.Equal(CLng(OT.Escalar("SELECT MIN(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
+        Assert.Equal(CLng(Sql("SELECT MIN(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
         f.cmdUltimo.PerformClick()
         f.cmdAnterior.PerformClick()
         f.cmdSiguiente.PerformClick()
-        Assert.Equal(CLng(OT.Escalar("SELECT MAX(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
+        Assert.Equal(CLng(Sql("SELECT MAX(CODOT) FROM OTCABECERA WHERE CODEMPRESA = 1")), CLng(f.Tag))
         f.cmdPrimero.PerformClick()
         ' La hora como la graba la recepción (CONVERT(TIME, GETDATE())).
-        OT.Escalar("UPDATE OTCABECERA SET HORARECEPCION = '09:16:03.1234567' WHERE CODOT = " & codot)
-        Using b As New OT.Buscador(numero & " / OT")
+        Sql("UPDATE OTCABECERA SET HORARECEPCION = '09:16:03.1234567' WHERE CODOT = " & codot)
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, numero & " / OT"))
             f.cmdBuscar.PerformClick()
         End Using
         Assert.Equal(codot, CLng(f.Tag))
@@ -112,19 +111,19 @@ Public Class OrdenTrabajoTest
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajo)()
         End Using
-        OT.Tecla(f, Keys.F2)
+        Pulsar(f, Keys.F2)
         Assert.Equal("Primero debe especificar un cliente", MDI.WinPopup1.WinPopupMensaje)
         OT.Escribir(f.TextBox4, "2")
-        OT.Tecla(f, Keys.F2)
+        Pulsar(f, Keys.F2)
         Assert.Equal("Primero debe especificar un producto", MDI.WinPopup1.WinPopupMensaje)
         OT.Escribir(f.TextBox11, "1")
-        Using m As New OT.Modales(Function(d As Form)
-                                      CType(d, VentaGarantia).serie = "SN-F2"
-                                      d.DialogResult = DialogResult.OK
-                                      Return True
-                                  End Function)
-            OT.Tecla(f, Keys.F2)
-            Assert.Equal("VentaGarantia", m.Abiertos.Single)
+        Using c As New Contestador()
+            c.Al(Of VentaGarantia)(Sub(d)
+                                       d.serie = "SN-F2"
+                                       d.DialogResult = DialogResult.OK
+                                   End Sub)
+            Pulsar(f, Keys.F2)
+            Assert.Equal(1, c.Textos.Count)
         End Using
         Assert.Equal("SN-F2", f.TextBox9.Text)
         f.Close()
@@ -138,19 +137,18 @@ Public Class OrdenTrabajoTest
             f = Sesion.Abrir(Of OrdenTrabajo)()
         End Using
         f.TextBox4.Text = numero
-        Using m As New OT.Modales(Function(d As Form)
-                                      Dim alta As ClienteMostrador = CType(d, ClienteMostrador)
-                                      alta.TextBox4.Text = "GOMEZ"
-                                      alta.TextBox5.Text = "LUIS"
-                                      alta.cmdAceptar.PerformClick()
-                                      Return True
-                                  End Function)
-            OT.Tecla(f.TextBox4, "+"c)
-            Assert.Equal("ClienteMostrador", m.Abiertos.Single)
+        Using c As New Contestador()
+            c.Al(Of ClienteMostrador)(Sub(alta)
+                                          alta.TextBox4.Text = "GOMEZ"
+                                          alta.TextBox5.Text = "LUIS"
+                                          alta.cmdAceptar.PerformClick()
+                                      End Sub)
+            Teclear(f.TextBox4, "+"c)
+            Assert.Equal(1, c.Textos.Count)
         End Using
         Assert.Equal(numero, f.TextBox4.Text)
         Assert.Equal("GOMEZ LUIS", f.Label18.Text)
-        Assert.Equal(CLng(OT.Escalar("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '" & numero & "'")), CLng(f.TextBox4.Tag))
+        Assert.Equal(CLng(Sql("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '" & numero & "'")), CLng(f.TextBox4.Tag))
         f.Close()
     End Sub
 
@@ -160,20 +158,16 @@ Public Class OrdenTrabajoTest
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajo)()
         End Using
-        OT.Tecla(f, Keys.F3)
+        Pulsar(f, Keys.F3)
         Assert.Equal("Primero debe grabar esta Orden de Trabajo", MDI.WinPopup1.WinPopupMensaje)
         f.Close()
         f = OT.Grabada("F3 " & Now.Ticks)
         Dim numeros As New List(Of String)
-        Using m As New OT.Modales(Function(d As Form)
-                                      If TypeOf d Is OrdenTrabajoSolucion Then numeros.Add(CType(d, OrdenTrabajoSolucion).Label16.Text)
-                                      If TypeOf d Is OrdenTrabajoManoObra Then numeros.Add(CType(d, OrdenTrabajoManoObra).Label16.Text)
-                                      d.DialogResult = DialogResult.Cancel
-                                      Return True
-                                  End Function)
-            OT.Tecla(f, Keys.F3)
-            OT.Tecla(f, Keys.F4)
-            Assert.Equal({"OrdenTrabajoSolucion", "OrdenTrabajoManoObra"}, m.Abiertos)
+        Using c As New Contestador()
+            c.Al(Of OrdenTrabajoSolucion)(Sub(d) numeros.Add(d.Label16.Text))
+            c.Al(Of OrdenTrabajoManoObra)(Sub(d) numeros.Add(d.Label16.Text))
+            Pulsar(f, Keys.F3)
+            Pulsar(f, Keys.F4)
         End Using
         Assert.Equal({f.TextBoxNum16.Text, f.TextBoxNum16.Text}, numeros)
         f.Close()
@@ -214,7 +208,7 @@ Public Class OrdenTrabajoTest
             esperar("Ingrese el Técnico Asignado")
             OT.Escribir(f.TextBox12, "2")
             esperar("Ingrese el detalle de Orden de Trabajo")
-            OT.Tecla(f.TextBox6, ChrW(13))
+            Teclear(f.TextBox6, ChrW(13))
             Assert.Equal(0, c.Textos.Count)
         End Using
         f.Close()
@@ -222,7 +216,7 @@ Public Class OrdenTrabajoTest
 
     <Fact>
     Public Sub LaRecepcionLlenaTecnicoClienteYVehiculoYControlaElServicio()
-        OT.Escalar("DELETE FROM OTRECEPCIONDETALLE WHERE CODRECEPCION = 9320; DELETE FROM OTRECEPCION WHERE CODRECEPCION = 9320; " & _
+        Sql("DELETE FROM OTRECEPCIONDETALLE WHERE CODRECEPCION = 9320; DELETE FROM OTRECEPCION WHERE CODRECEPCION = 9320; " & _
                    "INSERT INTO OTRECEPCION (CODRECEPCION, CODEMPRESA, NUMRECEPCION, CODCLIENTE, CODCOMPROBANTE, CODSUCURSAL, CODTECNICO, CONTACTO, FECHARECEPCION, NROCHAPA, MARCAVEHICULO, TIPOVEHICULO, NROINYECTOR, NROTURBO, CHOFER, NROBOMBA) " & _
                    "VALUES (9320, 1, 9320, 2, 5, 1, 1, 'ANA', GETDATE(), 'ABC 123', 'TOYOTA', 'CAMION', 'I-1', 'T-1', 'PEDRO', 'B-1'); " & _
                    "INSERT INTO OTRECEPCIONDETALLE (CODRECEPCION, LINEA, CANTIDAD, CODTIPOSERVICIO, FALLA, OBSERVACION) VALUES (9320, 1, 1, 1, 'No arranca', 'Urgente')")
@@ -245,9 +239,9 @@ Public Class OrdenTrabajoTest
     Public Sub LaSerieSeControlaContraTallerYGarantia()
         Dim taller As OrdenTrabajo = OT.Grabada("Taller " & Now.Ticks, "SN-TALLER")
         taller.Close()
-        OT.Escalar("DELETE FROM VENTASGARANTIA WHERE SERIE IN ('SN-VENCIDA', 'SN-SINFIN')")
-        OT.Escalar("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE, FECINIGARANTIA, FECFINGARANTIA) VALUES (9301, 1, 1, 2, 'SN-VENCIDA', '20200101', '20200601')")
-        OT.Escalar("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE) VALUES (9302, 1, 1, 2, 'SN-SINFIN')")
+        Sql("DELETE FROM VENTASGARANTIA WHERE SERIE IN ('SN-VENCIDA', 'SN-SINFIN')")
+        Sql("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE, FECINIGARANTIA, FECFINGARANTIA) VALUES (9301, 1, 1, 2, 'SN-VENCIDA', '20200101', '20200601')")
+        Sql("INSERT INTO VENTASGARANTIA (CODVTAGARANTIA, CODEMPRESA, CODPRODUCTO, CODCLIENTEFINAL, SERIE) VALUES (9302, 1, 1, 2, 'SN-SINFIN')")
         Dim f As OrdenTrabajo
         Using c As New Contestador(DialogResult.Yes)
             f = Sesion.Abrir(Of OrdenTrabajo)()
@@ -269,51 +263,38 @@ Public Class OrdenTrabajoTest
 End Class
 
 ''' <summary>Lo que comparten las pruebas de la familia de órdenes de trabajo.</summary>
-Friend Module OT
-
-    Public Function Escalar(ByVal sql As String) As Object
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Return New SqlCommand(sql, cn).ExecuteScalar()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Function
+Friend NotInheritable Class OT
 
     ''' <summary>
     ''' Un repuesto propio (REP9310, 50000 en la lista 1) con un IVA cuyo número es su porcentaje
     ''' ('10'), como lo muestra y lo graba la pantalla de solución.
     ''' </summary>
-    Public Sub Repuesto()
-        If CInt(Escalar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODPRODUCTO = 9310")) > 0 Then Exit Sub
-        Escalar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD) VALUES (9310, 1, '10', 'IVA 10 %', 10, 1.1, 0); " & _
-                "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9310, 1, 'REP9310', 'REPUESTO 9310', 1, 9310, 1, 1, 0); " & _
-                "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9310, 1, 1, 1, 1, 1, 50000)")
+    Public Shared Sub Repuesto()
+        If CInt(Sql("SELECT COUNT(*) FROM PRODUCTOS WHERE CODPRODUCTO = 9310")) > 0 Then Exit Sub
+        Sql("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD) VALUES (9310, 1, '10', 'IVA 10 %', 10, 1.1, 0); " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9310, 1, 'REP9310', 'REPUESTO 9310', 1, 9310, 1, 1, 0); " & _
+            "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9310, 1, 1, 1, 1, 1, 50000)")
     End Sub
 
-    ''' <summary>Como al dejar el campo: el código lo valida.</summary>
-    Public Sub Validar(ByVal c As Control)
-        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Un carácter escrito en el campo.</summary>
-    Public Sub Tecla(ByVal c As Control, ByVal k As Char)
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
-    End Sub
-
-    ''' <summary>Una tecla de función sobre el formulario.</summary>
-    Public Sub Tecla(ByVal c As Control, ByVal k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
-    End Sub
-
-    Public Sub Escribir(ByVal c As Control, ByVal texto As String)
+    ''' <summary>Escribe en el campo y lo deja, como con Tab: el código lo valida.</summary>
+    Public Shared Sub Escribir(ByVal c As Control, ByVal texto As String)
         c.Text = texto
         Validar(c)
     End Sub
 
+    ''' <summary>En la grilla de búsqueda elige la fila cuyo número o descripción empieza con el texto dado.</summary>
+    Public Shared Sub Elegir(ByVal b As BuscadoresGrilla, ByVal texto As String)
+        For Each fila As DataGridViewRow In b.dgBuscar.Rows
+            If CStr(fila.Cells("NUMERO").Value).StartsWith(texto) OrElse CStr(fila.Cells("DESCRIPCION").Value).StartsWith(texto) Then
+                b.dgBuscar.CurrentCell = fila.Cells("NUMERO")
+                b.cmdAceptar.PerformClick()
+                Exit Sub
+            End If
+        Next
+    End Sub
+
     ''' <summary>Las filas de la primera tabla del informe que muestra el visor.</summary>
-    Public Function Filas(ByVal v As VerInformes) As DataRowCollection
+    Public Shared Function Filas(ByVal v As VerInformes) As DataRowCollection
         Dim pestanas As TabControl = CType(v.MyCrystalReportViewer1.Controls(0), TabControl)
         Return CType(CType(pestanas.TabPages(0).Controls(0), DataGridView).DataSource, DataTable).Rows
     End Function
@@ -322,7 +303,7 @@ Friend Module OT
     ''' Una orden nueva grabada desde el formulario como la carga el usuario: sucursal 1, tipo OT,
     ''' técnico 1, cliente 2, servicio 1, prometida mañana a las 10, técnico asignado 2 y una línea.
     ''' </summary>
-    Public Function Grabada(ByVal problema As String, Optional ByVal serie As String = "") As OrdenTrabajo
+    Public Shared Function Grabada(ByVal problema As String, Optional ByVal serie As String = "") As OrdenTrabajo
         Dim f As OrdenTrabajo
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajo)()
@@ -337,96 +318,21 @@ Friend Module OT
             f.DateTimePicker2.Value = Now.Date.AddHours(10)
             Escribir(f.TextBox12, "2")
             f.TextBox6.Text = problema
-            Tecla(f.TextBox6, ChrW(13))
+            Teclear(f.TextBox6, ChrW(13))
             f.cmdGrabar.PerformClick()
-            Assert.Equal(0, c.Textos.Count)
+            Assert.True(c.Textos.Count = 0, String.Join(" / ", c.Textos))
         End Using
         Return f
     End Function
 
-    ''' <summary>
-    ''' Mientras dura, contesta cada ventana modal con la función dada (las que no atiende, y las que
-    ''' se abren mientras atiende una, con Cancel) y guarda sus nombres o los textos de los MsgBox.
-    ''' </summary>
-    Public Class Modales
-        Implements IDisposable
-        Public ReadOnly Abiertos As New List(Of String)
-        Private ReadOnly funcion As Func(Of Form, Boolean)
-        Private atendiendo As Form
-        Private WithEvents reloj As New Timer With {.Interval = 30}
-
-        Public Sub New(ByVal atender As Func(Of Form, Boolean))
-            funcion = atender
-            reloj.Start()
-        End Sub
-
-        Protected Overridable Function Atender(ByVal d As Form) As Boolean
-            Return funcion(d)
-        End Function
-
-        Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None AndAlso Not f Is atendiendo Then
-                    Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Abiertos.Add(If(texto Is Nothing, f.Name, CStr(texto.GetValue(f))))
-                    If Not atendiendo Is Nothing Then
-                        f.DialogResult = DialogResult.Cancel
-                    Else
-                        atendiendo = f
-                        If Not Atender(f) Then f.DialogResult = DialogResult.Cancel
-                        atendiendo = Nothing
-                    End If
-                    Exit For
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            reloj.Stop()
-            reloj.Dispose()
-        End Sub
-    End Class
-
-    ''' <summary>Elige en la grilla de búsqueda la fila cuyo número o descripción empieza con el texto dado.</summary>
-    Public Class Buscador
-        Inherits Modales
-        Private ReadOnly texto As String
-        Private intentos As Integer
-
-        Public Sub New(ByVal texto As String)
-            MyBase.New(Nothing)
-            Me.texto = texto
-        End Sub
-
-        Protected Overrides Function Atender(ByVal d As Form) As Boolean
-            If Elegir(d, texto) Then Return True
-            ' La grilla puede llenarse después de mostrarse: se vuelve a mirar en los ticks siguientes.
-            intentos += 1
-            Return TypeOf d Is BuscadoresGrilla AndAlso intentos < 30
-        End Function
-
-        Public Shared Function Elegir(ByVal d As Form, ByVal texto As String) As Boolean
-            Dim b As BuscadoresGrilla = TryCast(d, BuscadoresGrilla)
-            If b Is Nothing Then Return False
-            For Each fila As DataGridViewRow In b.dgBuscar.Rows
-                If CStr(fila.Cells("NUMERO").Value).StartsWith(texto) OrElse CStr(fila.Cells("DESCRIPCION").Value).StartsWith(texto) Then
-                    b.dgBuscar.CurrentCell = fila.Cells("NUMERO")
-                    b.cmdAceptar.PerformClick()
-                    Return True
-                End If
-            Next
-            Return False
-        End Function
-    End Class
-
     ''' <summary>Cuántos PDF dejó la impresora PDF en ~/PDF.</summary>
-    Public Function Pdfs() As Integer
+    Public Shared Function Pdfs() As Integer
         Dim carpeta As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Return If(IO.Directory.Exists(carpeta), IO.Directory.GetFiles(carpeta, "*.pdf").Length, 0)
     End Function
 
     ''' <summary>Espera (hasta 30 s) a que la impresora PDF deje un archivo más.</summary>
-    Public Sub EsperarPdf(ByVal antes As Integer)
+    Public Shared Sub EsperarPdf(ByVal antes As Integer)
         Dim hasta As Date = Now.AddSeconds(30)
         Do While Pdfs() <= antes AndAlso Now < hasta
             Threading.Thread.Sleep(200)
@@ -434,4 +340,4 @@ Friend Module OT
         Assert.True(Pdfs() > antes, "La impresora PDF no dejó ningún archivo")
     End Sub
 
-End Module
+End Class
