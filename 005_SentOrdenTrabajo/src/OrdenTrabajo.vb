@@ -79,14 +79,14 @@ Public Class OrdenTrabajo
                   "INSERT INTO OTCABECERA(CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, " & vbCrLf & _
                   "NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, CODUSUARIO, " & vbCrLf & _
                   "CODEMPRESA, FECGRA, TOTALOT, FECHARECEPCION, HORARECEPCION, FECHAPROMETIDO, HORAPROMETIDO, " & vbCrLf & _
-                  "CODPRODUCTO, CODTECNICOASIGNADO, AVISADO, CODRECEPCION, FECHAAUTORI) " & vbCrLf & _
+                  "CODPRODUCTO, CODTIPOSERVICIO, CODTECNICOASIGNADO, AVISADO, CODRECEPCION) " & vbCrLf & _
                   "VALUES(@CODIGO, " & codSucursal & ", " & codComprobante & ", " & codTecnico & ", " & vbCrLf & _
                   codCliente & ", @NUMEROCOMPROBANTE, @FECHAMOVIMIENTO, @FECHAPROCESO, " & vbCrLf & _
                   "@MARCA, @MODELO, @ESN, " & vbCrLf & _
                   "@OBSERVACION, " & garantia & ", " & codUsuario & ", " & vbCrLf & _
                   codEmpresa & ", GETDATE(), 0, @FECHARECEPCION, " & vbCrLf & _
                   "@HORARECEPCION, @FECHAPROMETIDO, @HORAPROMETIDO, " & vbCrLf & _
-                  codProducto & ", " & codTecnicoAsignado & ", " & avisado & ", @CODRECEPCION, GETDATE()) " & vbCrLf & _
+                  codProducto & ", " & codProducto & ", " & codTecnicoAsignado & ", " & avisado & ", @CODRECEPCION) " & vbCrLf & _
                   "UPDATE DETPC SET ULTIMO =  @NUMEROCOMPROBANTE " & vbCrLf & _
                   "WHERE IP = @IP AND CODEMPRESA = " & codEmpresa & " " & vbCrLf & _
                   "AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = " & codComprobante & " " & vbCrLf & _
@@ -192,7 +192,7 @@ Public Class OrdenTrabajo
                   "HORARECEPCION = @HORARECEPCION, " & _
                   "FECHAPROMETIDO = @FECHAPROMETIDO, " & _
                   "HORAPROMETIDO = @HORAPROMETIDO, " & _
-                  "CODPRODUCTO = " & codProducto & ", " & _
+                  "CODPRODUCTO = " & codProducto & ", CODTIPOSERVICIO = " & codProducto & ", " & _
                   "CODTECNICOASIGNADO = " & codTecnicoAsignado & ", " & _
                   "AVISADO = " & avisado & ", " & _
                   "CODRECEPCION = @CODRECEPCION " & _
@@ -547,7 +547,7 @@ Public Class OrdenTrabajo
 
                 sql = sql & "INSERT INTO OTMANOOBRA(CODDETALLE, CODOT, CODTECNICO, " & _
                             "DESCRIPCION, HORASTRAB, IMPORTE, FECHAMOV, ESTADO, CODUSUARIO, " & _
-                            "CODEMPRESA, FECGRA) VALUES(" & (i + 1) & ", " & codigo & ", " & codTecnico & ", " & _
+                            "CODEMPRESA, FECGRA) VALUES(" & (i + 1) & ", " & codigo & ", " & detalle.Rows(i).Item("CODTECNICO") & ", " & _
                             "@DESCRIPCION" & i & ", @HORA" & i & ", " & _
                             "@IMPORTE" & i & ", " & "@FECHA" & i & ", " & estado & ", " & _
                             "" & codUsuario & ", " & codEmpresa & ", GETDATE())" & vbCrLf
