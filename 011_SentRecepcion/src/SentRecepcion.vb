@@ -136,11 +136,11 @@ Public Class SentRecepcion
                       "INSERT INTO OTCABECERA(CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, " + vbCrLf + _
                       "NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, OBSERVACION, ESTADO, CODUSUARIO, " + vbCrLf + _
                       "CODEMPRESA, FECGRA, TOTALOT, FECHARECEPCION, HORARECEPCION," + vbCrLf + _
-                      "CODTIPOSERVICIO, AVISADO, CODRECEPCION, FECHAAUTORI, USUAUTORI, LINEARECEPCION) " + vbCrLf + _
+                      "CODTIPOSERVICIO, AVISADO, CODRECEPCION, LINEARECEPCION) " + vbCrLf + _
                       "VALUES(@CODIGO," & codSucursal & ",(SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO LIKE 'OT')," & codTecnico & ",  " & codCliente & "," + vbCrLf + _
                       "@NUMEROCOMPROBANTE,@FECHARECEPCION,@FECHARECEPCION,@MARCAVEHICULO, @OBSERVACION,0," & codUsuario & ", " & vbCrLf & _
                       "" & codEmpresa & ", GETDATE(),0,@FECHARECEPCION,CONVERT(TIME, GETDATE()) ," & vbCrLf & _
-                      "@CODTIPOSERVICIO,0, " & codigo & ", GETDATE(), " & codUsuario & ", " & i + 1 & ") " & vbCrLf & _
+                      "@CODTIPOSERVICIO,0, " & codigo & ", " & i + 1 & ") " & vbCrLf & _
                       "UPDATE DETPC SET ULTIMO =  @NUMEROCOMPROBANTE " & vbCrLf & _
                       "WHERE IP = @IP AND CODEMPRESA = " & codEmpresa & "  " & vbCrLf & _
                       "AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO LIKE 'OT') AND ISNULL(ULTIMO, 0) < @NUMEROCOMPROBANTE " & vbCrLf & _
