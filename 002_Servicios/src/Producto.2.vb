@@ -280,7 +280,7 @@ Partial Public Class Producto
             frmMsg.ShowDialog()
             ' Deletion happens only on an explicit Yes in the confirmation dialog.
             If frmMsg.DialogResult = DialogResult.Yes Then
-                If sentProducto.Eliminar(Val(TextBox1.Tag), TextBox2.Text, TextBox1.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, UsuCodigo, EmpCodigo) = True Then
+                If sentProducto.Eliminar(Val(TextBox1.Tag), TextBox1.Text, TextBox3.Text, TextBox2.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, UsuCodigo, EmpCodigo) = True Then
                     Limpiar()
                     CargarDatos = True
                     VerificarDatos()
@@ -343,9 +343,10 @@ Partial Public Class Producto
 #Region " BUSCAR "
 
     Private Sub Buscar()
-        ' Index 0 searches all products. Indexes 1 to 3 filter by family, line or rubro using
-        ' filtro, and each filter text ends at "CODEMPRESA =" without a value. With no selection
-        ' (index -1) no search runs, but the key check below still reads Campo_clave_tablas.
+        ' Index 0 searches all products. Indexes 1 to 6 filter by family, line, rubro, category,
+        ' subcategory or brand using filtro, and each filter text ends at "CODEMPRESA =" without a
+        ' value. With no selection (index -1) no search runs, but the key check below still reads
+        ' Campo_clave_tablas.
         Select Case CInt(FlatComboBox1.SelectedIndex)
             Case 0
                 MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
@@ -355,6 +356,12 @@ Partial Public Class Producto
                 MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "CODLINEA = " & filtro & " AND CODEMPRESA =", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
             Case 3
                 MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "CODRUBRO = " & filtro & " AND CODEMPRESA =", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
+            Case 4
+                MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "CODCATEGORIA = " & filtro & " AND CODEMPRESA =", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
+            Case 5
+                MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "CODSUBCATEGORIA = " & filtro & " AND CODEMPRESA =", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
+            Case 6
+                MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "CODMARCA = " & filtro & " AND CODEMPRESA =", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
 
         End Select
 

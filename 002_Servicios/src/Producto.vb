@@ -675,10 +675,11 @@ Partial Public Class Producto
         Me.TextBox2.Focus()
         Try
             ' Salva la imagen en disco
+            direccionImagen = ""
             If PictureBox1.Image IsNot Nothing Then
-                ' The file is named after the product code. Its path is kept in direccionTemporal
-                ' so _Closing and VerificarDatos can delete it later.
-                direccionImagen = "C:\WINDOWS\Temp\" & TextBox1.Text & ".jpg"
+                ' The file is named after the product code, in the system's temp folder. Its path
+                ' is kept in direccionTemporal so _Closing and VerificarDatos can delete it later.
+                direccionImagen = IO.Path.GetTempPath() & TextBox1.Text & ".jpg"
                 direccionTemporal = direccionImagen
                 PictureBox1.Image.Save(direccionImagen)
             End If

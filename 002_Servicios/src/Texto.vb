@@ -72,8 +72,8 @@ Public Class Texto
             .Title = "Exportar como..."
             .Filter = "Archivos de Texto Enriquecido(*.rtf)|*.rtf|Archivos de Microsoft Word(*.doc)|*.doc|Archivos de Texto(*.txt)|*.txt"
             If .ShowDialog() = DialogResult.OK Then
-                ' Content is written as RTF whichever filter or extension is chosen.
-                RichTextBox1.SaveFile(.FileName, RichTextBoxStreamType.RichText)
+                ' The text filter (3) writes plain text; the RTF and Word filters write RTF.
+                RichTextBox1.SaveFile(.FileName, IIf(.FilterIndex = 3, RichTextBoxStreamType.PlainText, RichTextBoxStreamType.RichText))
             End If
         End With
     End Sub

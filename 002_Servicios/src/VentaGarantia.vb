@@ -83,18 +83,18 @@ Public Class VentaGarantia
         Dim nodo As Xml.XmlNode
         For Each nodo In DocXML("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantia" Then
                     If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajoColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor1" Then
                     Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajoColor2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor2" Then
                     Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
@@ -112,7 +112,7 @@ Public Class VentaGarantia
         Dim nodo As Xml.XmlNode
         For Each nodo In DocXML("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantia" Then
                     If Me.WindowState = FormWindowState.Maximized Then
                         nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
@@ -120,10 +120,10 @@ Public Class VentaGarantia
                     End If
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajoColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenTrabajoColor2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor2" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
@@ -139,7 +139,7 @@ Public Class VentaGarantia
     End Sub
 
     Private Sub HabilitarBotones()
-        cmdNuevo.Enabled = False
+        cmdNuevo.Enabled = True
         cmdModificar.Enabled = True
         cmdGrabar.Enabled = False
         cmdCancelar.Enabled = False
@@ -246,7 +246,7 @@ Public Class VentaGarantia
         Label3.Text = desProducto
         TextBox5.Tag = codCliente : TextBox5.Text = numCliente
         Label11.Text = desCliente
-        lblMayorista.Text = mayorista
+        lblMayorista.Tag = mayorista
         If mayorista > 0 Then
             lblMayorista.Text = "MAYORISTA"
         Else
@@ -414,7 +414,7 @@ Public Class VentaGarantia
             frmMsg.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
             frmMsg.ShowDialog()
             If frmMsg.DialogResult = DialogResult.Yes Then
-                If sentVentasGarantia.Eliminar(Val(TextBox1.Tag), TextBox2.Tag, TextBox3.Tag, UsuCodigo, EmpCodigo) Then
+                If sentVentasGarantia.Eliminar(Val(TextBox1.Tag), 0, Val(TextBox2.Tag), UsuCodigo, EmpCodigo) Then
                     Call Limpiar()
                     CargarDatos = True
                     VerificarDatos()

@@ -273,7 +273,7 @@ Public Class sentVentasGarantia
 
         sql = ""
         ' Style 103 renders dates as dd/mm/yyyy. A missing warranty date comes back as '' and a
-        ' missing client or sale code comes back as 0.
+        ' missing client, sale code or wholesaler flag comes back as 0.
         sql = "SELECT VG.CODVTAGARANTIA, ISNULL(VG.CODVENTA, 0) AS CODVENTA, " & _
               "RTRIM(V.NUMVENTA) AS NUMVENTA, CONVERT(VARCHAR(10), V.FECHAVENTA, 103) AS FECHAVENTA, " & _
               "VG.CODPRODUCTO, RTRIM(P.CODIGOBARRA) AS CODIGOBARRA, RTRIM(P.DESPRODUCTO) AS DESPRODUCTO," & _
@@ -282,7 +282,7 @@ Public Class sentVentasGarantia
               "ISNULL(CONVERT(VARCHAR(10), VG.FECINIGARANTIA, 103), '') AS FECINIGARANTIA, " & _
               "ISNULL(CONVERT(VARCHAR(10), VG.FECFINGARANTIA, 103), '') AS FECFINGARANTIA, " & _
               "ISNULL(VG.CODCLIENTEMAYORISTA, 0) AS CODCLIENTEMAYORISTA, ISNULL(VG.CODCLIENTEFINAL, 0) AS CODCLIENTEFINAL, " & _
-              "RTRIM(C.NUMCLIENTE) AS NUMCLIENTE, C.MAYORISTA, RTRIM(C.APELLIDO) + ' ' + RTRIM(C.NOMBRE) AS DESCLIENTE " & _
+              "RTRIM(C.NUMCLIENTE) AS NUMCLIENTE, ISNULL(C.MAYORISTA, 0) AS MAYORISTA, RTRIM(C.APELLIDO) + ' ' + RTRIM(C.NOMBRE) AS DESCLIENTE " & _
               "FROM VENTASGARANTIA VG " & _
               "INNER JOIN  PRODUCTOS P ON VG.CODPRODUCTO = P.CODPRODUCTO " & _
               "LEFT OUTER JOIN CLIENTES C ON VG.CODCLIENTEFINAL = C.CODCLIENTE " & _

@@ -546,7 +546,8 @@ Public Class Producto
         sql = ""
 
         ' Here codigo is a company code. It is not a product code. filtro picks the extra column
-        ' that codigo_Filtro is compared with: 0 none, 1 family, 2 line, 3 section.
+        ' that codigo_Filtro is compared with: 0 none, 1 family, 2 line, 3 section, 4 category,
+        ' 5 subcategory, 6 brand.
         Select Case filtro
             Case 0
                 sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & ""
@@ -556,6 +557,12 @@ Public Class Producto
                 sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & " AND CODLINEA = " & codigo_Filtro
             Case 3
                 sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & " AND CODRUBRO = " & codigo_Filtro
+            Case 4
+                sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & " AND CODCATEGORIA = " & codigo_Filtro
+            Case 5
+                sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & " AND CODSUBCATEGORIA = " & codigo_Filtro
+            Case 6
+                sql = "SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODEMPRESA = " & codigo & " AND CODMARCA = " & codigo_Filtro
 
         End Select
 

@@ -9,11 +9,12 @@ Public Class Funcion
 
 #Region "Consulta General"
     ' Ejecuta la consulta con @VALOR y devuelve la primera fila como arreglo (Nothing si no hay).
+    ' El texto "NULL" que pasan algunos llamadores como literal SQL va como NULL (no hay fila).
     Private Function PrimeraFila(ByVal sql As String, Optional ByVal valor As Object = Nothing) As Object()
         Dim sqlc As SqlConnection = ser.Abrir()
         Try
             Dim cmd As New SqlCommand(sql, sqlc)
-            cmd.Parameters.AddWithValue("@VALOR", If(valor Is Nothing, DBNull.Value, valor))
+            cmd.Parameters.AddWithValue("@VALOR", If(valor Is Nothing OrElse "NULL".Equals(valor), DBNull.Value, valor))
             Dim dr As SqlDataReader = cmd.ExecuteReader()
             Try
                 If Not dr.Read() Then Return Nothing
