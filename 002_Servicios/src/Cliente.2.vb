@@ -9,8 +9,8 @@ Imports Reportes
 Partial Public Class Cliente
    Inherits System.Windows.Forms.Form
 
-   Dim sentCliente As SentClientes.Clientes
-   Dim sentFuncion As Funcion.Funcion
+   Dim sentCliente As New SentClientes.Clientes
+   Dim sentFuncion As New Funcion.Funcion
 
    Dim dtZona As DataTable
    Dim dtContacto As DataTable
@@ -164,7 +164,7 @@ Partial Public Class Cliente
       Principal.Mensaje(Fecha1.Mensaje)
    End Sub
    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha2.Validated
-      Principal.Mensaje(Fecha1.Mensaje)
+      Principal.Mensaje(Fecha2.Mensaje)
    End Sub
    Private Sub TextBox19_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox19.Validated
       ' Each dependent-code check gets the save button, the code box and its description label,
