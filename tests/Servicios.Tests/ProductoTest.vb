@@ -1,49 +1,19 @@
 Imports Xunit
 Imports Servicios
-Imports System.Data.SqlClient
-Imports System.Reflection
 
 ''' <summary>
-''' Lo que usan las pruebas de Producto, VentaGarantia y Texto: teclas y validaciones como las
-''' produce el usuario, consultas a la base, y quien elige en las búsquedas y en el visor de imagen.
+''' Lo que usan las pruebas de Producto, VentaGarantia y Texto: escribir en un control, borrar el
+''' aviso de Principal.Mensaje, valores únicos y la fila que se elige en una búsqueda.
 ''' </summary>
 Friend Module PruebaProducto
 
-    ''' <summary>Levanta un evento protegido del control (OnKeyPress, OnValidated, ...).</summary>
-    Public Sub Levantar(ByVal control As Control, ByVal metodo As String, ByVal e As EventArgs)
-        control.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(control, New Object() {e})
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Tecla(ByVal control As Control, ByVal c As Char)
-        Levantar(control, "OnKeyPress", New KeyPressEventArgs(c))
-    End Sub
-
     ''' <summary>Escribe el texto y deja el control, como al pasar al siguiente.</summary>
-    Public Sub Escribir(ByVal control As Control, ByVal texto As String)
+    Public Sub Poner(ByVal control As Control, ByVal texto As String)
         control.Text = texto
-        Levantar(control, "OnValidated", EventArgs.Empty)
+        Validar(control)
     End Sub
 
-    Public Function Escalar(ByVal sql As String, ByVal ParamArray valores() As Object) As Object
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Dim cmd As New SqlCommand(sql, cn)
-            For i As Integer = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@P" & i, valores(i))
-            Next
-            Return cmd.ExecuteScalar()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Function
-
-    ''' <summary>El último aviso de Principal.Mensaje; LimpiarAviso lo borra antes de actuar.</summary>
-    Public Function Aviso() As String
-        Return MDI.WinPopup1.WinPopupMensaje
-    End Function
-
+    ''' <summary>Borra el último aviso de Principal.Mensaje (Aviso) antes de actuar.</summary>
     Public Sub LimpiarAviso()
         MDI.WinPopup1.WinPopupMensaje = ""
     End Sub
@@ -52,84 +22,17 @@ Friend Module PruebaProducto
         Return prefijo & DateTime.Now.Ticks.ToString().Substring(6)
     End Function
 
+    ''' <summary>En una búsqueda, busca por código el número dado, elige su fila y acepta.</summary>
+    Public Sub ElegirFila(ByVal b As BuscadoresGrilla, ByVal numero As String)
+        b.opCodigo.Checked = True
+        b.TxtBuscar.Text = numero
+        For Each fila As DataGridViewRow In b.dgBuscar.Rows
+            If CStr(fila.Cells("NUMERO").Value).Trim = numero Then b.dgBuscar.CurrentCell = fila.Cells("NUMERO")
+        Next
+        b.cmdAceptar.PerformClick()
+    End Sub
+
 End Module
-
-''' <summary>
-''' Mientras dura, contesta las ventanas modales: en una búsqueda (BuscadoresGrilla, BuscadorF9)
-''' elige la fila del número que sigue en la cola; en el visor Imagen abre el archivo Archivo,
-''' le aplica Brillo y Contorno y acepta; en el diálogo de archivos Dialogo elige Archivo con el filtro
-''' Filtro; cualquier otra ventana se cierra con la respuesta dada.
-''' </summary>
-Friend Class ElectorBusqueda
-    Implements IDisposable
-
-    Public ReadOnly Titulos As New List(Of String)
-    Public ReadOnly Columnas As New List(Of String)
-    Public Archivo As String
-    Public Dialogo As FileDialog
-    Public Filtro As Integer = 1
-    Private ReadOnly numeros As New Queue(Of String)
-    Private ReadOnly respuesta As DialogResult
-    Private WithEvents reloj As New Timer With {.Interval = 30}
-
-    Public Sub New(ByVal respuesta As DialogResult, ByVal ParamArray numeros() As String)
-        Me.respuesta = respuesta
-        For Each n As String In numeros
-            Me.numeros.Enqueue(n)
-        Next
-        reloj.Start()
-    End Sub
-
-    Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            ' El formulario de un diálogo de archivos se vuelve a usar y guarda la respuesta anterior.
-            If f.Modal AndAlso f.Visible AndAlso (f.DialogResult = DialogResult.None OrElse f.GetType().Name = "DialogForm") Then
-                Titulos.Add(f.Text)
-                If TypeOf f Is BuscadoresGrilla Then
-                    Dim b As BuscadoresGrilla = DirectCast(f, BuscadoresGrilla)
-                    Columnas.Clear()
-                    For Each c As DataGridViewColumn In b.dgBuscar.Columns
-                        If c.Visible Then Columnas.Add(c.HeaderText)
-                    Next
-                    Dim numero As String = If(numeros.Count > 0, numeros.Dequeue(), "")
-                    b.opCodigo.Checked = True
-                    b.TxtBuscar.Text = numero
-                    For Each fila As DataGridViewRow In b.dgBuscar.Rows
-                        If CStr(fila.Cells("NUMERO").Value).Trim = numero Then b.dgBuscar.CurrentCell = fila.Cells("NUMERO")
-                    Next
-                    b.cmdAceptar.PerformClick()
-                    If b.DialogResult = DialogResult.None Then b.DialogResult = DialogResult.Cancel
-                ElseIf TypeOf f Is Imagen Then
-                    ' Lo que hace Abrir con el archivo elegido en su diálogo.
-                    Dim v As Imagen = DirectCast(f, Imagen)
-                    v.PictureBox1.Image = Image.FromFile(Archivo)
-                    v.direccionImagen = Archivo
-                    Imagenes.iAnterior = v.PictureBox1.Image
-                    v.TrackBar1.Value = 5
-                    Levantar(v.TrackBar1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-                    v.cmdContorno.PerformClick()
-                    v.cmdAceptar.PerformClick()
-                ElseIf Dialogo IsNot Nothing AndAlso f.GetType().Name = "DialogForm" Then
-                    ' El diálogo de archivos de Mono: el archivo y el tipo elegidos y la respuesta (sin
-                    ' la marca, al cerrarse sin su botón la volvería Cancel).
-                    Dialogo.FileName = Archivo
-                    Dialogo.FilterIndex = Filtro
-                    GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Dialogo, True)
-                    f.DialogResult = respuesta
-                Else
-                    f.DialogResult = respuesta
-                End If
-                Exit For
-            End If
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        reloj.Stop()
-        reloj.Dispose()
-    End Sub
-
-End Class
 
 Public Class ProductoTest
 
@@ -141,21 +44,21 @@ Public Class ProductoTest
 
     ''' <summary>Llena los datos obligatorios de un producto nuevo escribiendo los códigos.</summary>
     Private Shared Sub LlenarObligatorios(ByVal f As Producto, ByVal barra As String)
-        Escribir(f.TextBox1, barra)
-        Escribir(f.TextBox2, "PRODUCTO " & barra)
-        Escribir(f.TextBox19, "1")
-        Escribir(f.TextBox4, "1")
-        Escribir(f.TextBox5, "1")
-        Escribir(f.TextBox6, "1")
-        Escribir(f.TextBox11, "1")
-        Escribir(f.TextBox13, "1")
-        Escribir(f.TextBox14, "1")
-        Escribir(f.TextBox8, "UN")
-        Escribir(f.TextBox9, "1")
-        Escribir(f.TextBox10, "IVA10")
-        Escribir(f.Fecha1, "01/12/2026")
-        Escribir(f.TextBox17, "0")
-        Escribir(f.TextBox12, "GS")
+        Poner(f.TextBox1, barra)
+        Poner(f.TextBox2, "PRODUCTO " & barra)
+        Poner(f.TextBox19, "1")
+        Poner(f.TextBox4, "1")
+        Poner(f.TextBox5, "1")
+        Poner(f.TextBox6, "1")
+        Poner(f.TextBox11, "1")
+        Poner(f.TextBox13, "1")
+        Poner(f.TextBox14, "1")
+        Poner(f.TextBox8, "UN")
+        Poner(f.TextBox9, "1")
+        Poner(f.TextBox10, "IVA10")
+        Poner(f.Fecha1, "01/12/2026")
+        Poner(f.TextBox17, "0")
+        Poner(f.TextBox12, "GS")
     End Sub
 
     Private Shared Function ImagenDePrueba() As String
@@ -175,19 +78,32 @@ Public Class ProductoTest
         f.cmdNuevo.PerformClick()
         LlenarObligatorios(f, barra)
         If conImagen Then
-            Using b As New ElectorBusqueda(DialogResult.OK) With {.Archivo = ImagenDePrueba()}
-                Levantar(f.PictureBox1, "OnClick", EventArgs.Empty)
+            Dim ruta As String = ImagenDePrueba()
+            Using c As Contestador = (New Contestador()).Al(Of Imagen)(Sub(v) EditarImagen(v, ruta))
+                Cliquear(f.PictureBox1)
             End Using
         End If
         Using c As New Contestador()
             f.cmdGrabar.PerformClick()
         End Using
-        Return CLng(Escalar("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
+        Return CLng(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
     End Function
 
     Private Shared Function TieneImagen(ByVal cod As Long) As Boolean
-        Return Not IsDBNull(Escalar("SELECT IMAGEN FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod))
+        Return Not IsDBNull(Sql("SELECT IMAGEN FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod))
     End Function
+
+    ''' <summary>En el visor: abre el archivo (lo que hace Abrir con lo elegido en su diálogo), le sube el
+    ''' brillo, le marca el contorno y acepta.</summary>
+    Private Shared Sub EditarImagen(ByVal v As Imagen, ByVal ruta As String)
+        v.PictureBox1.Image = Image.FromFile(ruta)
+        v.direccionImagen = ruta
+        Imagenes.iAnterior = v.PictureBox1.Image
+        v.TrackBar1.Value = 5
+        Soltar(v.TrackBar1, Keys.Right)
+        v.cmdContorno.PerformClick()
+        v.cmdAceptar.PerformClick()
+    End Sub
 
     <Fact>
     Public Sub CreaUnProductoConBusquedasEImagen()
@@ -198,24 +114,24 @@ Public Class ProductoTest
         ' Proveedor y marca con la búsqueda del asterisco.
         f.TextBox19.Text = ""
         f.TextBox14.Text = ""
-        Using b As New ElectorBusqueda(DialogResult.OK, "1", "1")
-            Tecla(f.TextBox19, "*"c)
-            Tecla(f.TextBox14, "*"c)
-            Assert.Equal({"Buscar Proveedor", "Buscar Marca "}, b.Titulos.ToArray())
+        Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, "1")).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, "1"))
+            Teclear(f.TextBox19, "*"c)
+            Teclear(f.TextBox14, "*"c)
+            Assert.Equal({"Buscar Proveedor", "Buscar Marca "}, c.Textos.ToArray())
         End Using
         Assert.Equal("1", f.TextBox19.Text)
         Assert.Equal("PROVEEDOR GENERAL", f.Label74.Text)
         Assert.Equal("GENERICA", f.Label76.Text)
         ' Stock y costos.
         f.cmdStock.PerformClick()
-        Escribir(f.TxtMoneda1, "5")
-        Escribir(f.TxtMoneda2, "50")
+        Poner(f.TxtMoneda1, "5")
+        Poner(f.TxtMoneda2, "50")
         f.cmdCostos.PerformClick()
-        Escribir(f.TxtMoneda4, "1234")
+        Poner(f.TxtMoneda4, "1234")
         ' La imagen, con el visor.
         Dim ruta As String = ImagenDePrueba()
-        Using b As New ElectorBusqueda(DialogResult.OK) With {.Archivo = ruta}
-            Levantar(f.PictureBox1, "OnClick", EventArgs.Empty)
+        Using c As Contestador = (New Contestador()).Al(Of Imagen)(Sub(v) EditarImagen(v, ruta))
+            Cliquear(f.PictureBox1)
         End Using
         Assert.NotNull(f.PictureBox1.Image)
         LimpiarAviso()
@@ -224,11 +140,14 @@ Public Class ProductoTest
             Assert.Equal("", c.Ultimo)
         End Using
         Assert.Equal("Registro guardado correctamente", Aviso())
-        Dim cod As Object = Escalar("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra)
+        Dim cod As Object = Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra)
         Assert.NotNull(cod)
-        Assert.Equal(IO.File.ReadAllBytes(ruta), CType(Escalar("SELECT IMAGEN FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod), Byte()))
-        Assert.Equal(1234D, CDec(Escalar("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod)))
-        Assert.Equal(50D, CDec(Escalar("SELECT STOCKMAXIMO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod)))
+        Assert.Equal(IO.File.ReadAllBytes(ruta), CType(Sql("SELECT IMAGEN FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod), Byte()))
+        Assert.Equal(1234D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod)))
+        Assert.Equal(50D, CDec(Sql("SELECT STOCKMAXIMO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod)))
+        ' La lista vuelve a cargarse y queda en el producto nuevo, con su imagen.
+        Assert.Equal(barra, f.TextBox1.Text)
+        Assert.NotNull(f.PictureBox1.Image)
         f.Close()
     End Sub
 
@@ -238,7 +157,7 @@ Public Class ProductoTest
         Dim conImagen As String = Unico("PB"), sinImagen As String = Unico("PC")
         Dim a As Long = Crear(f, conImagen, True), b As Long = Crear(f, sinImagen, False)
         ' Escribir el código de barra en la consulta carga ese producto.
-        Escribir(f.TextBox1, conImagen)
+        Poner(f.TextBox1, conImagen)
         Assert.Equal(a, CLng(f.TextBox1.Tag))
         Assert.Equal("PRODUCTO " & conImagen, f.TextBox2.Text)
         f.cmdModificar.PerformClick()
@@ -251,11 +170,11 @@ Public Class ProductoTest
             Assert.Equal("", c.Ultimo)
         End Using
         Assert.Equal("Registro Modificado", Aviso())
-        Assert.Equal("MODIFICADO " & conImagen, Escalar("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", a))
+        Assert.Equal("MODIFICADO " & conImagen, Sql("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", a))
         ' La imagen que tenía se vuelve a grabar.
         Assert.True(TieneImagen(a))
         ' Modificar después otro producto sin imagen no le pasa la del anterior.
-        Escribir(f.TextBox1, sinImagen)
+        Poner(f.TextBox1, sinImagen)
         Assert.Equal(b, CLng(f.TextBox1.Tag))
         f.cmdModificar.PerformClick()
         LimpiarAviso()
@@ -283,20 +202,20 @@ Public Class ProductoTest
         Dim f As Producto = Abrir()
         Dim barra As String = Unico("PD")
         Dim cod As Long = Crear(f, barra, False)
-        Escribir(f.TextBox1, barra)
+        Poner(f.TextBox1, barra)
         LimpiarAviso()
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
             Assert.Equal("¿Está seguro de eliminar este registro?", c.Ultimo)
         End Using
         Assert.Equal("Registro Eliminado", Aviso())
-        Assert.Null(Escalar("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod))
+        Assert.Null(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODPRODUCTO = @P0", cod))
         ' La auditoría nombra cada dato con su rótulo.
         Dim ultima As String = "(SELECT MAX(CODAUDITORIA) FROM AUDITORIA WHERE MODULO = 'Producto' AND BAJA = 1)"
-        Assert.Equal("Codigo de Barra = " & barra & " Codigo Original =  ", Escalar("SELECT COMPROBANTE FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
-        Assert.EndsWith("Descripcion =  PRODUCTO " & barra & " ", CStr(Escalar("SELECT OBSERVACION FROM AUDITORIA WHERE CODAUDITORIA = " & ultima)))
+        Assert.Equal("Codigo de Barra = " & barra & " Codigo Original =  ", Sql("SELECT COMPROBANTE FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
+        Assert.EndsWith("Descripcion =  PRODUCTO " & barra & " ", CStr(Sql("SELECT OBSERVACION FROM AUDITORIA WHERE CODAUDITORIA = " & ultima)))
         ' REP001 tiene stock en la sucursal: la base no deja borrarlo. Con No no se intenta.
-        Escribir(f.TextBox1, "REP001")
+        Poner(f.TextBox1, "REP001")
         LimpiarAviso()
         Using c As New Contestador(DialogResult.No)
             f.cmdEliminar.PerformClick()
@@ -306,15 +225,15 @@ Public Class ProductoTest
             f.cmdEliminar.PerformClick()
         End Using
         Assert.Equal("Registro no fue Eliminado", Aviso())
-        Assert.NotNull(Escalar("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = 'REP001'"))
+        Assert.NotNull(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = 'REP001'"))
         f.Close()
     End Sub
 
     ''' <summary>Agrega una fila a una tabla de clasificación y devuelve su número.</summary>
     Private Shared Function NuevaClase(ByVal tabla As String, ByVal campo As String) As String
-        Dim cod As Long = CLng(Escalar("SELECT ISNULL(MAX(COD" & campo & "), 0) + 1 FROM " & tabla))
+        Dim cod As Long = CLng(Sql("SELECT ISNULL(MAX(COD" & campo & "), 0) + 1 FROM " & tabla))
         Dim num As String = Unico("C")
-        Escalar("INSERT INTO " & tabla & " (COD" & campo & ", CODEMPRESA, NUM" & campo & ", DES" & campo & ") VALUES (@P0, 1, @P1, @P2)", cod, num, "CLASE " & num)
+        Sql("INSERT INTO " & tabla & " (COD" & campo & ", CODEMPRESA, NUM" & campo & ", DES" & campo & ") VALUES (@P0, 1, @P1, @P2)", cod, num, "CLASE " & num)
         Return num
     End Function
 
@@ -328,16 +247,16 @@ Public Class ProductoTest
         For Each barra As String In barras
             f.cmdNuevo.PerformClick()
             LlenarObligatorios(f, barra)
-            Escribir(f.TextBox11, categoria)
-            Escribir(f.TextBox13, subcategoria)
-            Escribir(f.TextBox14, marca)
+            Poner(f.TextBox11, categoria)
+            Poner(f.TextBox13, subcategoria)
+            Poner(f.TextBox14, marca)
             Using c As New Contestador()
                 f.cmdGrabar.PerformClick()
             End Using
         Next
         ' Filtro por categoría, subcategoría y marca: la lista son los dos productos nuevos.
         For Each filtro As Object() In {New Object() {4, categoria}, New Object() {5, subcategoria}, New Object() {6, marca}}
-            Using b As New ElectorBusqueda(DialogResult.OK, CStr(filtro(1)), barras(1))
+            Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, CStr(filtro(1)))).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, barras(1)))
                 f.FlatComboBox1.SelectedIndex = CInt(filtro(0))
                 Assert.Equal(barras(0), f.TextBox1.Text)
                 f.cmdSiguiente.PerformClick()
@@ -351,7 +270,7 @@ Public Class ProductoTest
                 Assert.Equal(barras(0), f.TextBox1.Text)
                 ' Buscar ofrece los productos del filtro y carga el elegido.
                 f.cmdBuscar.PerformClick()
-                Assert.Equal(2, b.Titulos.Count)
+                Assert.Equal(2, c.Textos.Count)
                 Assert.Equal(barras(1), f.TextBox1.Text)
                 Assert.Equal("PRODUCTO " & barras(1), f.TextBox2.Text)
             End Using
@@ -362,11 +281,16 @@ Public Class ProductoTest
     <Fact>
     Public Sub F9BuscaProductosConStockYDescuento()
         Dim f As Producto = Abrir()
-        Using b As New ElectorBusqueda(DialogResult.OK, "REP001")
-            Levantar(f, "OnKeyDown", New KeyEventArgs(Keys.F9))
-            Assert.Equal({"Buscar Productos"}, b.Titulos.ToArray())
-            Assert.Equal({"Código", "Descripción", "S. Paquete", "Cant. p/Desc.", " %Desc. "}, b.Columnas.ToArray())
+        Dim columnas As New List(Of String)
+        Dim elegir = Sub(b As BuscadorF9)
+                         columnas.AddRange(From c As DataGridViewColumn In b.dgBuscar.Columns Where c.Visible Select c.HeaderText)
+                         ElegirFila(b, "REP001")
+                     End Sub
+        Using c As Contestador = (New Contestador()).Al(Of BuscadorF9)(elegir)
+            Pulsar(f, Keys.F9)
+            Assert.Equal({"Buscar Productos"}, c.Textos.ToArray())
         End Using
+        Assert.Equal({"Código", "Descripción", "S. Paquete", "Cant. p/Desc.", " %Desc. "}, columnas.ToArray())
         Assert.Equal("2", Campo_clave_tablas)
         Assert.Equal("REPUESTO GENERAL", Campo_descripcion_tablas)
         f.Close()
@@ -375,7 +299,7 @@ Public Class ProductoTest
     <Fact>
     Public Sub MuestraLasListasDePrecioDelProducto()
         Dim f As Producto = Abrir()
-        Escribir(f.TextBox1, "REP001")
+        Poner(f.TextBox1, "REP001")
         f.cmdListaPrecio.PerformClick()
         Assert.True(f.Panel5.Visible)
         Dim t As DataTable = CType(f.dglistaprecio.DataSource, DataTable)
@@ -401,28 +325,28 @@ Public Class ProductoTest
             LimpiarAviso()
             f.cmdGrabar.PerformClick()
             Assert.Equal(mensajes(i), Aviso())
-            Escribir(campos(i), valores(i))
+            Poner(campos(i), valores(i))
         Next
         ' Un código que no existe se borra.
         LimpiarAviso()
-        Escribir(f.TextBox9, "NOEXISTE")
+        Poner(f.TextBox9, "NOEXISTE")
         Assert.Equal("Código no existe", Aviso())
         Assert.Equal("", f.TextBox9.Text)
-        Escribir(f.TextBox9, "1")
+        Poner(f.TextBox9, "1")
         ' El peso mínimo no puede pasar al máximo.
-        Escribir(f.TxtMoneda7, "3")
-        Escribir(f.TxtMoneda8, "2")
+        Poner(f.TxtMoneda7, "3")
+        Poner(f.TxtMoneda8, "2")
         LimpiarAviso()
         f.cmdGrabar.PerformClick()
         Assert.Equal("El Peso mínimo debe ser menor", Aviso())
         Assert.True(f.Panel3.Visible)
-        Escribir(f.TxtMoneda8, "3")
+        Poner(f.TxtMoneda8, "3")
         ' Un código de barra que ya existe.
         f.TextBox1.Text = "SERVT"
         LimpiarAviso()
         f.cmdGrabar.PerformClick()
         Assert.Equal("Verifique... Codigo ya Existe", Aviso())
-        Assert.Null(Escalar("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
+        Assert.Null(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
         f.cmdCancelar.PerformClick()
         f.Close()
     End Sub

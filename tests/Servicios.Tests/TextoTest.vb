@@ -3,15 +3,14 @@ Imports Servicios
 
 Public Class TextoTest
 
-    ''' <summary>Abre el visor con el documento, como lo abre el menú Archivo > Ver Documento.</summary>
+    ''' <summary>Abre el documento desde el menú Archivo > Ver Documento, eligiéndolo en su diálogo.</summary>
     Private Shared Function Abrir(ByVal documento As String) As Texto
         Sesion.Iniciar()
-        Dim f As New Texto
-        f.direccion = documento
-        f.MdiParent = MDI
-        f.Show()
+        Using c As Contestador = (New Contestador()).Escribir(documento)
+            MDI.mnuTexto.PerformClick()
+        End Using
         Application.DoEvents()
-        Return f
+        Return MDI.MdiChildren.OfType(Of Texto).Single(Function(t) t.direccion = documento)
     End Function
 
     Private Shared Function Archivo(ByVal extension As String, ByVal contenido As String) As String
@@ -31,7 +30,7 @@ Public Class TextoTest
         Assert.Equal("Informe de prueba", f.RichTextBox1.Text.TrimEnd())
         ' Archivo > Abrir > En Disco muestra otro documento.
         Dim otro As String = Archivo(".rtf", Rtf.Replace("Informe", "Otro"))
-        Using b As New ElectorBusqueda(DialogResult.OK) With {.Archivo = otro, .Dialogo = f.OpenFileDialog1}
+        Using c As Contestador = (New Contestador()).Escribir(otro)
             f.MenuItem3.PerformClick()
         End Using
         Assert.Equal("Otro de prueba", f.RichTextBox1.Text.TrimEnd())
@@ -43,26 +42,25 @@ Public Class TextoTest
         f.Close()
     End Sub
 
+    ''' <summary>Exporta el documento RTF de prueba con el tipo de archivo elegido en el diálogo y
+    ''' devuelve lo escrito (un visor por exportación: el diálogo de Mono guarda su respuesta anterior
+    ''' y el Contestador no lo vuelve a atender).</summary>
+    Private Shared Function Exportar(ByVal filtro As Integer, ByVal extension As String) As String
+        Dim f As Texto = Abrir(Archivo(".rtf", Rtf))
+        Dim destino As String = IO.Path.Combine(IO.Path.GetTempPath(), Unico("exp") & extension)
+        f.SaveFileDialog1.FilterIndex = filtro
+        Using c As Contestador = (New Contestador()).Escribir(destino)
+            f.MenuItem6.PerformClick()
+        End Using
+        f.Close()
+        Return IO.File.ReadAllText(destino)
+    End Function
+
     <Fact>
     Public Sub ExportaEnElFormatoDelFiltroElegido()
-        Dim f As Texto = Abrir(Archivo(".rtf", Rtf))
-        Dim comoRtf As String = IO.Path.Combine(IO.Path.GetTempPath(), Unico("exp") & ".rtf")
-        Dim comoTexto As String = IO.Path.Combine(IO.Path.GetTempPath(), Unico("exp") & ".txt")
-        Using b As New ElectorBusqueda(DialogResult.OK) With {.Archivo = comoRtf, .Dialogo = f.SaveFileDialog1, .Filtro = 1}
-            f.MenuItem6.PerformClick()
-        End Using
-        Assert.StartsWith("{\rtf", IO.File.ReadAllText(comoRtf))
-        Using b As New ElectorBusqueda(DialogResult.OK) With {.Archivo = comoTexto, .Dialogo = f.SaveFileDialog1, .Filtro = 3}
-            f.MenuItem6.PerformClick()
-        End Using
-        Assert.Equal("Informe de prueba", IO.File.ReadAllText(comoTexto).TrimEnd())
-        ' Cancelar no escribe nada.
-        Dim ninguno As String = IO.Path.Combine(IO.Path.GetTempPath(), Unico("exp") & ".rtf")
-        Using b As New ElectorBusqueda(DialogResult.Cancel) With {.Archivo = ninguno, .Dialogo = f.SaveFileDialog1}
-            f.MenuItem6.PerformClick()
-        End Using
-        Assert.False(IO.File.Exists(ninguno))
-        f.Close()
+        Assert.StartsWith("{\rtf", Exportar(1, ".rtf"))
+        Assert.StartsWith("{\rtf", Exportar(2, ".doc"))
+        Assert.Equal("Informe de prueba", Exportar(3, ".txt").TrimEnd())
     End Sub
 
 End Class

@@ -10,16 +10,16 @@ Public Class VentaGarantiaTest
     End Function
 
     Private Shared Function Fila(ByVal campo As String, ByVal serie As String) As Object
-        Return Escalar("SELECT " & campo & " FROM VENTASGARANTIA WHERE SERIE = @P0", serie)
+        Return Sql("SELECT " & campo & " FROM VENTASGARANTIA WHERE SERIE = @P0", serie)
     End Function
 
     ''' <summary>Carga una garantía nueva del producto REP001 con la serie dada y la graba.</summary>
     Private Shared Sub Crear(ByVal f As VentaGarantia, ByVal serie As String)
-        Escribir(f.TextBox2, "REP001")
-        Escribir(f.TextBox3, serie)
-        Escribir(f.TextBox4, "10")
+        Poner(f.TextBox2, "REP001")
+        Poner(f.TextBox3, serie)
+        Poner(f.TextBox4, "10")
         f.ComboBox1.SelectedValue = "D"
-        Escribir(f.Fecha1, "01/12/2026")
+        Poner(f.Fecha1, "01/12/2026")
         Using c As New Contestador()
             f.cmdGrabar.PerformClick()
         End Using
@@ -28,8 +28,8 @@ Public Class VentaGarantiaTest
     <Fact>
     Public Sub CreaUnaGarantiaConSerieEscritaOGenerada()
         Dim f As VentaGarantia = Abrir()
-        Using b As New ElectorBusqueda(DialogResult.OK, "REP001")
-            Tecla(f.TextBox2, "*"c)
+        Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, "REP001"))
+            Teclear(f.TextBox2, "*"c)
         End Using
         Assert.Equal("REP001", f.TextBox2.Text)
         Assert.Equal("REPUESTO GENERAL", f.Label3.Text)
@@ -37,9 +37,9 @@ Public Class VentaGarantiaTest
         f.cmdGenerar.PerformClick()
         Dim serie As String = f.TextBox3.Text
         Assert.Equal(15, serie.Length)
-        Escribir(f.TextBox4, "6")
+        Poner(f.TextBox4, "6")
         f.ComboBox1.SelectedValue = "M"
-        Escribir(f.Fecha1, "01/12/2026")
+        Poner(f.Fecha1, "01/12/2026")
         Assert.Equal("01/06/2027", f.Label10.Text)
         f.ComboBox1.SelectedValue = "A"
         Assert.Equal("01/12/2032", f.Label10.Text)
@@ -80,13 +80,13 @@ Public Class VentaGarantiaTest
             LimpiarAviso()
             f.cmdGrabar.PerformClick()
             Assert.Equal(mensajes(i), Aviso())
-            Escribir(pasos(i), valores(i))
+            Poner(pasos(i), valores(i))
         Next
         ' Una serie que ya existe se avisa.
         Dim usada As String = Unico("GU")
         Crear(Abrir(), usada)
         LimpiarAviso()
-        Escribir(f.TextBox3, usada)
+        Poner(f.TextBox3, usada)
         Assert.Equal("El Nro. de Serie ingresado ya existe, verifique", Aviso())
         ' Y la base no la acepta.
         Using c As New Contestador()
@@ -97,7 +97,7 @@ Public Class VentaGarantiaTest
         Assert.False(f.IsDisposed)
         ' Un producto que no existe se borra.
         LimpiarAviso()
-        Escribir(f.TextBox2, "NOEXISTE")
+        Poner(f.TextBox2, "NOEXISTE")
         Assert.Equal("Código no existe", Aviso())
         Assert.Equal("", f.TextBox2.Text)
         f.Close()
@@ -112,9 +112,9 @@ Public Class VentaGarantiaTest
         Assert.True(f.cmdNuevo.Enabled)
         f.cmdPrimero.PerformClick()
         Assert.NotEqual("", f.TextBox3.Text)
-        Using b As New ElectorBusqueda(DialogResult.OK, serie)
+        Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, serie))
             f.cmdBuscar.PerformClick()
-            Assert.Equal({"Buscar Ventas Garantía"}, b.Titulos.ToArray())
+            Assert.Equal({"Buscar Ventas Garantía"}, c.Textos.ToArray())
         End Using
         Assert.Equal(serie, f.TextBox3.Text)
         Assert.Equal("REP001", f.TextBox2.Text)
@@ -123,7 +123,7 @@ Public Class VentaGarantiaTest
         Assert.Equal("01/12/2026", f.Fecha1.Text)
         Assert.Equal("11/12/2026", f.Label10.Text)
         f.cmdModificar.PerformClick()
-        Escribir(f.TextBox4, "2")
+        Poner(f.TextBox4, "2")
         f.ComboBox1.SelectedValue = "M"
         Using c As New Contestador()
             f.cmdGrabar.PerformClick()
@@ -148,13 +148,13 @@ Public Class VentaGarantiaTest
         For Each s As String In {enOrden, enVenta, libre}
             Crear(Abrir(), s)
         Next
-        Escalar("INSERT INTO OTCABECERA (CODOT, CODEMPRESA, ESN) VALUES ((SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA), 1, @P0)", enOrden)
-        Escalar("UPDATE VENTASGARANTIA SET CODVENTA = 77 WHERE SERIE = @P0", enVenta)
+        Sql("INSERT INTO OTCABECERA (CODOT, CODEMPRESA, ESN) VALUES ((SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA), 1, @P0)", enOrden)
+        Sql("UPDATE VENTASGARANTIA SET CODVENTA = 77 WHERE SERIE = @P0", enVenta)
         Dim f As VentaGarantia = Abrir()
         f.cmdCancelar.PerformClick()
         Dim casos()() As String = {New String() {enOrden, "No se puede eliminar la garantía porque pertenece a una Orden de Trabajo."}, New String() {enVenta, "No se puede eliminar la garantía porque pertenece a una Venta."}}
         For Each caso As String() In casos
-            Using b As New ElectorBusqueda(DialogResult.OK, caso(0))
+            Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, caso(0)))
                 f.cmdBuscar.PerformClick()
             End Using
             LimpiarAviso()
@@ -165,7 +165,7 @@ Public Class VentaGarantiaTest
             Assert.Equal(caso(1), Aviso())
             Assert.Equal(0, CInt(Fila("ELIMINADO", caso(0))))
         Next
-        Using b As New ElectorBusqueda(DialogResult.OK, libre)
+        Using c As Contestador = (New Contestador()).Al(Of BuscadoresGrilla)(Sub(b) ElegirFila(b, libre))
             f.cmdBuscar.PerformClick()
         End Using
         LimpiarAviso()
@@ -176,8 +176,8 @@ Public Class VentaGarantiaTest
         Assert.Equal("Registro Eliminado", Aviso())
         Assert.Equal(1, CInt(Fila("ELIMINADO", libre)))
         Dim ultima As String = "(SELECT MAX(CODAUDITORIA) FROM AUDITORIA WHERE MODULO = 'Ventas Garantía' AND BAJA = 1)"
-        Assert.Equal("Factura Nro =", Escalar("SELECT COMPROBANTE FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
-        Assert.Equal("Producto = REPUESTO GENERAL", Escalar("SELECT OBSERVACION FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
+        Assert.Equal("Factura Nro =", Sql("SELECT COMPROBANTE FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
+        Assert.Equal("Producto = REPUESTO GENERAL", Sql("SELECT OBSERVACION FROM AUDITORIA WHERE CODAUDITORIA = " & ultima))
         f.Close()
     End Sub
 
