@@ -315,40 +315,43 @@ Public Class ProductoTest
     <Fact>
     Public Sub ValidaLosDatosAntesDeGrabar()
         Dim f As Producto = Abrir()
-        Dim barra As String = Unico("PG")
-        f.cmdNuevo.PerformClick()
-        ' Cada dato que falta, en el orden en que se revisan.
-        Dim campos() As Control = {f.TextBox1, f.TextBox2, f.TextBox19, f.TextBox4, f.TextBox5, f.TextBox6, f.TextBox11, f.TextBox13, f.TextBox14, f.TextBox8, f.TextBox9, f.TextBox10, f.Fecha1, f.TextBox17, f.TextBox12}
-        Dim valores() As String = {barra, "PRODUCTO " & barra, "1", "1", "1", "1", "1", "1", "1", "UN", "1", "IVA10", "01/12/2026", "0", "GS"}
-        Dim mensajes() As String = {"Ingrese un código", "Ingrese una Descripción", "Ingrese un Proveedor", "Ingrese " & PRODUCTO1, "Ingrese " & PRODUCTO2, "Ingrese " & PRODUCTO3, "Ingrese la Categoría en que se encuentra el Producto", "Ingrese la Sub Categoría en que se encuentra el Producto", "Ingrese la Marca del Producto", "Ingrese una Unidad de Medida", "Ingrese un Estado del Producto", "Ingrese un IVA", "Ingrese una Fecha de Ingreso", "Ingrese un Descuento", "Ingrese una Moneda"}
-        For i As Integer = 0 To campos.Length - 1
+        ' Un MsgBox inesperado no deja la prueba esperando.
+        Using respuestas As New Contestador()
+            Dim barra As String = Unico("PG")
+            f.cmdNuevo.PerformClick()
+            ' Cada dato que falta, en el orden en que se revisan.
+            Dim campos() As Control = {f.TextBox1, f.TextBox2, f.TextBox19, f.TextBox4, f.TextBox5, f.TextBox6, f.TextBox11, f.TextBox13, f.TextBox14, f.TextBox8, f.TextBox9, f.TextBox10, f.Fecha1, f.TextBox17, f.TextBox12}
+            Dim valores() As String = {barra, "PRODUCTO " & barra, "1", "1", "1", "1", "1", "1", "1", "UN", "1", "IVA10", "01/12/2026", "0", "GS"}
+            Dim mensajes() As String = {"Ingrese un código", "Ingrese una Descripción", "Ingrese un Proveedor", "Ingrese " & PRODUCTO1, "Ingrese " & PRODUCTO2, "Ingrese " & PRODUCTO3, "Ingrese la Categoría en que se encuentra el Producto", "Ingrese la Sub Categoría en que se encuentra el Producto", "Ingrese la Marca del Producto", "Ingrese una Unidad de Medida", "Ingrese un Estado del Producto", "Ingrese un IVA", "Ingrese una Fecha de Ingreso", "Ingrese un Descuento", "Ingrese una Moneda"}
+            For i As Integer = 0 To campos.Length - 1
+                LimpiarAviso()
+                f.cmdGrabar.PerformClick()
+                Assert.Equal(mensajes(i), Aviso())
+                Poner(campos(i), valores(i))
+            Next
+            ' Un código que no existe se borra.
+            LimpiarAviso()
+            Poner(f.TextBox9, "NOEXISTE")
+            Assert.Equal("Código no existe", Aviso())
+            Assert.Equal("", f.TextBox9.Text)
+            Poner(f.TextBox9, "1")
+            ' El peso mínimo no puede pasar al máximo.
+            Poner(f.TxtMoneda7, "3")
+            Poner(f.TxtMoneda8, "2")
             LimpiarAviso()
             f.cmdGrabar.PerformClick()
-            Assert.Equal(mensajes(i), Aviso())
-            Poner(campos(i), valores(i))
-        Next
-        ' Un código que no existe se borra.
-        LimpiarAviso()
-        Poner(f.TextBox9, "NOEXISTE")
-        Assert.Equal("Código no existe", Aviso())
-        Assert.Equal("", f.TextBox9.Text)
-        Poner(f.TextBox9, "1")
-        ' El peso mínimo no puede pasar al máximo.
-        Poner(f.TxtMoneda7, "3")
-        Poner(f.TxtMoneda8, "2")
-        LimpiarAviso()
-        f.cmdGrabar.PerformClick()
-        Assert.Equal("El Peso mínimo debe ser menor", Aviso())
-        Assert.True(f.Panel3.Visible)
-        Poner(f.TxtMoneda8, "3")
-        ' Un código de barra que ya existe.
-        f.TextBox1.Text = "SERVT"
-        LimpiarAviso()
-        f.cmdGrabar.PerformClick()
-        Assert.Equal("Verifique... Codigo ya Existe", Aviso())
-        Assert.Null(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
-        f.cmdCancelar.PerformClick()
-        f.Close()
+            Assert.Equal("El Peso mínimo debe ser menor", Aviso())
+            Assert.True(f.Panel3.Visible)
+            Poner(f.TxtMoneda8, "3")
+            ' Un código de barra que ya existe.
+            f.TextBox1.Text = "SERVT"
+            LimpiarAviso()
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Verifique... Codigo ya Existe", Aviso())
+            Assert.Null(Sql("SELECT CODPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra))
+            f.cmdCancelar.PerformClick()
+            f.Close()
+        End Using
     End Sub
 
 End Class
