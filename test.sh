@@ -7,7 +7,7 @@ bash start.sh --services --fresh
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 log=$(mktemp)
 set +e
-env LANG=es_AR.UTF-8 LC_ALL=es_AR.UTF-8 MONO_IOMAP=all xvfb-run -a \
+env LANG=es_AR.UTF-8 LC_ALL=es_AR.UTF-8 MONO_IOMAP=all MONO_DEBUG=no-gdb-backtrace timeout 1800 xvfb-run -a \
   mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
   tests/Servicios.Tests/bin/Debug/net48/Servicios.Tests.dll \
   tests/AxWrappers.Tests/bin/Debug/net48/AxWrappers.Tests.dll -noshadow -parallel none 2>&1 | tee "$log"

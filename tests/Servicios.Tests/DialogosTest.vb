@@ -130,12 +130,15 @@ Public Class DialogosTest
                                                                                      avisos.AddRange(c.Textos)
                                                                                  End Using
                                                                                  productos.AddRange(g.dgBuscar.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("NUMERO").Value)))
+                                                                                 g.dgBuscar.CurrentCell = g.dgBuscar.Rows(productos.IndexOf("REP001")).Cells("NUMERO")
                                                                                  g.cmdAceptar.PerformClick()
                                                                              End Sub)
                 f.cmdMostrar.PerformClick()
             End Using
             Assert.Empty(avisos)
-            Assert.Equal({"REP001"}, productos)
+            ' Solo quedan los repuestos (otras pruebas agregan los suyos), no el servicio SERVT.
+            Assert.Contains("REP001", productos)
+            Assert.DoesNotContain("SERVT", productos)
             Assert.Equal("2", CStr(f.TextBox6.Tag))
         Finally
             Using c As New Contestador(DialogResult.No)

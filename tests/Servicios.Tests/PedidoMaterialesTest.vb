@@ -18,16 +18,16 @@ Friend Module Materiales
     ''' <summary>
     ''' Una orden de trabajo del cliente 2 con los valores que pasa el formulario OrdenTrabajo y,
     ''' si total no es "", la solución presupuestada con ese total (como la graba OrdenTrabajoSolucion).
-    ''' Devuelve CODOT; numero queda con NUMOT.
+    ''' Devuelve CODOT; numero queda con NUMOT. Sin serie, una única.
     ''' </summary>
-    Public Function CrearOrden(ByVal total As String, ByRef numero As String) As Long
+    Public Function CrearOrden(ByVal total As String, ByRef numero As String, Optional ByVal serie As String = Nothing) As Long
         Dim ot As New SentOrdenTrabajo.OrdenTrabajo
         Dim problemas As New DataTable("dtDetalle")
         problemas.Columns.Add("LIN", GetType(Long))
         problemas.Columns.Add("DESCRIPCION", GetType(String))
         problemas.Rows.Add(1, "NO ENCIENDE")
         Dim hoy As String = Now.ToString("dd/MM/yyyy")
-        Dim serie As String = "MAT" & Now.Ticks
+        If serie Is Nothing Then serie = "MAT" & Now.Ticks
         Assert.True(ot.Insertar(hoy, hoy, 1, 2, "MARCA", "MODELO", serie, 0, "", problemas, "127.0.0.1", 1, 6, 1, 1, _
                                 hoy, "10:00:00", hoy, "18:00:00", 1, 2, 0, "0"))
         Dim codot As Long = CLng(Sql("SELECT CODOT FROM OTCABECERA WHERE ESN = '" & serie & "'"))

@@ -55,7 +55,7 @@ Public Class ProductoTest
         Poner(f.TextBox14, "1")
         Poner(f.TextBox8, "UN")
         Poner(f.TextBox9, "1")
-        Poner(f.TextBox10, "IVA10")
+        Poner(f.TextBox10, "10")
         Poner(f.Fecha1, "01/12/2026")
         Poner(f.TextBox17, "0")
         Poner(f.TextBox12, "GS")
@@ -321,7 +321,7 @@ Public Class ProductoTest
             f.cmdNuevo.PerformClick()
             ' Cada dato que falta, en el orden en que se revisan.
             Dim campos() As Control = {f.TextBox1, f.TextBox2, f.TextBox19, f.TextBox4, f.TextBox5, f.TextBox6, f.TextBox11, f.TextBox13, f.TextBox14, f.TextBox8, f.TextBox9, f.TextBox10, f.Fecha1, f.TextBox17, f.TextBox12}
-            Dim valores() As String = {barra, "PRODUCTO " & barra, "1", "1", "1", "1", "1", "1", "1", "UN", "1", "IVA10", "01/12/2026", "0", "GS"}
+            Dim valores() As String = {barra, "PRODUCTO " & barra, "1", "1", "1", "1", "1", "1", "1", "UN", "1", "10", "01/12/2026", "0", "GS"}
             Dim mensajes() As String = {"Ingrese un código", "Ingrese una Descripción", "Ingrese un Proveedor", "Ingrese " & PRODUCTO1, "Ingrese " & PRODUCTO2, "Ingrese " & PRODUCTO3, "Ingrese la Categoría en que se encuentra el Producto", "Ingrese la Sub Categoría en que se encuentra el Producto", "Ingrese la Marca del Producto", "Ingrese una Unidad de Medida", "Ingrese un Estado del Producto", "Ingrese un IVA", "Ingrese una Fecha de Ingreso", "Ingrese un Descuento", "Ingrese una Moneda"}
             For i As Integer = 0 To campos.Length - 1
                 LimpiarAviso()

@@ -148,7 +148,8 @@ Public Class VentaGarantiaTest
         For Each s As String In {enOrden, enVenta, libre}
             Crear(Abrir(), s)
         Next
-        Sql("INSERT INTO OTCABECERA (CODOT, CODEMPRESA, ESN) VALUES ((SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA), 1, @P0)", enOrden)
+        Dim numero As String = ""
+        CrearOrden("", numero, enOrden)
         Sql("UPDATE VENTASGARANTIA SET CODVENTA = 77 WHERE SERIE = @P0", enVenta)
         Dim f As VentaGarantia = Abrir()
         f.cmdCancelar.PerformClick()
