@@ -8,17 +8,24 @@ log=$(mktemp)
 
 # One run of both test assemblies on a freshly loaded database. Mono's libgdiplus can abort in
 # native code (fonts freed by the finalizer thread); its crash reporter then hangs, so a crashed
-# run is stopped and reported as status 99.
+# run is stopped and reported as status 99. A run still going after 15 minutes is stopped (124).
 run() {
   bash start.sh --services --fresh
+  # Mono's file dialogs start in the folder remembered here; one that no longer exists sends typed
+  # paths astray.
+  rm -f ~/.mono/mwf_config
   setsid env LANG=es_AR.UTF-8 LC_ALL=es_AR.UTF-8 MONO_IOMAP=all MONO_DEBUG=no-gdb-backtrace xvfb-run -a \
     mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
     tests/Servicios.Tests/bin/Debug/net48/Servicios.Tests.dll \
     tests/AxWrappers.Tests/bin/Debug/net48/AxWrappers.Tests.dll -noshadow -parallel none > "$log" 2>&1 &
   local pid=$! waited=0
   while kill -0 "$pid" 2>/dev/null; do
-    if grep -q "Native Crash Reporting" "$log" || [ "$waited" -ge 1800 ]; then
+    if grep -q "Native Crash Reporting" "$log"; then
       sleep 3; kill -9 -- "-$pid" 2>/dev/null; wait "$pid" 2>/dev/null; cat "$log"; return 99
+    fi
+    if [ "$waited" -ge 900 ]; then
+      kill -QUIT "$(pgrep -g "$pid" -x mono)" 2>/dev/null; sleep 3
+      kill -9 -- "-$pid" 2>/dev/null; wait "$pid" 2>/dev/null; cat "$log"; return 124
     fi
     sleep 2; waited=$((waited + 2))
   done

@@ -57,6 +57,7 @@ Public Class Contestador
     Private ReadOnly respuestas As New Queue(Of DialogResult)
     Private ultima As DialogResult = DialogResult.OK
     Private ReadOnly atendidas As New HashSet(Of Form)
+    Private ocupado As Boolean
     Private WithEvents reloj As New Timer With {.Interval = 30}
 
     Public Sub New(ByVal ParamArray respuestas() As DialogResult)
@@ -81,6 +82,7 @@ Public Class Contestador
     End Function
 
     Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+        If ocupado Then Exit Sub
         ' La más nueva primero: una ventana abierta desde otra (un aviso) se atiende antes.
         For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
             If Not f.Modal OrElse Not f.Visible OrElse f.DialogResult <> DialogResult.None OrElse atendidas.Contains(f) Then Continue For
@@ -96,7 +98,12 @@ Public Class Contestador
             ElseIf escritos.Count > 0 AndAlso Not Caja(f) Is Nothing Then
                 Textos.Add(If(TypeOf Caja(f) Is TextBox, f.Controls.OfType(Of Label).First().Text, f.Text))
                 Caja(f).Text = escritos.Dequeue()
-                f.AcceptButton.PerformClick()
+                ' Se acepta fuera del tic, para que también se conteste el aviso que abra la aceptación.
+                ocupado = True
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    ocupado = False
+                                                    f.AcceptButton.PerformClick()
+                                                End Sub))
             Else
                 Textos.Add(TextoDe(f))
                 If respuestas.Count > 0 Then ultima = respuestas.Dequeue()
