@@ -8,20 +8,16 @@ Public Class InformesFormTest
 
     Public Sub New()
         Const suc As String = "CODSUCURSAL BETWEEN 92411 AND 92479"
-        Ejecutar("DELETE FROM OTPROBLEMADETALLE WHERE CODOT IN (SELECT CODOT FROM OTCABECERA WHERE " & suc & "); DELETE FROM OTCABECERA WHERE " & suc & "; " & _
+        Sql("DELETE FROM OTPROBLEMADETALLE WHERE CODOT IN (SELECT CODOT FROM OTCABECERA WHERE " & suc & "); DELETE FROM OTCABECERA WHERE " & suc & "; " & _
                  "DELETE FROM PRESUPUESTOVENTASDETALLE WHERE CODPRESUPUESTO IN (SELECT CODPRESUPUESTO FROM PRESUPUESTOVENTAS WHERE " & suc & "); DELETE FROM PRESUPUESTOVENTAS WHERE " & suc & "; " & _
                  "DELETE FROM OTPEDIDODETALLE WHERE CODOTPEDIDO IN (SELECT CODOTPEDIDO FROM OTPEDIDOCABECERA WHERE " & suc & "); DELETE FROM OTPEDIDOCABECERA WHERE " & suc & "; " & _
                  "DELETE FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION IN (SELECT CODOTDEVOLUCION FROM OTDEVOLUCIONCABECERA WHERE " & suc & "); DELETE FROM OTDEVOLUCIONCABECERA WHERE " & suc & "; " & _
                  "DELETE FROM PRODUCTOSUCURSAL WHERE " & suc & "; DELETE FROM DETPC WHERE " & suc & "; DELETE FROM PC WHERE " & suc & "; DELETE FROM SUCURSAL WHERE " & suc)
     End Sub
 
-    Private Shared Sub Ejecutar(ByVal sql As String)
-        RangodeComprobantesTest.Ejecutar(sql)
-    End Sub
-
     ' Las sucursales no tienen pantalla en este programa: se cargan directamente.
     Private Shared Sub Sucursal(ByVal codigo As Integer, ByVal numero As String, ByVal descripcion As String)
-        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (" & codigo & ", 1, '" & numero & "', '" & descripcion & "')")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, NUMSUCURSAL, DESSUCURSAL) VALUES (" & codigo & ", 1, '" & numero & "', '" & descripcion & "')")
     End Sub
 
     ' Una máquina de la sucursal con un rango por tipo de comprobante, como en Rango de Comprobantes.
@@ -66,7 +62,7 @@ Public Class InformesFormTest
 
     Private Shared Sub Escribir(ByVal f As Form, ByVal ParamArray pares() As String)
         For i As Integer = 0 To pares.Length - 1 Step 2
-            RangodeComprobantesTest.Escribir(C(f, pares(i)), pares(i + 1), C(f, "cmdMostrar"))
+            Tests.Materiales.Escribir(C(f, pares(i)), pares(i + 1), C(f, "cmdMostrar"))
         Next
     End Sub
 
@@ -306,7 +302,7 @@ Public Class InformesFormTest
     <Fact>
     Public Sub SinMonedaPredeterminadaSeAvisaAlAbrir()
         Sesion.Iniciar()
-        Ejecutar("UPDATE MONEDA SET PRIORIDAD = 0 WHERE CODMONEDA = 1")
+        Sql("UPDATE MONEDA SET PRIORIDAD = 0 WHERE CODMONEDA = 1")
         Try
             For Each abre As Func(Of Form) In New Func(Of Form)() {Function() Abrir(Of MovimientoPresupuesto)(), Function() Abrir(Of MovimientoPedidoMateriales)(),
                                                                     Function() Abrir(Of MovimientoDevolucionMateriales)(), Function() Abrir(Of ControlCargaPedidoMateriales)(),
@@ -318,7 +314,7 @@ Public Class InformesFormTest
                 f.Close()
             Next
         Finally
-            Ejecutar("UPDATE MONEDA SET PRIORIDAD = 1 WHERE CODMONEDA = 1")
+            Sql("UPDATE MONEDA SET PRIORIDAD = 1 WHERE CODMONEDA = 1")
         End Try
     End Sub
 

@@ -8,31 +8,9 @@ Imports Servicios
 Public Class RangodeComprobantesTest
 
     Public Sub New()
-        Ejecutar("DELETE FROM DETPC WHERE IP LIKE '10.41.0.%'; DELETE FROM PC WHERE IP LIKE '10.41.0.%'; " & _
+        Sql("DELETE FROM DETPC WHERE IP LIKE '10.41.0.%'; DELETE FROM PC WHERE IP LIKE '10.41.0.%'; " & _
                  "DELETE FROM OTPEDIDODETALLE WHERE CODOTPEDIDO IN (SELECT CODOTPEDIDO FROM OTPEDIDOCABECERA WHERE CODCOMPROBANTE = 2 AND NUMOTPEDIDO BETWEEN 7001 AND 8999); " & _
                  "DELETE FROM OTPEDIDOCABECERA WHERE CODCOMPROBANTE = 2 AND NUMOTPEDIDO BETWEEN 7001 AND 8999")
-    End Sub
-
-    Friend Shared Function Ejecutar(ByVal sql As String) As Object
-        Dim ser As New BD.ABD
-        Dim cn As SqlConnection = ser.Abrir()
-        Try
-            Return New SqlCommand(sql, cn).ExecuteScalar()
-        Finally
-            ser.Cerrar(cn)
-        End Try
-    End Function
-
-    Private Shared Function Popup() As String
-        Return MDI.WinPopup1.WinPopupMensaje
-    End Function
-
-    ' Lo que el usuario escribe en una caja y el paso a la siguiente (dispara Validated).
-    Friend Shared Sub Escribir(ByVal caja As Control, ByVal texto As String, ByVal siguiente As Control)
-        caja.Focus()
-        caja.Text = texto
-        siguiente.Focus()
-        Application.DoEvents()
     End Sub
 
     ' Una tecla como la recibe el control (sus manejadores y los del formulario).
@@ -60,8 +38,8 @@ Public Class RangodeComprobantesTest
         Escribir(f.TextBox2, "CAJA41", f.TextBox3)
         Escribir(f.TextBox3, "Caja de mostrador", f.TextBox4)
         f.cmdGrabar.PerformClick()
-        Assert.Equal("Registro guardado correctamente", Popup())
-        Assert.Equal("CAJA41|Caja de mostrador|1", Ejecutar("SELECT RTRIM(NOMBRE) + '|' + RTRIM(DESCRIPCION) + '|' + CAST(CODSUCURSAL AS VARCHAR) FROM PC WHERE IP = '10.41.0.1'"))
+        Assert.Equal("Registro guardado correctamente", Aviso())
+        Assert.Equal("CAJA41|Caja de mostrador|1", Sql("SELECT RTRIM(NOMBRE) + '|' + RTRIM(DESCRIPCION) + '|' + CAST(CODSUCURSAL AS VARCHAR) FROM PC WHERE IP = '10.41.0.1'"))
         Using New BuscadorInformes("Caja de mostrador")
             f.cmdbuscar.PerformClick()
         End Using
@@ -71,8 +49,8 @@ Public Class RangodeComprobantesTest
         Escribir(f.TextBox2, "CAJA41B", f.TextBox3)
         Escribir(f.TextBox3, "Caja dos", f.TextBox4)
         f.cmdGrabar.PerformClick()
-        Assert.Equal("Registro Modificado", Popup())
-        Assert.Equal("CAJA41B|Caja dos", Ejecutar("SELECT RTRIM(NOMBRE) + '|' + RTRIM(DESCRIPCION) FROM PC WHERE IP = '10.41.0.1'"))
+        Assert.Equal("Registro Modificado", Aviso())
+        Assert.Equal("CAJA41B|Caja dos", Sql("SELECT RTRIM(NOMBRE) + '|' + RTRIM(DESCRIPCION) FROM PC WHERE IP = '10.41.0.1'"))
 
         ' Recorrer: la primera máquina de la lista, luego buscar la propia por su descripción.
         f.cmdPrimero.PerformClick()
@@ -86,8 +64,8 @@ Public Class RangodeComprobantesTest
             f.cmdEliminar.PerformClick()
             Assert.Equal("Esta seguro de eliminar la Maquina CAJA41B?", c.Ultimo)
         End Using
-        Assert.Equal("Registro Eliminado...", Popup())
-        Assert.Equal(0, CInt(Ejecutar("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.1'")))
+        Assert.Equal("Registro Eliminado...", Aviso())
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.1'")))
         f.Close()
     End Sub
 
@@ -107,8 +85,8 @@ Public Class RangodeComprobantesTest
         Assert.Equal("PEDIDO DE MATERIALES", f.Label13.Text)
         f.TextBox6.Text = "7001" : f.TextBox7.Text = "7999" : f.TextBox9.Text = "7000" : f.ComboBox1.Text = "PDF"
         Cliquear(f.cmdGrabarCoti)
-        Assert.Equal("Se ha guardado correctamente el Comprobante", Popup())
-        Assert.Equal("7001|7999|7000|PDF", Ejecutar("SELECT CAST(RANGO1 AS VARCHAR) + '|' + CAST(RANGO2 AS VARCHAR) + '|' + CAST(ULTIMO AS VARCHAR) + '|' + RTRIM(IMPRESORA) FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2"))
+        Assert.Equal("Se ha guardado correctamente el Comprobante", Aviso())
+        Assert.Equal("7001|7999|7000|PDF", Sql("SELECT CAST(RANGO1 AS VARCHAR) + '|' + CAST(RANGO2 AS VARCHAR) + '|' + CAST(ULTIMO AS VARCHAR) + '|' + RTRIM(IMPRESORA) FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2"))
         Assert.Equal(1, CType(f.dGCotizacion.DataSource, DataTable).Rows.Count)
         Dim detalle As New DataTable
         For Each c As String In New String() {"CODPRODUCTO", "CANTIDAD", "PRECIO", "COSTOULTIMO", "COSTOPP", "PORCENTAJEIVA", "ESTADO", "CODMONEDA"}
@@ -116,8 +94,8 @@ Public Class RangodeComprobantesTest
         Next
         detalle.Rows.Add("1", "1", "100000", "0", "0", "10", "1", "1")
         Assert.True(New SentPedidoMateriales.PedidoMateriales().Insertar(Now.ToShortDateString, 2, 0, 1, "1", "1", detalle, "10.41.0.2", 1, 2, 1, 1))
-        Assert.Equal(7001, CInt(Ejecutar("SELECT ULTIMO FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2")))
-        Assert.Equal(1, CInt(Ejecutar("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE NUMOTPEDIDO = 7001 AND CODCOMPROBANTE = 2")))
+        Assert.Equal(7001, CInt(Sql("SELECT ULTIMO FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2")))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM OTPEDIDOCABECERA WHERE NUMOTPEDIDO = 7001 AND CODCOMPROBANTE = 2")))
 
         ' Clic en la fila (la grilla releída): se carga para editarla; cambia el hasta.
         Using New BuscadorInformes("Caja rango")
@@ -127,24 +105,24 @@ Public Class RangodeComprobantesTest
         Assert.Equal("PEDM 7001 7999 7001 PDF", String.Join(" ", f.TextBox5.Text, f.TextBox6.Text, f.TextBox7.Text, f.TextBox9.Text, f.ComboBox1.Text))
         f.TextBox7.Text = "8999"
         Cliquear(f.cmdGrabarCoti)
-        Assert.Equal("Se ha modificado correctamente", Popup())
-        Assert.Equal(8999, CInt(Ejecutar("SELECT RANGO2 FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2")))
+        Assert.Equal("Se ha modificado correctamente", Aviso())
+        Assert.Equal(8999, CInt(Sql("SELECT RANGO2 FROM DETPC WHERE IP = '10.41.0.2' AND CODCOMPROBANTE = 2")))
 
         ' Con rangos la máquina no se elimina.
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
             Assert.Equal(0, c.Textos.Count)
         End Using
-        Assert.Equal("Elimine primero el Detalle de Comprobantes...", Popup())
-        Assert.Equal(1, CInt(Ejecutar("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.2'")))
+        Assert.Equal("Elimine primero el Detalle de Comprobantes...", Aviso())
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.2'")))
 
         ClicFila(f, 0)
         Using c As New Contestador(DialogResult.Yes)
             Cliquear(f.cmdEliminarCoti)
             Assert.Equal("Desea eliminar el rango de Comprobante PEDIDO DE MATERIALES ?", c.Ultimo)
         End Using
-        Assert.Equal("El comprobante se ha eliminado", Popup())
-        Assert.Equal(0, CInt(Ejecutar("SELECT COUNT(*) FROM DETPC WHERE IP = '10.41.0.2'")))
+        Assert.Equal("El comprobante se ha eliminado", Aviso())
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM DETPC WHERE IP = '10.41.0.2'")))
         f.Close()
     End Sub
 
@@ -154,15 +132,15 @@ Public Class RangodeComprobantesTest
         f.cmdNuevo.PerformClick()
         f.TextBox1.Text = ""
         f.cmdGrabar.PerformClick()
-        Assert.Equal("Debe cargar un codigo....", Popup())
+        Assert.Equal("Debe cargar un codigo....", Aviso())
         f.TextBox1.Text = "10.41.0.3"
         f.cmdGrabar.PerformClick()
-        Assert.Equal("Debe Ingresar el Nombre....", Popup())
+        Assert.Equal("Debe Ingresar el Nombre....", Aviso())
         f.TextBox2.Text = "CAJA43"
         f.TextBox4.Text = ""
         f.cmdGrabar.PerformClick()
-        Assert.Equal("Debe cargar un codigo de Sucursal....", Popup())
-        Assert.Equal(0, CInt(Ejecutar("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.3'")))
+        Assert.Equal("Debe cargar un codigo de Sucursal....", Aviso())
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM PC WHERE IP = '10.41.0.3'")))
         f.cmdCancelar.PerformClick()
 
         ' Último fuera del rango 10..20 (el 9 vale: nada emitido todavía).
@@ -172,15 +150,15 @@ Public Class RangodeComprobantesTest
                 New String() {"21", "El Último número no puede ser mayor que el [HASTA]"}}
             f.TextBox5.Text = "PRE" : f.TextBox6.Text = "10" : f.TextBox7.Text = "20" : f.TextBox9.Text = caso(0)
             Cliquear(f.cmdGrabarCoti)
-            Assert.Equal(caso(1), Popup())
+            Assert.Equal(caso(1), Aviso())
             Assert.Equal("", f.TextBox9.Text)
         Next
         f.TextBox5.Text = "" : f.TextBox6.Text = "10" : f.TextBox7.Text = "20" : f.TextBox9.Text = "9"
         Cliquear(f.cmdGrabarCoti)
-        Assert.Equal("No se ha cargado un Tipo de Comprobante valido", Popup())
+        Assert.Equal("No se ha cargado un Tipo de Comprobante valido", Aviso())
         f.TextBox5.Text = "PRE" : f.TextBox6.Text = "x"
         Cliquear(f.cmdGrabarCoti)
-        Assert.Equal("No se ha cargado un Valor de Comprobante valido", Popup())
+        Assert.Equal("No se ha cargado un Valor de Comprobante valido", Aviso())
         f.Close()
     End Sub
 
