@@ -10,7 +10,7 @@ log=$(mktemp)
 # native code (fonts freed by the finalizer thread); its crash reporter then hangs, so a crashed
 # run is stopped and reported as status 99. A run still going after 15 minutes is stopped (124).
 run() {
-  bash start.sh --services --fresh
+  bash start.sh --services --fresh || return
   # Mono's file dialogs start in the folder remembered here; one that no longer exists sends typed
   # paths astray.
   rm -f ~/.mono/mwf_config
