@@ -125,10 +125,9 @@ Partial Public Class OrdenTrabajoSolucion
                 ' currency reads "GS" with tag 1, so a second Enter leaves the price as it is.
                 If TextBox10.Text = "GS" Then
                 Else
-                    ' cotizacion_moneda is an Integer, so the highest FACTORVENTA recorded for the
-                    ' currency is rounded to a whole number before use. For example, a price of
-                    ' 2.5 with a factor of 4000 becomes 10000 in GS.
-                    cotizacion_moneda = funcion.ExecuteScalar("select max(factorventa) from cotizacion where codmoneda = " & TextBox10.Tag & " group by codmoneda  ")
+                    ' The currency's latest FACTORVENTA up to today. For example, a price of 2.5
+                    ' with a factor of 4000 becomes 10000 in GS.
+                    cotizacion_moneda = funcion.ExecuteScalar("select top 1 factorventa from cotizacion where codmoneda = " & TextBox10.Tag & " and fecha <= getdate() order by fecha desc")
                     TextBox10.Text = "GS"
                     TextBox10.Tag = "1"
                     ' Assumes TxtMoneda1 already holds a number. An empty price makes CDbl throw.

@@ -606,9 +606,9 @@ Partial Public Class OrdenTrabajoSolucion
             ' for products picked this way.
             If TextBox10.Text <> "GS" Then
                 ' Read the rate while TextBox10.Tag still holds the product's own currency code,
-                ' because the next two lines overwrite it with GS and 1. MAX picks the highest
-                ' factorventa stored for that currency.
-                cotizacion_moneda = Principal.funcion.ExecuteScalar("select max(factorventa) from cotizacion where codmoneda = " & Val(TextBox10.Tag) & " group by codmoneda  ")
+                ' because the next two lines overwrite it with GS and 1: the latest factorventa
+                ' stored for that currency up to today.
+                cotizacion_moneda = Principal.funcion.ExecuteScalar("select top 1 factorventa from cotizacion where codmoneda = " & Val(TextBox10.Tag) & " and fecha <= getdate() order by fecha desc")
                 TextBox10.Text = "GS"
                 TextBox10.Tag = "1"
                 If TxtMoneda1.Text <> Nothing Then

@@ -12,7 +12,7 @@ Partial Public Class OrdenTrabajoSolucion
     ''' form; it stays 0 until something assigns it.
     ''' </summary>
     Public codOrdenTrabajo As Long = 0
-    Private cotizacion_moneda As Integer
+    Private cotizacion_moneda As Double
     ''' <summary>
     ''' Each form instance creates its own helper objects here; they are not shared between open
     ''' windows.

@@ -55,6 +55,27 @@ Public Class OrdenTrabajoSolucionTest
     End Sub
 
     <Fact>
+    Public Sub UnPrecioEnOtraMonedaSePasaAGuaraniesConLaCotizacionVigente()
+        ' Una moneda con una cotización vieja más alta y la del día con decimales; el repuesto vale 20 + IVA.
+        Sql("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, DECIMALES, PRIORIDAD) VALUES (9311, 1, 'EU', 'EUROS', 2, 0); " & _
+            "INSERT INTO COTIZACION (CODCOTIZACION, CODEMPRESA, CODMONEDA, FECHA, FACTORCOMPRA, FACTORVENTA) VALUES (9311, 1, 9311, '20100101', 7900, 8000); " & _
+            "INSERT INTO COTIZACION (CODCOTIZACION, CODEMPRESA, CODMONEDA, FECHA, FACTORCOMPRA, FACTORVENTA) VALUES (9312, 1, 9311, CONVERT(DATETIME, CONVERT(VARCHAR(8), GETDATE(), 112)), 7400, 7500.5); " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9311, 1, 'REP9311', 'REPUESTO EN EUROS', 1, 1, 9311, 1, 0); " & _
+            "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9311, 1, 1, 1, 9311, 1, 20)")
+        Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Euros " & Now.Ticks))
+        f.cmdModificar.PerformClick()
+        f.cmdSolucion.PerformClick()
+        Using c As New Contestador()
+            c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, "REP9311"))
+            f.cmdMostrar.PerformClick()
+        End Using
+        Assert.Equal("GS", f.TextBox10.Text)
+        Assert.Equal("165011", f.TxtMoneda1.Text)
+        f.cmdCancelar.PerformClick()
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub EliminaLaSolucionSalvoCerrada()
         Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Eliminar solución " & Now.Ticks))
         Dim codot As Long = CLng(f.Tag)
