@@ -187,7 +187,7 @@ Public Class Hora
             Dim strFecha As String
             If IsDate("01/01/1900 " & Me.Text) Then
                 strFecha = ""
-                strFecha = strFecha & Me.Text.Substring(6, 4) & Me.Text.Substring(3, 2) & Me.Text.Substring(0, 2) & " 00:00:00"
+                strFecha = strFecha & "19000101 " & Me.Text & ":00"
                 Return strFecha
             Else
                 Return ""

@@ -26,6 +26,7 @@ Public Class HoraTest
             h.Salir()
             Assert.Equal("12:30", h.Text)
             Assert.Equal("12:30", h.FechaCadena)
+            Assert.Equal("19000101 12:30:00", h.FechaANSI)
             Assert.Equal("0", h.Mensaje)
         End Using
     End Sub
