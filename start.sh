@@ -11,7 +11,7 @@ done
 # The code checks printer names against the installed printers; the shipped ranges name "PDF".
 # (lpstat -r answers 0 even when the scheduler is down, so its text is read.)
 if ! lpstat -r 2>/dev/null | grep -q "is running"; then
-  service cups start >/dev/null
+  service cups start >/dev/null 2>&1 || cupsd
   for i in $(seq 50); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
 fi
 lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
