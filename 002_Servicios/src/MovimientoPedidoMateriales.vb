@@ -607,7 +607,7 @@ Public Class MovimientoPedidoMateriales
             TxtMoneda1.TextoSQL(CStr(tabla.Rows(0).Item("COTIZACION1VENTA")))
         Catch ex As Exception
         Finally
-            If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
         End Try

@@ -925,7 +925,7 @@ Partial Public Class MovimientoPresupuesto
             Me.TxtMoneda1.TextoSQL(dt.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If CDbl(Me.TxtMoneda1.Text) = 0 Or Me.TxtMoneda1.Text = "" Then
+            If Me.TxtMoneda1.Text = "" OrElse CDbl(Me.TxtMoneda1.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Me.Fecha2.FechaCadena & " , por favor ingrese una")
             End If
 

@@ -289,8 +289,8 @@ Public Class InformesFormTest
             Assert.Null(Mostrar(f))
             Assert.True("Debe ingresar una cotizacion" = Popup(), nombre & ": " & Popup())
 
-            ' Una moneda sin cotización a la fecha hasta lo avisa al elegirla (con la cotización en 0).
-            C(f, "Fecha2").Text = "01/01/1999" : cotizacion.Text = "0"
+            ' Una moneda sin cotización a la fecha hasta lo avisa al elegirla, con la caja de la cotización vacía.
+            C(f, "Fecha2").Text = "01/01/1999" : cotizacion.Text = ""
             Escribir(f, "TextBox19", "US")
             Assert.True("No existe una cotización cargada para la fecha 01/01/1999 , por favor ingrese una" = Popup(), nombre & ": " & Popup())
         Next
