@@ -551,10 +551,10 @@ Public Class MovimientoDevolucionMateriales
     Private Sub TextBox8_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox8.Validated
         Mensaje(funcion.descripcion_rango(TextBox8, Label33, "CODIGOBARRA", "PRODUCTOS", "DESPRODUCTO", EmpCodigo))
     End Sub
-    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Fecha1.Mensaje)
     End Sub
-    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha2.Validated
         Mensaje(Fecha2.Mensaje)
     End Sub
 

@@ -870,10 +870,10 @@ Partial Public Class MovimientoPresupuesto
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
         Mensaje(funcion.descripcion_rango(Me.TextBox6, Me.Label14, "NUMVENDEDOR", "VENDEDOR", "DESVENDEDOR", EmpCodigo))
     End Sub
-    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Fecha1.Mensaje)
     End Sub
-    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Fecha2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha2.Validated
         Mensaje(Fecha2.Mensaje)
     End Sub
     ''' <summary>

@@ -277,6 +277,8 @@ Public Class InformesFormTest
             C(f, "Fecha1").Text = "02/03/2025" : C(f, "Fecha2").Text = "01/03/2025"
             Assert.Null(Mostrar(f))
             Assert.True("La fecha desde debe ser Menor" = Popup(), nombre & ": " & Popup())
+            Escribir(f, "Fecha1", "31/02/2025")
+            Assert.True("Fecha no valida" = Popup(), nombre & ": " & Popup())
             If nombre = "RangoOrdenTrabajoEquiposTaller" Then Continue For
 
             ' Sin moneda, o sin cotización, no hay informe.
