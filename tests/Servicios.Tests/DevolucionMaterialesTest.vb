@@ -250,6 +250,9 @@ Public Class DevolucionMaterialesTest
             f.TxtMoneda3.Text = "0"
             Cliquear(f.Volcar2)
             Assert.Equal("La cantidad no puede ser 0", Aviso())
+            f.TxtMoneda3.Text = ""
+            Cliquear(f.Volcar2)
+            Assert.Equal("Ingrese la cantidad", Aviso())
             f.TxtMoneda3.Text = "1"
             Teclear(f.TxtMoneda3, ChrW(13))
             Assert.Equal(1, Filas(f.dgDetalle))
