@@ -42,6 +42,9 @@ if [ "$status" = 99 ]; then
   status=0
   run || status=$?
 fi
+# Last, what failed, and where a stopped run was waiting.
+grep "\[FAIL\]" "$log" || true
+if [ "$status" = 124 ]; then grep -o "at Servicios\.Tests\.[A-Za-z.]*" "$log" | sort -u || true; fi
 # One closing line for all assemblies: "N passed, N failed".
 sed -n 's/.*Total: *\([0-9]*\), Errors: *\([0-9]*\), Failed: *\([0-9]*\), Skipped: *\([0-9]*\).*/\1 \2 \3 \4/p' "$log" |
   awk '{t+=$1; e+=$2; f+=$3; s+=$4} END {printf "%d passed, %d failed, %d skipped\n", t-f-s, f+e, s}'
