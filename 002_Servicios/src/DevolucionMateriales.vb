@@ -1211,6 +1211,7 @@ Public Class DevolucionMateriales
         ' then also counts this voucher's own saved lines. Only the requested total caps an edit.
         ' Example: 10 requested and 6 already returned gives a new voucher at most 4. An edit of a
         ' saved 6 may go up to 10.
+        If TxtMoneda3.Text = "" Then TxtMoneda3.Text = "0"
         If CDec(TxtMoneda3.Text) <> 0 Then
             If cmdGrabar.Text = "&Grabar" Then
                 If CDec(TxtMoneda3.Text) > cantAux Then
@@ -1232,8 +1233,6 @@ Public Class DevolucionMateriales
         Else : Mensaje("Ingrese una cantidad")
             Exit Sub
         End If
-
-        If TxtMoneda3.Text = "" Then TxtMoneda3.Text = "0"
     End Sub
     ''' <summary>
     ''' Saved lines are replayed through the entry fields and MakeDatasetDetalle, so they get the

@@ -253,6 +253,11 @@ Public Class DevolucionMaterialesTest
             f.TxtMoneda3.Text = ""
             Cliquear(f.Volcar2)
             Assert.Equal("Ingrese la cantidad", Aviso())
+            ' Enter con la cantidad vacía es una cantidad 0: no agrega la línea.
+            f.TxtMoneda3.Text = ""
+            Teclear(f.TxtMoneda3, ChrW(13))
+            Assert.Equal("Ingrese una cantidad", Aviso())
+            Assert.Equal(0, Filas(f.dgDetalle))
             f.TxtMoneda3.Text = "1"
             Teclear(f.TxtMoneda3, ChrW(13))
             Assert.Equal(1, Filas(f.dgDetalle))
