@@ -182,6 +182,7 @@ Partial Public Class OrdenTrabajoManoObra
                 DecimalMoneda()
                 TxtMoneda1.TextoSQL(precio)
                 MakeDatasetDetalleSolucion()
+                dtDetalleSolucion.Rows(i).Item("CANTIDAD") = dt.Rows(i).Item("CANTIDAD")
                 AgregarNuevoDetalle()
             Next
         Catch ex As Exception
@@ -206,6 +207,7 @@ Partial Public Class OrdenTrabajoManoObra
         Dim PorcentajeIva As New DataColumn("PORCENTAJEIVA", GetType(String))
 
         Dim Precio As New DataColumn("PRECIO", GetType(String))
+        Dim Cantidad As New DataColumn("CANTIDAD", GetType(Decimal))
 
         dtDetalleSolucion.Columns.Add(Lin)
         dtDetalleSolucion.Columns.Add(Descripcion)
@@ -217,6 +219,7 @@ Partial Public Class OrdenTrabajoManoObra
         dtDetalleSolucion.Columns.Add(PorcentajeIva)
 
         dtDetalleSolucion.Columns.Add(Precio)
+        dtDetalleSolucion.Columns.Add(Cantidad)
     End Sub
 
     Private Sub MakeDatasetDetalleSolucion()
@@ -439,11 +442,11 @@ Partial Public Class OrdenTrabajoManoObra
             IvaSolucion = CDec(dtDetalleSolucion.Rows.Item(e - 1).Item("PORCENTAJEIVA"))
             ResultadoIVASolucion = ResultadoIVASolucion + IvaSolucion
             ResultadoIva5Solucion = IvaSolucion
-            ResultadoIVASolucion = CDec(dtDetalleSolucion.Rows.Item(e - 1).Item("PRECIO"))
+            ResultadoIVASolucion = CDec(dtDetalleSolucion.Rows.Item(e - 1).Item("PRECIO")) * dtDetalleSolucion.Rows.Item(e - 1).Item("CANTIDAD")
             TotalSolucionImponible = TotalSolucionImponible + ResultadoIVASolucion
             ' Adds price times rate / 100 to its own running sum. For example, price 200 at rate
-            ' 10 adds 20. The taxable total compared below is TotalSolucionImponible, the plain
-            ' sum of PRECIO.
+            ' 10 adds 20. The taxable total compared below is TotalSolucionImponible, the sum of
+            ' PRECIO × CANTIDAD, as in the solution form.
             ResultadoImponibleSolucion = ResultadoImponibleSolucion + (ResultadoIVASolucion * (ResultadoIva5Solucion / 100))
             ResultadoIVASolucion = 0
         Next
@@ -454,8 +457,8 @@ Partial Public Class OrdenTrabajoManoObra
         TxtMoneda4.TextoSQL(TxtMoneda4.Text)
 
         ' The check runs only while cmdGrabar is enabled. For example, labour rows 100 + 60 = 160
-        ' against solution prices summing to 150 fails. Every labour row is then removed, not just
-        ' the last one, and the labour total is blanked.
+        ' against solution lines (price × quantity) summing to 150 fails. Every labour row is then
+        ' removed, not just the last one, and the labour total is blanked.
         If cmdGrabar.Enabled = True Then
             If TotalManoObra > TotalSolucionImponible Then
                 Mensaje("La mano de obra supera a la solucion propuesta")

@@ -40,11 +40,12 @@ Partial Public Class OrdenTrabajoSolucion
                     TxtMoneda4.Focus()
 
                 End If
+                ' The asterisk opens a lookup and is never typed into the field.
+                car = 0
             End If
 
             ' Characters missing from StringCadena get car = 0 and are swallowed at the end of the
-            ' handler. An asterisk that is not in StringCadena still opens the lookup above, but
-            ' is not typed.
+            ' handler.
             If InStr(StringCadena, Chr(car)) = 0 Then
                 car = 0
             Else

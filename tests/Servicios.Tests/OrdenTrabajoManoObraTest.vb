@@ -4,11 +4,11 @@ Imports Servicios
 ' La mano de obra de una orden (OrdenTrabajoManoObra) abierta desde el menú, contra la base de prueba.
 Public Class OrdenTrabajoManoObraTest
 
-    ''' <summary>Una orden grabada con una solución de 100000, abierta en la pantalla desde el menú.</summary>
+    ''' <summary>Una orden grabada con una solución de 100000 (2 × 50000), abierta en la pantalla desde el menú.</summary>
     Private Shared Function Abierta(ByVal problema As String) As OrdenTrabajoManoObra
         Dim orden As OrdenTrabajo = OT.Grabada(problema & " " & Now.Ticks)
         Sql("DELETE FROM OTMANOOBRA WHERE CODOT = " & CLng(orden.Tag) & "; DELETE FROM OTPROBLEMASOLUCION WHERE CODOT = " & CLng(orden.Tag) & "; " & _
-                   "INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CANTIDAD) VALUES (1, " & CLng(orden.Tag) & ", 'CAMBIO DE FUENTE', 100000, 10, 1, 1)")
+                   "INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CANTIDAD) VALUES (1, " & CLng(orden.Tag) & ", 'CAMBIO DE FUENTE', 50000, 10, 1, 2)")
         Dim f As OrdenTrabajoManoObra
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajoManoObra)()
@@ -108,6 +108,7 @@ Public Class OrdenTrabajoManoObraTest
         Teclear(f.TextBox6, ChrW(13))
         Assert.Equal("Ingrese una Descripción", f.WinPopup1.WinPopupMensaje)
         Linea(f, "5", "60000", "Primera")
+        Assert.Equal("60000", f.TxtMoneda3.Text)
         Linea(f, "5", "60000", "Segunda")
         Assert.Equal("La mano de obra supera a la solucion propuesta", f.WinPopup1.WinPopupMensaje)
         Assert.Null(f.dgDetalle.DataSource)

@@ -34,8 +34,9 @@ Public Class OrdenTrabajoSolucionTest
         f.cmdSolucion.PerformClick()
         Using c As New Contestador()
             c.Al(Of BuscadoresGrilla)(Sub(b) OT.Elegir(b, "REP9310"))
-            Teclear(f.TextBox6, "*"c)
+            Digitar(f.TextBox6, "*")
         End Using
+        Assert.Equal("REPUESTO 9310", f.TextBox6.Text)
         Assert.Equal("55000", f.TxtMoneda1.Text)
         f.TxtMoneda4.Text = "2"
         Teclear(f.TxtMoneda4, ChrW(13))
