@@ -468,12 +468,9 @@ Partial Public Class OrdenTrabajo
             frmGarantia.numCliente = TextBox4.Text
             frmGarantia.desCliente = Label18.Text
             frmGarantia.mayorista = Label18.Tag
-            frmGarantia.codProducto = TextBox11.Tag
-            frmGarantia.CodigoBarra = TextBox11.Text
-            frmGarantia.desProducto = Label26.Text
             frmGarantia.ShowDialog()
             frmGarantia.Dispose()
-            If frmGarantia.DialogResult = Windows.Forms.DialogResult.OK Then TextBox9.Text = frmGarantia.serie
+            If frmGarantia.DialogResult = Windows.Forms.DialogResult.OK Then TextBox9.Text = frmGarantia.serie : TextBox9.Tag = TextBox9.Text
         End If
     End Sub
 
@@ -541,6 +538,8 @@ Partial Public Class OrdenTrabajo
             ' becomes the pending detail description.
             Falla = funcion.Descripcion_Tabla("FALLA", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODTIPOSERVICIO", codProducto, EmpCodigo)
             Observacion = funcion.Descripcion_Tabla("OBSERVACION", "OTRECEPCIONDETALLE D INNER JOIN OTRECEPCION R ON D.CODRECEPCION = R.CODRECEPCION", "D.CODRECEPCION = " & TextBox13.Tag & " AND D.CODTIPOSERVICIO", codProducto, EmpCodigo)
+            TextBox5.Text = Observacion
+            TextBox6.Text = Falla
         End If
         dt.Rows.Clear()
         ' The service type already validated in TextBox11 is no product code; only the product of
@@ -554,8 +553,6 @@ Partial Public Class OrdenTrabajo
             TextBox3.Tag = dt.Rows(0).Item("CODMARCA")
             TextBox3.Text = dt.Rows(0).Item("DESMARCA")
             CheckBox1.Checked = dt.Rows(0).Item("GARANTIA")
-            TextBox5.Text = Observacion
-            TextBox6.Text = Falla
         End If
         dt.Clear()
         dt.Dispose()

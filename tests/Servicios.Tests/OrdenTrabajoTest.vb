@@ -116,16 +116,31 @@ Public Class OrdenTrabajoTest
         OT.Escribir(f.TextBox4, "2")
         Pulsar(f, Keys.F2)
         Assert.Equal("Primero debe especificar un producto", MDI.WinPopup1.WinPopupMensaje)
-        OT.Escribir(f.TextBox11, "1")
+        OT.Escribir(f.TextBox1, "1") : OT.Escribir(f.TextBox2, "OT") : OT.Escribir(f.TextBox7, "1") : OT.Escribir(f.TextBox11, "1")
+        f.Fecha4.Text = Now.AddDays(1).ToShortDateString
+        f.DateTimePicker2.Value = Now.Date.AddHours(10)
+        OT.Escribir(f.TextBox12, "2")
+        f.TextBox6.Text = "Garantía " & Now.Ticks
+        Teclear(f.TextBox6, ChrW(13))
+        Dim producto As String = Nothing
         Using c As New Contestador()
             c.Al(Of VentaGarantia)(Sub(d)
+                                       producto = d.TextBox2.Text
                                        d.serie = "SN-F2"
                                        d.DialogResult = DialogResult.OK
                                    End Sub)
             Pulsar(f, Keys.F2)
             Assert.Equal(1, c.Textos.Count)
         End Using
+        ' El tipo de servicio no es un producto: la venta de garantía lo pide.
+        Assert.Equal("", producto)
         Assert.Equal("SN-F2", f.TextBox9.Text)
+        Using c As New Contestador()
+            f.cmdGrabar.PerformClick()
+            Assert.Empty(c.Textos)
+        End Using
+        Assert.Equal("Registro guardado correctamente", MDI.WinPopup1.WinPopupMensaje)
+        Assert.Equal("SN-F2", Sql("SELECT ESN FROM OTCABECERA WHERE CODOT = " & CLng(f.Tag)))
         f.Close()
     End Sub
 
@@ -230,6 +245,7 @@ Public Class OrdenTrabajoTest
             Assert.Equal("", f.TextBox11.Text)
             OT.Escribir(f.TextBox11, "1")
             Assert.Equal("REPARACION", f.Label26.Text)
+            Assert.Equal("No arranca|Urgente", f.TextBox6.Text & "|" & f.TextBox5.Text)
             Assert.Equal(0, c.Textos.Count)
         End Using
         f.Close()
