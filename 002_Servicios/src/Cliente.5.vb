@@ -382,13 +382,6 @@ Partial Public Class Cliente
     End Sub
 
     ''' <summary>
-    ''' No hay informe de clientes.
-    ''' </summary>
-    Private Sub cmdReporte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReporte.Click
-
-    End Sub
-
-    ''' <summary>
     ''' Cada botón muestra solo su panel; Panel_VisibleChanged pone en negrita el botón visible.
     ''' </summary>
     Private Sub cmdVistaPrevia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVistaPrevia.Click

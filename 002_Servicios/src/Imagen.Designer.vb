@@ -26,7 +26,6 @@ Partial Class Imagen
     Friend WithEvents TrackBar1 As System.Windows.Forms.TrackBar
     Friend WithEvents Barra As BarraProgreso
     Friend WithEvents cmdAbrir As System.Windows.Forms.Button
-    Friend WithEvents cmdQuitar As System.Windows.Forms.Button
     Friend WithEvents cmdContorno As System.Windows.Forms.Button
     Friend WithEvents cmdOriginal As System.Windows.Forms.Button
     Friend WithEvents cmdAceptar As System.Windows.Forms.Button
@@ -44,7 +43,6 @@ Partial Class Imagen
         Me.TrackBar1 = New System.Windows.Forms.TrackBar
         Me.Barra = New BarraProgreso
         Me.cmdAbrir = New System.Windows.Forms.Button
-        Me.cmdQuitar = New System.Windows.Forms.Button
         Me.cmdContorno = New System.Windows.Forms.Button
         Me.cmdOriginal = New System.Windows.Forms.Button
         Me.cmdAceptar = New System.Windows.Forms.Button
@@ -166,15 +164,6 @@ Partial Class Imagen
         Me.cmdAbrir.TabIndex = 3
         Me.cmdAbrir.Text = "&Abrir..."
         '
-        'cmdQuitar
-        '
-        Me.cmdQuitar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.cmdQuitar.Location = New System.Drawing.Point(292, 416)
-        Me.cmdQuitar.Name = "cmdQuitar"
-        Me.cmdQuitar.Size = New System.Drawing.Size(80, 24)
-        Me.cmdQuitar.TabIndex = 4
-        Me.cmdQuitar.Text = "&Quitar"
-        '
         'cmdAceptar
         '
         Me.cmdAceptar.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -202,7 +191,6 @@ Partial Class Imagen
         Me.Controls.Add(Me.cmdOriginal)
         Me.Controls.Add(Me.Barra)
         Me.Controls.Add(Me.cmdAbrir)
-        Me.Controls.Add(Me.cmdQuitar)
         Me.Controls.Add(Me.cmdAceptar)
         Me.Controls.Add(Me.BottomRightColor)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle

@@ -29,12 +29,6 @@ Public Class Imagen
         dlg.Dispose()
     End Sub
 
-    Private Sub cmdQuitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdQuitar.Click
-        PictureBox1.Image = Nothing
-        direccionImagen = ""
-        iAnterior = Nothing
-    End Sub
-
     Private Sub TrackBar1_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.MouseUp, TrackBar1.KeyUp
         If iAnterior Is Nothing Then Exit Sub
         Brillo(PictureBox1.Image, TrackBar1.Value, Barra)

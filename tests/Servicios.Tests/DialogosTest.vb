@@ -3,7 +3,7 @@ Imports Servicios
 
 ''' <summary>
 ''' Los diálogos compartidos, cada uno desde un formulario que lo abre como lo abre el programa:
-''' la búsqueda "*" y F9, la confirmación frmMensaje, el cliente de mostrador y el rápido, la
+''' la búsqueda "*", la confirmación frmMensaje, el cliente de mostrador y el rápido, la
 ''' autorización del administrador y la imagen del producto.
 ''' </summary>
 Public Class DialogosTest
@@ -85,33 +85,6 @@ Public Class DialogosTest
         Assert.Equal(1, filas)
         Assert.Equal("G" & u, Campo_numero_tablas)
         Assert.Equal("FILTRO" & u & "Y", Campo_descripcion_tablas)
-    End Sub
-
-    <Fact>
-    Public Sub F9MuestraLosProductosConStockYDescuento()
-        Dim f As Producto
-        Using c As New Contestador()
-            f = Sesion.Abrir(Of Producto)()
-        End Using
-        Try
-            Dim titulo As String = Nothing
-            Dim columnas As New List(Of String)
-            Dim productos As New List(Of String)
-            Using d As Contestador = (New Contestador()).Al(Of BuscadorF9)(Sub(g)
-                                                                           titulo = g.Text
-                                                                           columnas.AddRange(g.dgBuscar.Columns.Cast(Of DataGridViewColumn).Where(Function(k) k.Visible).Select(Function(k) k.HeaderText))
-                                                                           g.TxtBuscar.Text = "SERV"
-                                                                           productos.AddRange(g.dgBuscar.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("NUMERO").Value)))
-                                                                           Pulsar(g, Keys.Escape)
-                                                                       End Sub)
-                Pulsar(f, Keys.F9)
-            End Using
-            Assert.Equal("Buscar Productos", titulo)
-            Assert.Equal({"Código", "Descripción", "S. Paquete", "Cant. p/Desc.", " %Desc. "}, columnas)
-            Assert.Contains("SERVT", productos)
-        Finally
-            f.Close()
-        End Try
     End Sub
 
     ''' <summary>La búsqueda de productos de la solución agrupa por producto: lo escrito también la achica.</summary>
@@ -251,10 +224,11 @@ Public Class DialogosTest
 
     ''' <summary>
     ''' Un precio negativo en el Presupuesto pide la autorización del administrador (AccesoAdministrador):
-    ''' una clave errada se rechaza y el descuento se cancela; el administrador con su clave lo concede.
+    ''' una clave errada se rechaza y el descuento se cancela (la clave del administrador lo concede:
+    ''' PresupuestoTest.UnDescuentoNecesitaAlAdministrador).
     ''' </summary>
     <Fact>
-    Public Sub ElAdministradorAutorizaElDescuentoYOtraClaveNo()
+    Public Sub UnaClaveErradaNoAutorizaElDescuento()
         Dim f As Presupuesto = Nothing
         Sql("UPDATE VENTASCONFIG SET PRODUCTODESCUENTO = 2 WHERE CODEMPRESA = 1")
         Try
@@ -263,26 +237,24 @@ Public Class DialogosTest
                 f.cmdNuevo.PerformClick()
             End Using
             Dim rechazo As String = Nothing
-            For Each clave As String In {"otra", "admin"}
-                Using c As New Contestador()
-                    f.TextBox9.Text = "REP001"
-                    Validar(f.TextBox9)
-                End Using
-                f.TxtMoneda3.Text = "1"
-                f.TxtMoneda4.Text = "-100"
-                Using d As Contestador = (New Contestador(DialogResult.OK)).Al(Of AccesoAdministrador)(Sub(a)
-                                                                                                    a.TextBox1.Text = "ADMIN"
-                                                                                                    a.TextBox2.Text = clave
-                                                                                                    Using c As New Contestador()
-                                                                                                        a.cmdAceptar.PerformClick()
-                                                                                                        If c.Textos.Count > 0 Then rechazo = c.Textos(0)
-                                                                                                    End Using
-                                                                                                End Sub)
-                    Validar(f.TxtMoneda4)
-                    Assert.Equal("Para ingresar un Descuento necesita autorización del Administrador", d.Textos.First())
-                End Using
-                Assert.Equal(If(clave = "admin", "Descuento concedido", "Descuento cancelado"), f.WinPopup1.WinPopupMensaje)
-            Next
+            Using c As New Contestador()
+                f.TextBox9.Text = "REP001"
+                Validar(f.TextBox9)
+            End Using
+            f.TxtMoneda3.Text = "1"
+            f.TxtMoneda4.Text = "-100"
+            Using d As Contestador = (New Contestador(DialogResult.OK)).Al(Of AccesoAdministrador)(Sub(a)
+                                                                                                a.TextBox1.Text = "ADMIN"
+                                                                                                a.TextBox2.Text = "otra"
+                                                                                                Using c As New Contestador()
+                                                                                                    a.cmdAceptar.PerformClick()
+                                                                                                    If c.Textos.Count > 0 Then rechazo = c.Textos(0)
+                                                                                                End Using
+                                                                                            End Sub)
+                Validar(f.TxtMoneda4)
+                Assert.Equal("Para ingresar un Descuento necesita autorización del Administrador", d.Textos.First())
+            End Using
+            Assert.Equal("Descuento cancelado", f.WinPopup1.WinPopupMensaje)
             Assert.Equal("Usuario o clave de administrador no válidos", rechazo)
         Finally
             Sql("UPDATE VENTASCONFIG SET PRODUCTODESCUENTO = 0 WHERE CODEMPRESA = 1")

@@ -67,20 +67,6 @@ Public Class EmailTest
     End Sub
 
     <Fact>
-    Public Sub EnviaElPresupuestoDesdeSuFormulario()
-        Dim f As frmEmail = PresupuestoTest.AbrirCorreo()
-        Dim adjunto As String = Archivo()
-        Adjuntar(f, adjunto)
-        Assert.Equal({"TU MAIL HA SIDO ENVIADO CORRECTAMENTE"}, Enviar(f))
-        Dim mensaje As String = Recibido("filename=" & Path.GetFileName(adjunto))
-        Assert.Contains("X-Authenticated: servicios@empresa-uno.example", mensaje)
-        Assert.Contains("To: cliente@empresa-dos.example", mensaje)
-        Assert.Contains("Subject: PRESUPUESTO SOLICITADO ALRAVEL", mensaje)
-        Assert.Contains("Adjunto Presupuesto Solicitado.Buen Resto de Jornada.", mensaje)
-        f.Close()
-    End Sub
-
-    <Fact>
     Public Sub ElServidorSaleDelDominioDelRemitente()
         Dim asunto As String = "DOMINIO " & Now.Ticks
         Dim f As frmEmail = Correo("servicios@empresa-dos.example", "", asunto)

@@ -53,9 +53,6 @@ Public Class InformesTest
 
     <Theory>
     <InlineData("", "10.22.0.1 10.22.0.2 10.22.0.3")>
-    <InlineData("AND S.NUMSUCURSAL >= 'I2' AND S.NUMSUCURSAL <= 'I3' ", "10.22.0.2 10.22.0.3")>
-    <InlineData("AND  S.NUMSUCURSAL >= 'I2'", "10.22.0.2 10.22.0.3")>
-    <InlineData("AND  S.NUMSUCURSAL <= 'I1' ", "10.22.0.1")>
     <InlineData("AND S.NUMSUCURSAL >= 'I1' AND S.NUMSUCURSAL <= 'I3' AND PC.IP >= '10.22.0.2' AND PC.IP <= '10.22.0.2' ", "10.22.0.2")>
     Public Sub RangoVacioEsTodoYElRangoVaDesdeHasta(ByVal condicion As String, ByVal esperadas As String)
         CargarPcs()

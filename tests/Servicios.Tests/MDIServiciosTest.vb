@@ -37,27 +37,6 @@ Public Class MDIServiciosTest
         Assert.Empty(fallas)
     End Sub
 
-    ''' <summary>"Ver Documento..." pide el archivo y abre Texto con él; sin archivo no abre nada.</summary>
-    <Fact>
-    Public Sub VerDocumentoPideElArchivoYLoMuestra()
-        Sesion.Iniciar()
-        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "servicios-documento.txt")
-        IO.File.WriteAllText(archivo, "Garantia de seis meses")
-        Dim antes() As Form = MDI.MdiChildren
-        Using c As New Contestador(DialogResult.Cancel)
-            MDI.mnuTexto.PerformClick()
-        End Using
-        Assert.Empty(MDI.MdiChildren.Except(antes))
-
-        Using d As Contestador = (New Contestador()).Escribir(archivo)
-            MDI.mnuTexto.PerformClick()
-        End Using
-        Dim texto As Texto = MDI.MdiChildren.Except(antes).OfType(Of Texto).Single()
-        Assert.Equal(archivo, texto.direccion)
-        Assert.Equal("Garantia de seis meses", texto.RichTextBox1.Text.Trim())
-        texto.Close()
-    End Sub
-
     ''' <summary>
     ''' Las acciones del menú Archivo: registrar los módulos de ElriVo.xml, cargar los parámetros
     ''' contables, volver a aplicar letras y colores a los formularios abiertos, y la presentación.

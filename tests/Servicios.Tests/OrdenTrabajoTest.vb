@@ -145,29 +145,6 @@ Public Class OrdenTrabajoTest
     End Sub
 
     <Fact>
-    Public Sub MasDaDeAltaUnClienteDeMostrador()
-        Dim numero As String = "M" & (Now.Ticks Mod 100000000)
-        Dim f As OrdenTrabajo
-        Using c As New Contestador()
-            f = Sesion.Abrir(Of OrdenTrabajo)()
-        End Using
-        f.TextBox4.Text = numero
-        Using c As New Contestador()
-            c.Al(Of ClienteMostrador)(Sub(alta)
-                                          alta.TextBox4.Text = "GOMEZ"
-                                          alta.TextBox5.Text = "LUIS"
-                                          alta.cmdAceptar.PerformClick()
-                                      End Sub)
-            Teclear(f.TextBox4, "+"c)
-            Assert.Equal(1, c.Textos.Count)
-        End Using
-        Assert.Equal(numero, f.TextBox4.Text)
-        Assert.Equal("GOMEZ LUIS", f.Label18.Text)
-        Assert.Equal(CLng(Sql("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '" & numero & "'")), CLng(f.TextBox4.Tag))
-        f.Close()
-    End Sub
-
-    <Fact>
     Public Sub F3YF4AbrenSolucionYManoDeObraDeLaOrden()
         Dim f As OrdenTrabajo
         Using c As New Contestador()

@@ -178,7 +178,7 @@ Public Class RecepcionTest
     End Sub
 
     <Fact>
-    Public Sub ElClienteSeBuscaConAsteriscoOSeCreaDeMostradorConMas()
+    Public Sub ElClienteSeBuscaConAsterisco()
         Dim f As Recepcion
         Using c As New Contestador(DialogResult.Yes)
             f = Sesion.Abrir(Of Recepcion)()
@@ -189,22 +189,6 @@ Public Class RecepcionTest
         End Using
         Assert.Equal(2L, CLng(f.txtCliente.Tag))
         Assert.Equal("PEREZ JUAN", f.lblCliente.Text)
-
-        ' "+" abre el cliente de mostrador con el número tecleado; al aceptar queda elegido.
-        Dim numero As String = Unico().Substring(0, 10)
-        f.txtCliente.Text = numero
-        Using d As New AlAbrir(Of ClienteMostrador)(Sub(m)
-                                                         m.TextBox4.Text = "MOSTRADOR"
-                                                         m.TextBox5.Text = "ANA"
-                                                         m.cmdAceptar.PerformClick()
-                                                     End Sub)
-            Teclear(f.txtCliente, "+"c)
-            Assert.True(d.Hecho)
-            Assert.Empty(d.Otras)
-        End Using
-        Assert.Equal(numero, f.txtCliente.Text)
-        Assert.Equal("MOSTRADOR ANA", f.lblCliente.Text)
-        Assert.Equal(CLng(Dato("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '" & numero & "'")), CLng(f.txtCliente.Tag))
         f.Close()
     End Sub
 

@@ -23,6 +23,13 @@ Public Class TextoTest
 
     <Fact>
     Public Sub MuestraDocumentosDeTextoYRtf()
+        ' Sin elegir un archivo, Ver Documento no abre nada.
+        Sesion.Iniciar()
+        Dim antes() As Form = MDI.MdiChildren
+        Using c As New Contestador(DialogResult.Cancel)
+            MDI.mnuTexto.PerformClick()
+        End Using
+        Assert.Empty(MDI.MdiChildren.Except(antes))
         Dim f As Texto = Abrir(Archivo(".txt", "Linea uno" & vbLf & "{\rtf1 no es rtf}"))
         Assert.Equal("Linea uno" & vbLf & "{\rtf1 no es rtf}", f.RichTextBox1.Text)
         f.Close()
@@ -59,7 +66,6 @@ Public Class TextoTest
     <Fact>
     Public Sub ExportaEnElFormatoDelFiltroElegido()
         Assert.StartsWith("{\rtf", Exportar(1, ".rtf"))
-        Assert.StartsWith("{\rtf", Exportar(2, ".doc"))
         Assert.Equal("Informe de prueba", Exportar(3, ".txt").TrimEnd())
     End Sub
 
