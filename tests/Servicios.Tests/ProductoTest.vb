@@ -354,4 +354,34 @@ Public Class ProductoTest
         End Using
     End Sub
 
+    ''' <summary>Un clic del ratón en el botón: se presiona y se suelta, como llega de la pantalla.</summary>
+    Private Shared Sub ClicDeRaton(ByVal boton As Button)
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        wndProc.Invoke(boton, New Object() {Message.Create(boton.Handle, &H201, New IntPtr(1), New IntPtr(&H50005))})
+        wndProc.Invoke(boton, New Object() {Message.Create(boton.Handle, &H202, IntPtr.Zero, New IntPtr(&H50005))})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub EnterPasaPorComisionYElRatonGraba()
+        Dim f As Producto = Abrir()
+        Dim barra As String = Unico("PH")
+        f.cmdNuevo.PerformClick()
+        LlenarObligatorios(f, barra)
+        ' Enter sigue la cadena de Costos: % Comisión, Costo Promedio, Moneda, Costo Anterior.
+        f.cmdCostos.PerformClick()
+        f.TxtMoneda3.Focus()
+        Digitar(f.TxtMoneda3, "5")
+        For Each c As Control In {f.TxtMoneda3, f.TxtMoneda6, f.TextBox12}
+            Teclear(c, ChrW(13))
+        Next
+        Assert.True(f.TxtMoneda5.Focused)
+        ' Con el foco en una caja vacía del panel, un clic en Grabar graba.
+        Using c As New Contestador()
+            ClicDeRaton(f.cmdGrabar)
+        End Using
+        Assert.Equal(5D, CDec(Sql("SELECT PORCENCOMI FROM PRODUCTOS WHERE CODIGOBARRA = @P0", barra)))
+        f.Close()
+    End Sub
+
 End Class
