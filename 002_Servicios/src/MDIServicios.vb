@@ -2,9 +2,20 @@ Public Class MDIServicios
 
     '<<Subrutina Abrir>>
     '<<Descripción: Abre un formulario como hijo del MDI, para que ActualizaFormulario lo alcance>>
+    ' Mono scales a form by its AutoScaleBaseSize when it first shows it; a child already maximised
+    ' then is scaled against the maximised size and keeps its anchored controls past its edges. So
+    ' the form is shown normal and, if it is still normal, gets its designed state afterwards. A form
+    ' with its own menu stays normal: Mono shows no menu of a maximised child beside the MenuStrip.
     Private Sub Abrir(ByVal formulario As Form)
+        Dim estado As FormWindowState = formulario.WindowState
+        formulario.WindowState = FormWindowState.Normal
         formulario.MdiParent = Me
         formulario.Show()
+        If Not formulario.Menu Is Nothing Then
+            formulario.WindowState = FormWindowState.Normal
+        ElseIf formulario.WindowState = FormWindowState.Normal Then
+            formulario.WindowState = estado
+        End If
     End Sub
 
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -92,4 +92,46 @@ Public Class MDIServiciosTest
         Assert.InRange(reloj.ElapsedMilliseconds, 900, 10000)
     End Sub
 
+    Private Shared Function Botones(ByVal c As Control) As IEnumerable(Of Button)
+        Return c.Controls.OfType(Of Button)().Concat(c.Controls.Cast(Of Control)().SelectMany(AddressOf Botones))
+    End Function
+
+    ''' <summary>
+    ''' Presupuesto, Recepción y Texto, que el diseñador abre maximizados, abiertos desde el menú: los
+    ''' botones de los dos primeros quedan dentro de lo que se ve de la ventana principal, y el menú
+    ''' propio de Texto, abierto sobre ellos, es el que la ventana principal muestra.
+    ''' </summary>
+    <Fact>
+    Public Sub LosFormulariosMaximizadosSeVenEnLaVentana()
+        Sesion.Iniciar()
+        Dim cliente As MdiClient = MDI.Controls.OfType(Of MdiClient)().Single()
+        Dim fuera As New List(Of String)
+        Dim abiertos As New List(Of Form)
+        For Each entrada As ToolStripMenuItem In {MDI.mnuPresupuesto, MDI.mnuRecepcion}
+            Dim antes() As Form = MDI.MdiChildren
+            Using c As New Contestador()
+                entrada.PerformClick()
+                Application.DoEvents()
+            End Using
+            Dim f As Form = MDI.MdiChildren.Except(antes).Single()
+            abiertos.Add(f)
+            Dim visible As Rectangle = Rectangle.Intersect(cliente.RectangleToScreen(cliente.ClientRectangle), f.RectangleToScreen(f.ClientRectangle))
+            fuera.AddRange(From b In Botones(f) Where b.Visible AndAlso Not visible.Contains(b.RectangleToScreen(b.ClientRectangle)) Select f.Name & "." & b.Name)
+        Next
+        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "servicios-documento.txt")
+        IO.File.WriteAllText(archivo, "Garantia de seis meses")
+        Using d As Contestador = (New Contestador()).Escribir(archivo)
+            MDI.mnuTexto.PerformClick()
+        End Using
+        Dim texto As Texto = MDI.MdiChildren.OfType(Of Texto).Single()
+        ' El menú que dibuja la ventana principal (ActiveMenu, interno de Mono).
+        Dim menus() As Object = {texto.MergedMenu, GetType(Form).GetProperty("ActiveMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(MDI)}
+        texto.Close()
+        Using c As New Contestador(DialogResult.No)
+            abiertos.ForEach(Sub(f) f.Close())
+        End Using
+        Assert.Empty(fuera)
+        Assert.Same(menus(0), menus(1))
+    End Sub
+
 End Class

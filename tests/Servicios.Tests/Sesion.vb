@@ -33,8 +33,7 @@ Public Module Sesion
     Public Function Abrir(Of T As {Form, New})() As T
         Iniciar()
         Dim formulario As New T
-        formulario.MdiParent = MDI
-        formulario.Show()
+        GetType(MDIServicios).GetMethod("Abrir", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(MDI, New Object() {formulario})
         Application.DoEvents()
         Return formulario
     End Function
