@@ -19,10 +19,9 @@ public sealed partial class Engine : IDisposable
 {
     static readonly CultureInfo Inv = CultureInfo.InvariantCulture;
     readonly NpgsqlConnection pg;
-    public int Spid;
     public bool Log = true;
     string batchText;
-    int tranCount, lastError, fetchStatus = -1; long rowCount; ulong descriptor; static long nextDescriptor;
+    int tranCount, lastError, fetchStatus = -1; ulong descriptor; static long nextDescriptor;
     bool noCount, inRpc, anyError;
     Dictionary<string, Var> vars = new(StringComparer.OrdinalIgnoreCase);
     Dictionary<string, object> prms = new(StringComparer.OrdinalIgnoreCase);
@@ -128,7 +127,7 @@ public sealed partial class Engine : IDisposable
             {
                 var sql = Dml((DataModificationStatement)st);
                 long n = Pg(sql);
-                rowCount = n; lastError = 0;
+                lastError = 0;
                 Done(st is InsertStatement ? 0xC3 : st is DeleteStatement ? 0xC4 : 0xC5, n);
                 break;
             }
@@ -204,14 +203,14 @@ public sealed partial class Engine : IDisposable
                 var last = rows[^1];
                 for (int k = 0; k < qs.SelectElements.Count; k++) { var v = GetVar(((SelectSetVariable)qs.SelectElements[k]).Variable.Name); v.Value = v.Type.Coerce(last[k]); }
             }
-            rowCount = rows.Count; lastError = 0;
+            lastError = 0;
             return;
         }
         var (cols, data) = Query(Translate(sel.QueryExpression, sel));
         FlushDone();
         w.ColMetadata(cols);
         foreach (var r in data) w.Row(cols, r);
-        rowCount = data.Count; lastError = 0;
+        lastError = 0;
         Done(0xC1, data.Count);
     }
 
@@ -240,9 +239,7 @@ public sealed partial class Engine : IDisposable
 
     object Global(string name) => name.ToUpperInvariant() switch
     {
-        "@@TRANCOUNT" => tranCount, "@@ERROR" => lastError, "@@FETCH_STATUS" => fetchStatus,
-        "@@ROWCOUNT" => (int)rowCount, "@@SPID" => (short)Spid, "@@VERSION" => "Microsoft SQL Server (stand-in on PostgreSQL)",
-        "@@SERVERNAME" => "SERVICIOS", "@@LANGUAGE" => "Español", "@@DATEFIRST" => 1,
+        "@@ERROR" => lastError, "@@FETCH_STATUS" => fetchStatus,
         _ => throw new SqlError(50000, 16, $"{name} is not supported by the stand-in."),
     };
 

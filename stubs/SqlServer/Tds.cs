@@ -218,7 +218,6 @@ public sealed class Session
 {
     readonly TcpClient tcp; readonly NetworkStream ns; readonly string pg; Engine engine;
     int packetSize = 4096;
-    static int nextSpid = 51;
     public Session(TcpClient c, string pgConn) { tcp = c; ns = c.GetStream(); pg = pgConn; }
 
     public void Run()
@@ -309,7 +308,6 @@ public sealed class Session
         w.U8(0xAD); w.U16((int)ack.Length); w.Bytes(ack.ToArray());
         if (requested >= 512 && requested <= 32767) { w.EnvChange(4, requested.ToString(), packetSize.ToString()); packetSize = requested; }
         w.Done(0xFD, 0, 0, 0);
-        engine.Spid = Interlocked.Increment(ref nextSpid);
     }
 
     void Rpc(byte[] data, TokenWriter w)

@@ -148,13 +148,8 @@ public sealed partial class Engine
             }
             case CastCall cc: return SqlType.Of(cc.DataType, true).Kind;
             case ConvertCall cv: return SqlType.Of(cv.DataType, true).Kind;
-            case LeftFunctionCall or RightFunctionCall: return Kind.Text;
-            case ParameterlessCall: return Kind.Date;
-            case CoalesceExpression co: return co.Expressions.Select(TypeOf).FirstOrDefault(k => k != Kind.Unknown);
-            case NullIfExpression ni: return TypeOf(ni.FirstExpression);
             case SearchedCaseExpression sc: return CaseKind(sc.WhenClauses.Select(x => x.ThenExpression), sc.ElseExpression);
             case SimpleCaseExpression sc: return CaseKind(sc.WhenClauses.Select(x => x.ThenExpression), sc.ElseExpression);
-            case IIfCall ii: return CaseKind(new[] { ii.ThenExpression }, ii.ElseExpression);
             case ScalarSubquery sq:
                 if (First(sq.QueryExpression) is QuerySpecification qs && qs.SelectElements.FirstOrDefault() is SelectScalarExpression se)
                 { Push(qs.FromClause); try { return TypeOf(se.Expression); } finally { Pop(); } }
@@ -164,11 +159,10 @@ public sealed partial class Engine
                 var a = f.Parameters;
                 switch (f.FunctionName.Value.ToUpperInvariant())
                 {
-                    case "RTRIM": case "LTRIM": case "UPPER": case "LOWER": case "STR": case "SUBSTRING": case "REPLACE": case "REPLICATE":
-                    case "SPACE": case "LEFT": case "RIGHT": case "CONCAT": case "DB_NAME": case "USER_NAME": case "SUSER_SNAME": case "NEWID": case "TRIM":
+                    case "RTRIM": case "LTRIM": case "UPPER": case "STR":
                         return Kind.Text;
-                    case "GETDATE": case "SYSDATETIME": case "DATEADD": case "GETUTCDATE": return Kind.Date;
-                    case "COUNT": case "LEN": case "CHARINDEX": case "YEAR": case "MONTH": case "DAY": case "DATEDIFF": case "DATEPART": case "ISNUMERIC": case "OBJECT_ID": case "DATALENGTH":
+                    case "GETDATE": return Kind.Date;
+                    case "COUNT": case "ISNUMERIC":
                         return Kind.Int;
                     case "ISNULL": return a.Select(TypeOf).FirstOrDefault(k => k != Kind.Unknown);
                     default: return a.Count > 0 ? TypeOf(a[0]) : Kind.Unknown;
@@ -213,7 +207,7 @@ public sealed partial class Engine
     {
         public bool Found;
         public override void Visit(FunctionCall f) =>
-            Found |= f.FunctionName.Value.ToUpperInvariant() is "MAX" or "MIN" or "SUM" or "COUNT" or "AVG" or "COUNT_BIG";
+            Found |= f.FunctionName.Value.ToUpperInvariant() is "MAX" or "MIN" or "SUM" or "COUNT";
         public override void ExplicitVisit(ScalarSubquery s) { }
     }
 
@@ -436,18 +430,6 @@ public sealed partial class Engine
             case ScalarSubquery sq: return "(" + Query(sq.QueryExpression) + ")";
             case CastCall cc: return Cast(cc.Parameter, SqlType.Of(cc.DataType, true), null);
             case ConvertCall cv: return Cast(cv.Parameter, SqlType.Of(cv.DataType, true), cv.Style);
-            case TryCastCall tc: return Cast(tc.Parameter, SqlType.Of(tc.DataType, true), null);
-            case TryConvertCall tv: return Cast(tv.Parameter, SqlType.Of(tv.DataType, true), tv.Style);
-            case ParameterlessCall: return "clock_timestamp()::timestamp(3)";
-            case LeftFunctionCall l: return $"left(({Expr(l.Parameters[0], Kind.Unknown)})::text, {Expr(l.Parameters[1], Kind.Int)})";
-            case RightFunctionCall r: return $"right(({Expr(r.Parameters[0], Kind.Unknown)})::text, {Expr(r.Parameters[1], Kind.Int)})";
-            case CoalesceExpression co:
-            {
-                var k = TypeOf(co);
-                return "coalesce(" + string.Join(", ", co.Expressions.Select(x => Expr(x, k))) + ")";
-            }
-            case NullIfExpression ni: { var k = TypeOf(ni.FirstExpression); return $"nullif({Expr(ni.FirstExpression, k)}, {Expr(ni.SecondExpression, k)})"; }
-            case IIfCall ii: { var k = TypeOf(ii); return $"(CASE WHEN {Bool(ii.Predicate)} THEN {Expr(ii.ThenExpression, k)} ELSE {Expr(ii.ElseExpression, k)} END)"; }
             case SearchedCaseExpression sc:
             {
                 var k = TypeOf(sc);
@@ -470,11 +452,6 @@ public sealed partial class Engine
         var a = f.Parameters; var name = f.FunctionName.Value.ToUpperInvariant();
         string A(int i, Kind k = Kind.Unknown) => Expr(a[i], k);
         string T(int i) => TypeOf(a[i]) switch { Kind.Bool => $"({A(i)})::int::text", Kind.Date => $"to_char({A(i)}, 'Mon DD YYYY HH12:MIAM')", _ => $"({A(i)})::text" };
-        string Part(int i) => (a[i] as ColumnReferenceExpression)?.MultiPartIdentifier.Identifiers[^1].Value.ToLowerInvariant() switch
-        {
-            "yy" or "yyyy" or "year" => "year", "mm" or "m" or "month" => "month", "dd" or "d" or "day" or "dy" or "y" or "dayofyear" => "day",
-            "hh" or "hour" => "hour", "mi" or "n" or "minute" => "minute", "ss" or "s" or "second" => "second", "dw" or "weekday" => "dow", var p => p,
-        };
         switch (name)
         {
             case "ISNULL":
@@ -482,40 +459,14 @@ public sealed partial class Engine
                 var k = TypeOf(f);
                 return $"coalesce({A(0, k)}, {A(1, k)})";
             }
-            case "GETDATE": case "SYSDATETIME": return "clock_timestamp()::timestamp(3)";
-            case "GETUTCDATE": return "(clock_timestamp() AT TIME ZONE 'UTC')::timestamp(3)";
-            case "RTRIM": case "LTRIM": case "UPPER": case "LOWER": return $"{name.ToLowerInvariant()}({T(0)})";
-            case "TRIM": return $"btrim({T(0)})";
-            case "LEN": return $"length(rtrim({T(0)}))";
-            case "DATALENGTH": return $"octet_length({A(0)})";
-            case "SUBSTRING": return $"substring({T(0)} from {A(1, Kind.Int)} for {A(2, Kind.Int)})";
-            case "REPLACE": return $"replace({T(0)}, {A(1, Kind.Text)}, {A(2, Kind.Text)})";
-            case "CHARINDEX": return $"strpos({T(1)}, {A(0, Kind.Text)})";
-            case "REPLICATE": return $"repeat({T(0)}, {A(1, Kind.Int)})";
-            case "SPACE": return $"repeat(' ', {A(0, Kind.Int)})";
+            case "GETDATE": return "clock_timestamp()::timestamp(3)";
+            case "RTRIM": case "LTRIM": case "UPPER": return $"{name.ToLowerInvariant()}({T(0)})";
             case "STR": return $"tsql_str(({A(0, Kind.Num)})::numeric" + (a.Count > 1 ? ", " + A(1, Kind.Int) : "") + (a.Count > 2 ? ", " + A(2, Kind.Int) : "") + ")";
             case "ROUND": return $"round(({A(0, Kind.Num)})::numeric, {A(1, Kind.Int)})";
-            case "CEILING": return $"ceil({A(0, Kind.Num)})";
-            case "YEAR": case "MONTH": case "DAY": return $"extract({name.ToLowerInvariant()} from {A(0, Kind.Date)})::int";
-            case "DATEPART": return $"extract({Part(0)} from {A(1, Kind.Date)})::int";
-            case "DATEADD": return $"({A(2, Kind.Date)} + ({A(1, Kind.Num)}) * interval '1 {Part(0)}')";
-            case "DATEDIFF":
-                return Part(0) switch
-                {
-                    "year" => $"(extract(year from {A(2, Kind.Date)}) - extract(year from {A(1, Kind.Date)}))::int",
-                    "month" => $"((extract(year from {A(2, Kind.Date)}) - extract(year from {A(1, Kind.Date)})) * 12 + extract(month from {A(2, Kind.Date)}) - extract(month from {A(1, Kind.Date)}))::int",
-                    "day" => $"(({A(2, Kind.Date)})::date - ({A(1, Kind.Date)})::date)",
-                    var p => $"floor(extract(epoch from ({A(2, Kind.Date)}) - ({A(1, Kind.Date)})) / {(p == "hour" ? 3600 : p == "minute" ? 60 : 1)})::int",
-                };
-            case "COUNT": case "COUNT_BIG":
-                return "count(" + (f.UniqueRowFilter == UniqueRowFilter.Distinct ? "DISTINCT " : "") + string.Join(", ", a.Select(x => Expr(x, Kind.Unknown))) + ")" + (name == "COUNT" ? "::int" : "");
-            case "SUM": case "MAX": case "MIN": case "AVG":
+            case "COUNT":
+                return "count(" + (f.UniqueRowFilter == UniqueRowFilter.Distinct ? "DISTINCT " : "") + string.Join(", ", a.Select(x => Expr(x, Kind.Unknown))) + ")::int";
+            case "SUM": case "MAX": case "MIN":
                 return name.ToLowerInvariant() + "(" + (f.UniqueRowFilter == UniqueRowFilter.Distinct ? "DISTINCT " : "") + A(0) + ")";
-            case "NEWID": return "gen_random_uuid()::text";
-            case "OBJECT_ID": return $"to_regclass(lower(replace({T(0)}, 'dbo.', '')))::oid::int";
-            case "DB_NAME": return "'Servicios'";
-            case "USER_NAME": return "'dbo'";
-            case "SUSER_SNAME": return "'sa'";
             case "ISNUMERIC": return $"(CASE WHEN {T(0)} ~ '^\\s*[-+]?([0-9]+\\.?[0-9]*|\\.[0-9]+)\\s*$' THEN 1 ELSE 0 END)";
             default: return name.ToLowerInvariant() + "(" + string.Join(", ", a.Select(x => Expr(x, Kind.Unknown))) + ")";
         }
@@ -523,10 +474,7 @@ public sealed partial class Engine
 
     static readonly Dictionary<int, string> DateStyles = new()
     {
-        [1] = "MM/DD/YY", [101] = "MM/DD/YYYY", [2] = "YY.MM.DD", [102] = "YYYY.MM.DD", [3] = "DD/MM/YY", [103] = "DD/MM/YYYY", [4] = "DD.MM.YY", [104] = "DD.MM.YYYY",
-        [5] = "DD-MM-YY", [105] = "DD-MM-YYYY", [8] = "HH24:MI:SS", [108] = "HH24:MI:SS", [10] = "MM-DD-YY", [110] = "MM-DD-YYYY", [12] = "YYMMDD", [112] = "YYYYMMDD",
-        [20] = "YYYY-MM-DD HH24:MI:SS", [120] = "YYYY-MM-DD HH24:MI:SS", [21] = "YYYY-MM-DD HH24:MI:SS.MS", [121] = "YYYY-MM-DD HH24:MI:SS.MS",
-        [114] = "HH24:MI:SS:MS", [126] = "YYYY-MM-DD\"T\"HH24:MI:SS.MS",
+        [103] = "DD/MM/YYYY", [112] = "YYYYMMDD", [120] = "YYYY-MM-DD HH24:MI:SS",
     };
 
     /// <summary>CAST / CONVERT with SQL Server's results (style 103 = dd/mm/yyyy, VARCHAR without length = 30).</summary>
