@@ -90,4 +90,8 @@ Public Class Texto
         direccion = ""
         RichTextBox1.Text = ""
     End Sub
+
+    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+        Me.Close()
+    End Sub
 End Class

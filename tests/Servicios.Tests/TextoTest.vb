@@ -46,7 +46,9 @@ Public Class TextoTest
         f.MenuItem8.PerformClick()
         Assert.Equal("", f.RichTextBox1.Text)
         Assert.Equal("", f.direccion)
-        f.Close()
+        ' Archivo > Salir cierra el visor.
+        f.MenuItem5.PerformClick()
+        Assert.DoesNotContain(f, MDI.MdiChildren)
     End Sub
 
     ''' <summary>Exporta el documento RTF de prueba con el tipo de archivo elegido en el diálogo y
