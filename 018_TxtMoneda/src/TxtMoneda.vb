@@ -46,6 +46,9 @@ Public Class TxtMoneda
         ElseIf e.KeyChar = strComa Then
             'Una sola coma, y solo si el importe lleva decimales.
             If intDecimales = 0 Or (intComa >= 0 And Not MyBase.SelectedText.Contains(strComa)) Then e.Handled = True
+        ElseIf e.KeyChar = "-" Then
+            'Un solo signo menos, al comienzo: un precio negativo es un descuento.
+            If MyBase.SelectionStart > 0 Or (Me.Text.Contains("-") And Not MyBase.SelectedText.Contains("-")) Then e.Handled = True
         Else
             e.Handled = True
         End If

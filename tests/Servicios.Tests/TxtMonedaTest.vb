@@ -18,6 +18,15 @@ Public Class TxtMonedaTest
             Validar(c)
             Assert.Equal("7,00", c.Text)
             Assert.Equal("7.00", c.TxtMonedaBase)
+
+            ' Un solo signo menos, al comienzo.
+            c.Text = ""
+            Digitar(c, "5-")
+            c.SelectionStart = 0
+            Digitar(c, "-")
+            c.SelectionStart = 0
+            Digitar(c, "-")
+            Assert.Equal("-5", c.Text)
         End Using
     End Sub
 
