@@ -7,6 +7,7 @@ Public Class MDIServicios
     ' the form is shown normal and, if it is still normal, gets its designed state afterwards. A form
     ' with its own menu stays normal: Mono shows no menu of a maximised child beside the MenuStrip.
     Private Sub Abrir(ByVal formulario As Form)
+        SoltarBindings(formulario)
         Dim estado As FormWindowState = formulario.WindowState
         formulario.WindowState = FormWindowState.Normal
         formulario.MdiParent = Me
@@ -16,6 +17,23 @@ Public Class MDIServicios
         ElseIf formulario.WindowState = FormWindowState.Normal Then
             formulario.WindowState = estado
         End If
+    End Sub
+
+    ' Under Mono a binding taken off a control still writes the control back on Validating, and
+    ' cancels the focus change or the close when that fails (an emptied box). So each binding stops
+    ' writing back as it is taken off.
+    Private Sub SoltarBindings(ByVal control As Control)
+        AddHandler control.DataBindings.CollectionChanging, AddressOf QuitandoBindings
+        For Each hijo As Control In control.Controls
+            SoltarBindings(hijo)
+        Next
+    End Sub
+
+    Private Sub QuitandoBindings(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+        If e.Action = System.ComponentModel.CollectionChangeAction.Add Then Exit Sub
+        For Each b As Binding In CType(sender, BindingsCollection)
+            If e.Element Is Nothing OrElse e.Element Is b Then b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
     End Sub
 
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -721,13 +721,6 @@ Public Class PedidoMateriales
 
     Private Sub LimpiarDatabinds()
 
-        ' Under Mono a cleared binding still writes its control back on Validating and cancels the
-        ' focus change when that fails (an emptied code box), so the bindings stop writing first.
-        For Each c As Control In New Control() {Me, TextBox1, TextBox2, TextBox4, TextBox7, TextBox3, TxtMoneda1, TxtMoneda2, Fecha1}
-            For Each b As Binding In c.DataBindings
-                b.DataSourceUpdateMode = DataSourceUpdateMode.Never
-            Next
-        Next
         Me.DataBindings.Clear()
         TextBox1.DataBindings.Clear()
         TextBox2.DataBindings.Clear()

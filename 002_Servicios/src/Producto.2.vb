@@ -381,14 +381,6 @@ Partial Public Class Producto
     ''' property twice throws.
     ''' </summary>
     Private Sub LimpiarDatabinds()
-        ' Under Mono a cleared binding still writes its control back on Validating and cancels the
-        ' focus change when that fails (an emptied amount box), so the bindings stop writing first.
-        For Each c As Control In New Control() {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8, TextBox9, TextBox10, TextBox11, TextBox12, TextBox13, TextBox14, TextBox15, TextBox17, TextBox19, TextBox25, Fecha1, _
-                TxtMoneda1, TxtMoneda2, TxtMoneda3, TxtMoneda4, TxtMoneda5, TxtMoneda6, TxtMoneda7, TxtMoneda8, TxtMoneda9, TxtMoneda10, TxtMoneda11, TxtMoneda12, TxtConta1, TxtConta2, TxtConta3, CheckBox1, FlatCheckBox1, FlatCheckBox2}
-            For Each b As Binding In c.DataBindings
-                b.DataSourceUpdateMode = DataSourceUpdateMode.Never
-            Next
-        Next
         Me.DataBindings.Clear()
         TextBox1.DataBindings.Clear()
         TextBox2.DataBindings.Clear()

@@ -105,15 +105,16 @@ Public Class Funcion
 #End Region
 
 #Region "Validación de Controles"
-    ' Sólo actúa con el botón habilitado (formulario en edición). Busca txt.Text en campoNumero:
-    ' deja el código en txt.Tag y la descripción en lbl.Text. Devuelve "0" si está bien.
+    ' Una caja vacía deja el código en 0; lo demás sólo con el botón habilitado (formulario en
+    ' edición). Busca txt.Text en campoNumero: deja el código en txt.Tag y la descripción en
+    ' lbl.Text. Devuelve "0" si está bien.
     Public Function validacion_codigo_tabla_dependiente(ByVal boton As Button, ByVal txt As TextBox, ByVal lbl As Label, ByVal campoCodigo As String, ByVal tabla As String, ByVal campoDescripcion As String, ByVal campoNumero As String, ByVal empresa As String) As String
-        If Not boton.Enabled Then Return "0"
         If txt.Text.Trim = "" Then
             txt.Tag = 0
             lbl.Text = ""
             Return "0"
         End If
+        If Not boton.Enabled Then Return "0"
         Dim fila() As Object = PrimeraFila("SELECT " & campoCodigo & ", RTRIM(" & campoDescripcion & ") FROM " & tabla & " WHERE " & campoNumero & " = @VALOR AND CODEMPRESA = " & empresa, txt.Text.Trim)
         If fila Is Nothing Then
             txt.Tag = 0
