@@ -193,6 +193,25 @@ Public Class RecepcionTest
     End Sub
 
     <Fact>
+    Public Sub UnClicEnLaGrillaVaciaDevuelveElFocoSinCerrarNada()
+        Dim f As Recepcion
+        Using c As New Contestador(DialogResult.Yes)
+            f = Sesion.Abrir(Of Recepcion)()
+        End Using
+        Assert.Null(f.dgDetalle.DataSource)
+        f.dgDetalle.Focus()
+        Evento(f.dgDetalle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, f.dgDetalle.Height - 5, 0))
+        Assert.True(f.txtProducto.Focused)
+        f.dgDetalle.Focus()
+        f.txtContacto.Focus()
+        Application.DoEvents()
+        Assert.True(f.txtContacto.Focused)
+        Assert.Null(f.dgDetalle.DataSource)
+        Assert.False(f.IsDisposed)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub GrabarPideCadaDatoDeLaCabeceraYElDetalle()
         Dim f As Recepcion = Cargar(Unico())
         Using c As New Contestador(DialogResult.Yes)
