@@ -22,9 +22,6 @@ Public Class MDIServicios
     ' Under Mono a binding taken off a control still writes the control back on Validating, and
     ' cancels the focus change or the close when that fails (an emptied box). So each binding stops
     ' writing back as it is taken off.
-    ' Mono's DataGrid also ends its edit through its list manager as it loses the focus, and has
-    ' none while its DataSource is Nothing (an empty detail grid); so that grid gets an empty list
-    ' while it is left, and Nothing again right after.
     Private Sub SoltarBindings(ByVal control As Control)
         AddHandler control.DataBindings.CollectionChanging, AddressOf QuitandoBindings
         If TypeOf control Is DataGrid Then AddHandler control.Leave, AddressOf DejandoGrilla
@@ -33,6 +30,9 @@ Public Class MDIServicios
         Next
     End Sub
 
+    ' Mono's DataGrid ends its edit through its list manager as it loses the focus, and has
+    ' none while its DataSource is Nothing (an empty detail grid); so that grid gets an empty list
+    ' while it is left, and Nothing again right after.
     Private Sub DejandoGrilla(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim grilla As DataGrid = CType(sender, DataGrid)
         If Not grilla.DataSource Is Nothing Then Exit Sub

@@ -194,10 +194,7 @@ Public Class RecepcionTest
 
     <Fact>
     Public Sub UnClicEnLaGrillaVaciaDevuelveElFocoSinCerrarNada()
-        Dim f As Recepcion
-        Using c As New Contestador(DialogResult.Yes)
-            f = Sesion.Abrir(Of Recepcion)()
-        End Using
+        Dim f As Recepcion = Cargar(Unico())
         Assert.Null(f.dgDetalle.DataSource)
         f.dgDetalle.Focus()
         Evento(f.dgDetalle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, f.dgDetalle.Height - 5, 0))
