@@ -9,7 +9,7 @@ Imports Servicios
 Public Class DialogosTest
 
     Private Shared Function Unico() As String
-        Return (DateTime.Now.Ticks Mod 100000000L).ToString()
+        Return (DateTime.Now.Ticks Mod 100000000L).ToString("D8")
     End Function
 
     Private Shared Function NuevoCliente(ByVal empresa As Integer, ByVal numero As String, ByVal apellido As String) As Decimal
