@@ -7,8 +7,9 @@ packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //'
 log=$(mktemp)
 
 # One run of both test assemblies on a freshly loaded database. Mono's libgdiplus can abort in
-# native code (fonts freed by the finalizer thread); its crash reporter then hangs, so a crashed
-# run is stopped and reported as status 99. A run still going after 15 minutes is stopped (124).
+# native code (fonts freed by the finalizer thread); its crash reporter then hangs or the run
+# aborts, so a crashed run is stopped and reported as status 99. A run still going after 15
+# minutes is stopped (124).
 run() {
   bash start.sh --services --fresh || return
   # Mono's file dialogs start in the folder remembered here; one that no longer exists sends typed
@@ -32,6 +33,7 @@ run() {
   local status=0
   wait "$pid" || status=$?
   cat "$log"
+  if grep -q "Native Crash Reporting" "$log"; then return 99; fi
   return "$status"
 }
 
