@@ -21,26 +21,36 @@ Public Class MDIServicios
 
     ' Under Mono a binding taken off a control still writes the control back on Validating, and
     ' cancels the focus change or the close when that fails (an emptied box). So each binding stops
-    ' writing back as it is taken off.
-    Private Sub SoltarBindings(ByVal control As Control)
+    ' writing back as it is taken off. A form that another form shows with ShowDialog comes here too.
+    Friend Shared Sub SoltarBindings(ByVal control As Control)
         AddHandler control.DataBindings.CollectionChanging, AddressOf QuitandoBindings
-        If TypeOf control Is DataGrid Then AddHandler control.Leave, AddressOf DejandoGrilla
+        If TypeOf control Is DataGrid Then
+            AddHandler control.Enter, AddressOf GrillaSinLista
+            AddHandler control.Leave, AddressOf GrillaSinLista
+        End If
         For Each hijo As Control In control.Controls
             SoltarBindings(hijo)
         Next
     End Sub
 
-    ' Mono's DataGrid ends its edit through its list manager as it loses the focus, and has
-    ' none while its DataSource is Nothing (an empty detail grid); so that grid gets an empty list
-    ' while it is left, and Nothing again right after.
-    Private Sub DejandoGrilla(ByVal sender As Object, ByVal e As System.EventArgs)
+    ' Mono's DataGrid starts an edit as it gets the focus and ends it through its list manager as it
+    ' loses it, and has none while its DataSource is Nothing; an emptied grid also keeps its old
+    ' columns as its current style. So that grid gets an empty table, with a style of its own in
+    ' place of the old columns, while it is entered or left, and Nothing again right after.
+    Private Shared Sub GrillaSinLista(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim grilla As DataGrid = CType(sender, DataGrid)
         If Not grilla.DataSource Is Nothing Then Exit Sub
-        grilla.DataSource = New Object() {}
-        grilla.BeginInvoke(New MethodInvoker(Sub() grilla.DataSource = Nothing))
+        Dim vacia As New DataTable("GrillaSinLista")
+        Dim estilo As New DataGridTableStyle With {.MappingName = vacia.TableName}
+        grilla.TableStyles.Add(estilo)
+        grilla.DataSource = vacia
+        grilla.BeginInvoke(New MethodInvoker(Sub()
+                                                 If grilla.DataSource Is vacia Then grilla.DataSource = Nothing
+                                                 grilla.TableStyles.Remove(estilo)
+                                             End Sub))
     End Sub
 
-    Private Sub QuitandoBindings(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+    Private Shared Sub QuitandoBindings(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
         If e.Action = System.ComponentModel.CollectionChangeAction.Add Then Exit Sub
         For Each b As Binding In CType(sender, BindingsCollection)
             If e.Element Is Nothing OrElse e.Element Is b Then b.DataSourceUpdateMode = DataSourceUpdateMode.Never

@@ -13,6 +13,7 @@ Partial Public Class OrdenTrabajo
         If Not Me.Tag = 0 Then
             Dim solucion As New OrdenTrabajoSolucion
             solucion.codOrdenTrabajo = Me.Tag
+            MDIServicios.SoltarBindings(solucion)
             solucion.ShowDialog()
         Else
             Principal.Mensaje("Primero debe grabar esta Orden de Trabajo")
@@ -25,6 +26,7 @@ Partial Public Class OrdenTrabajo
         If Not Me.Tag = 0 Then
             Dim manoObra As New OrdenTrabajoManoObra
             manoObra.codOrdenTrabajo = Me.Tag
+            MDIServicios.SoltarBindings(manoObra)
             manoObra.ShowDialog()
         Else
             Principal.Mensaje("Primero debe grabar esta Orden de Trabajo")

@@ -1747,6 +1747,7 @@ Public Class Recepcion
         ' Tag 0 means the reception has not been saved yet.
         If Not Me.Tag = 0 Then
             Dim Orden As New OrdenTrabajo
+            MDIServicios.SoltarBindings(Orden)
             Orden.ShowDialog()
         Else
             Mensaje("Primero debe grabar esta Recepcion")

@@ -194,17 +194,28 @@ Public Class RecepcionTest
 
     <Fact>
     Public Sub UnClicEnLaGrillaVaciaDevuelveElFocoSinCerrarNada()
+        ' Primero la grilla que nunca tuvo líneas, después la que vació Nuevo tras grabar una; al
+        ' cancelar, la grilla vuelve a mostrar las líneas de la recepción que queda en pantalla.
         Dim f As Recepcion = Cargar(Unico())
-        Assert.Null(f.dgDetalle.DataSource)
-        f.dgDetalle.Focus()
-        Evento(f.dgDetalle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, f.dgDetalle.Height - 5, 0))
-        Assert.True(f.txtProducto.Focused)
-        f.dgDetalle.Focus()
-        f.txtContacto.Focus()
-        Application.DoEvents()
-        Assert.True(f.txtContacto.Focused)
-        Assert.Null(f.dgDetalle.DataSource)
-        Assert.False(f.IsDisposed)
+        For vez As Integer = 1 To 2
+            Assert.Null(f.dgDetalle.DataSource)
+            f.dgDetalle.Focus()
+            Evento(f.dgDetalle, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, f.dgDetalle.Height - 5, 0))
+            Assert.True(f.txtProducto.Focused)
+            f.dgDetalle.Focus()
+            f.txtContacto.Focus()
+            Application.DoEvents()
+            Assert.True(f.txtContacto.Focused)
+            Assert.Null(f.dgDetalle.DataSource)
+            Assert.False(f.IsDisposed)
+            If vez = 1 Then
+                Linea(f, "1", "no enciende")
+                Grabar(f)
+                f.cmdNuevo.PerformClick()
+            End If
+        Next
+        f.cmdCancelar.PerformClick()
+        Assert.Equal(CStr(Dato("SELECT FALLA FROM OTRECEPCIONDETALLE WHERE LINEA = 1 AND CODRECEPCION = " & f.Tag)), Celda(f, 0, 4))
         f.Close()
     End Sub
 
