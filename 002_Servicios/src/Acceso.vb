@@ -205,7 +205,7 @@ Partial Public Class Acceso
     Private Sub Evento_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim tec As Short
         tec = Microsoft.VisualBasic.Asc(e.KeyChar)
-        If tec = Keys.Print Then
+        If tec = Keys.Enter AndAlso sender Is TextBox1 Then
             TextBox2.Focus()
         End If
         If tec = 0 Then
@@ -247,8 +247,10 @@ Partial Public Class Acceso
         TextBox2.Text = ""
         btnAceptar.Focus()
         AsignarEventos(Me)
-        cbNombreEmpresa.SelectedValue = 1
-        CargarSucursal(cbNombreEmpresa.SelectedValue)
+        If Not cbNombreEmpresa.DataSource Is Nothing Then
+            cbNombreEmpresa.SelectedValue = 1
+            CargarSucursal(cbNombreEmpresa.SelectedValue)
+        End If
         TextBox1.Focus()
 
     End Sub
@@ -357,10 +359,15 @@ Partial Public Class Acceso
                 SucCodigo = cbSucursal.SelectedValue
 
                 Entrar = 1
-            Catch
+            Catch ex As UnauthorizedAccessException
                 MsgBox("Verifique su clave, vuelva a intentarlo", MsgBoxStyle.Information, "Error")
                 UsuCodigo = Nothing
                 Entrar = 0
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+                UsuCodigo = Nothing
+                Entrar = 0
+                veces -= 1
 
             Finally
                 If Not UsuCodigo = Nothing Then
