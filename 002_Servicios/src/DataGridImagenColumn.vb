@@ -33,6 +33,8 @@ Public Class DataGridImagenColumn
 
         ' This re-attaches the handler that Abort removes, so a later background-image change
         ' marks the cell as edited again.
+        RemoveHandler picture.BackgroundImageChanged, _
+        AddressOf Me.PictureBackgroundImageChanged
         AddHandler picture.BackgroundImageChanged, _
         AddressOf Me.PictureBackgroundImageChanged
 
@@ -103,8 +105,6 @@ Public Class DataGridImagenColumn
 
         ' The cell value is read as raw bytes and decoded on every paint. Bytes that do not decode
         ' as an image are shown as "NO" instead.
-        datos = GetColumnValueAtRow(source, rowNum)
-        MemoryFile = New MemoryStream(datos)
         Dim r As Rectangle = bounds
         g.FillRectangle(backBrush, r)
         ' The image starts 2 pixels below the cell top and its bottom stays on the cell bottom.
@@ -112,9 +112,17 @@ Public Class DataGridImagenColumn
         r.Offset(0, 2)
         r.Height -= 2
         Try
-            g.DrawImage(Image.FromStream(MemoryFile), RectangleF.FromLTRB(r.X, r.Y, r.Right, r.Bottom))
+            datos = GetColumnValueAtRow(source, rowNum)
+            MemoryFile = New MemoryStream(datos)
+            Using img As Image = Image.FromStream(MemoryFile)
+                g.DrawImage(img, RectangleF.FromLTRB(r.X, r.Y, r.Right, r.Bottom))
+            End Using
         Catch ex As Exception
             g.DrawString("NO", DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(r.X, r.Y, r.Right, r.Bottom))
+        Finally
+            If MemoryFile IsNot Nothing Then
+                MemoryFile.Dispose()
+            End If
         End Try
 
     End Sub
