@@ -56,12 +56,13 @@ Module Imagenes
                 R = IIf(aColor.R + valor < 0, 0, IIf(aColor.R + valor > 255, 255, aColor.R + valor))
                 G = IIf(aColor.G + valor < 0, 0, IIf(aColor.G + valor > 255, 255, aColor.G + valor))
                 B = IIf(aColor.B + valor < 0, 0, IIf(aColor.B + valor > 255, 255, aColor.B + valor))
-                aColor = Color.FromArgb(R, G, B)
+                aColor = Color.FromArgb(aColor.A, R, G, B)
                 m1.SetPixel(j, i, aColor)
             Next
             barra.Value = j
         Next
         barra.Visible = False
+        m.Dispose()
         imagen = m1
         ' The arrays are module-level, so shrinking them frees the pixel buffer between calls.
         ReDim mColor(10, 10)
@@ -73,7 +74,7 @@ Module Imagenes
         largo = m.Width
         alto = m.Height
         ReDim mContorno(largo, alto)
-        barra.max = largo
+        barra.max = alto
         barra.Visible = True
         Dim i As Integer, j As Integer
         For i = 0 To alto - 1
@@ -97,6 +98,7 @@ Module Imagenes
             barra.Value = i
         Next
         barra.Visible = False
+        m.Dispose()
         imagen = m1
         ReDim mContorno(10, 10)
     End Sub
