@@ -606,13 +606,14 @@ Public Class MovimientoDevolucionMateriales
             TxtMoneda1.TextoSQL(Datos.Rows(0).Item("COTIZACION1VENTA"))
 
         Catch ex As Exception
+            TxtMoneda1.Text = ""
 
 
         Finally
             ' OrElse is required here: with Or, an empty Text would still be compared with 0, and
-            ' converting "" to a number throws inside Finally. A failed lookup never calls
-            ' TextoSQL, so the previous rate stays in the box and this warning appears only when
-            ' that rate was empty or zero.
+            ' converting "" to a number throws inside Finally. A failed lookup empties the box,
+            ' so this warning appears whenever no rate was found or the rate found is empty or
+            ' zero.
             If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
