@@ -114,7 +114,7 @@ Partial Public Class OrdenTrabajo
     End Sub
     ''' <summary>
     ''' Same load as AsignarDataBinds, but Me.Tag comes from the search and not from dtCodigo. The
-    ''' vehicle fields TextBox14 to TextBox21 are not bound here, and the detail is always reloaded.
+    ''' vehicle fields TextBox14 to TextBox21 are bound too, and the detail is always reloaded.
     ''' </summary>
     Private Sub AsignarDataBindsBuscar()
         LimpiarDatabinds()
@@ -134,6 +134,7 @@ Partial Public Class OrdenTrabajo
             If avisado = 0 Then rbnAvisado.Checked = False : rbnNoAvisado.Checked = True Else rbnAvisado.Checked = True : rbnNoAvisado.Checked = False
             TextBox12.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODTECNICOASIGNADO")) : TextBox12.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMTECNICOASIGNADO")) : Label28.DataBindings.Add(New Binding("Text", dtDescripcion, "DESTECNICOASIGNADO"))
             TextBox5.DataBindings.Add(New Binding("Text", dtDescripcion, "OBSERVACION"))
+            TextBox21.DataBindings.Add(New Binding("Text", dtDescripcion, "TOTAL")) : TextBox20.DataBindings.Add(New Binding("Text", dtDescripcion, "NROCHAPA")) : TextBox19.DataBindings.Add(New Binding("Text", dtDescripcion, "MARCAVEHICULO")) : TextBox18.DataBindings.Add(New Binding("Text", dtDescripcion, "TIPOVEHICULO")) : TextBox17.DataBindings.Add(New Binding("Text", dtDescripcion, "NROINYECTOR")) : TextBox16.DataBindings.Add(New Binding("Text", dtDescripcion, "NROTURBO")) : TextBox14.DataBindings.Add(New Binding("Text", dtDescripcion, "NROBOMBA")) : TextBox15.DataBindings.Add(New Binding("Text", dtDescripcion, "CHOFER"))
             Dim prese As String = "Presupuestado: "
             Dim autor As String = "Autorizado: "
             Dim fin As String = "Finalizado: "
@@ -197,6 +198,8 @@ Partial Public Class OrdenTrabajo
                 reporte.PrintOptions.PrinterName = nomImpresora
                 ' Prints one copy, uncollated. Start and end page 0 print all pages.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
+                Ver.Dispose()
             End If
         Else
             Mensaje("Comprobante no impreso")
