@@ -74,8 +74,8 @@ Partial Public Class OrdenTrabajo
                 TextBox4.Text = datos.Rows(0).Item("NUMCLIENTE")
                 Label18.Text = datos.Rows(0).Item("DESCLIENTE")
 
-                Label31.Text = datos.Rows(0).Item("TELEFONO")
-                Label33.Text = datos.Rows(0).Item("CONTACTO")
+                Label31.Text = datos.Rows(0).Item("TELEFONO").ToString
+                Label33.Text = datos.Rows(0).Item("CONTACTO").ToString
 
                 TextBox20.Text = datos.Rows(0).Item("NROCHAPA")
                 TextBox19.Text = datos.Rows(0).Item("MARCAVEHICULO")
@@ -86,6 +86,7 @@ Partial Public Class OrdenTrabajo
                 TextBox14.Text = datos.Rows(0).Item("NROBOMBA")
             End If
         Catch ex As Exception
+            Principal.Mensaje(ex.Message)
         Finally
             datos.Clear()
             datos.Dispose()
