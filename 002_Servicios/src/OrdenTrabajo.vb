@@ -194,6 +194,7 @@ Partial Public Class OrdenTrabajo
         TextBox9.Text = ""
         TextBox11.Tag = 0
         TextBox11.Text = ""
+        TextBox12.Tag = 0
         TextBox12.Text = ""
         TextBox13.Tag = 0
         TextBox13.Text = ""
