@@ -227,6 +227,8 @@ Partial Public Class OrdenTrabajoManoObra
                 reporte.PrintOptions.PrinterName = nomImpresora
                 ' This prints one copy, uncollated. Start and end page 0 print every page.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
+                ver.Dispose()
             End If
         Else
             Mensaje("Comprobante no impreso")
