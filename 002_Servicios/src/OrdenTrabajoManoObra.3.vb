@@ -590,6 +590,7 @@ Partial Public Class OrdenTrabajoManoObra
         TxtMoneda2.Text = ""
         TxtMoneda1.Text = ""
         TextBox6.Text = ""
+        estadoDetalle = 0
         CheckBox2.Checked = CheckBox1.Checked
         ' Focus goes to the date field while editing is enabled, otherwise to the modify button.
         If cmdGrabar.Enabled = True Then
@@ -618,13 +619,13 @@ Partial Public Class OrdenTrabajoManoObra
     End Sub
 
     ''' <summary>
-    ''' An empty description means no row is loaded into the entry fields. In that case the
-    ''' selection is dropped and nothing is deleted.
+    ''' An empty description, or no row picked in the grid, means no row is loaded into the entry
+    ''' fields. In that case the selection is dropped and nothing is deleted.
     ''' </summary>
     Private Sub EliminarDetalle()
         If Not linea < 0 Then
             Dim frmMsg As frmMensaje
-            If TextBox6.Text = "" Then
+            If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception
@@ -709,7 +710,7 @@ Partial Public Class OrdenTrabajoManoObra
     ''' grid just move focus.
     ''' </summary>
     Private Sub dgDetalle_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgDetalle.MouseUp
-        Dim lineaaux As Integer
+        Dim lineaaux As Integer = linea
         If cmdGrabar.Enabled = False Then
             cmdModificar.Focus()
             Exit Sub
