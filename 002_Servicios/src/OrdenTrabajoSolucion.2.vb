@@ -70,14 +70,24 @@ Partial Public Class OrdenTrabajoSolucion
                     End If
                 End If
                 If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(cof.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(cof.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(cof.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(cof.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        ' Custom colours have no known name; Color.Name gives their ARGB value in hexadecimal.
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Public Sub Mensaje(ByVal mensaje_desplegar As String)
         ' "0" means no message, and no popup is shown.
