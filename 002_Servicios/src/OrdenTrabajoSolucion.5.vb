@@ -275,6 +275,7 @@ Partial Public Class OrdenTrabajoSolucion
         Borrar2.SendToBack()
         TextBox6.Tag = 0
         TextBox6.Text = ""
+        estadoDetalle = 0
 
         TextBox10.Tag = Me.CodMoneda
         TextBox10.Text = Me.DesMoneda
@@ -326,9 +327,9 @@ Partial Public Class OrdenTrabajoSolucion
     Private Sub EliminarDetalle()
         If Label22.Text = "SOLUCIÓN" Then
             If linea >= 0 Then
-                ' An empty description means no line is loaded, so the handler only clears the
-                ' grid selection.
-                If TextBox6.Text = "" Then
+                ' An empty description, or no line picked in the grid, means no line is loaded, so
+                ' the handler only clears the grid selection.
+                If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                     Try
                         dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                     Catch ex As Exception
@@ -374,7 +375,7 @@ Partial Public Class OrdenTrabajoSolucion
             MostrarDatagrid()
         Else
             If linea >= 0 Then
-                If TextBox6.Text = "" Then
+                If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                     Try
                         dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                     Catch ex As Exception
