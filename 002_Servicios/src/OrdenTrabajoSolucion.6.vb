@@ -19,6 +19,8 @@ Partial Public Class OrdenTrabajoSolucion
                     Me.TxtMoneda1.TextoSQL(TxtMoneda1.Text)
                 Else
                     Mensaje("Este Producto no posee precio")
+                    Me.TxtMoneda1.Text = ""
+                    Me.TxtMoneda1.TextoSQL(TxtMoneda1.Text)
                     ' Focus goes back to TextBox6 so another product can be entered.
                     TextBox6.Focus()
                     dr.Close()
@@ -29,6 +31,8 @@ Partial Public Class OrdenTrabajoSolucion
                     TxtMoneda1.Text = Math.Round(CDbl(dr.Item("PRECIOBRUTO")), 2)
                 Else
                     Mensaje("Este Producto no posee precio")
+                    Me.TxtMoneda1.Text = ""
+                    Me.TxtMoneda1.TextoSQL(TxtMoneda1.Text)
                     TextBox6.Focus()
                     dr.Close()
                     Exit Sub
