@@ -116,8 +116,8 @@ Partial Public Class OrdenTrabajo
                 End If
                 dtVentasGarantia = sentVentasGarantia.DsObtenerPorSerie(TextBox9.Text.Trim)
                 If dtVentasGarantia.Rows.Count > 0 Then
-                    ' codProducto takes the sale's product before any question below, so it keeps
-                    ' that value even if the user declines and the serial is cleared.
+                    ' codProducto takes the sale's product before any question below. Declining the
+                    ' customer question returns it to the product box's value.
                     codProducto = dtVentasGarantia.Rows(0)("CODPRODUCTO")
 
                     ' The checks run in order: no customer, different customer, no product,
@@ -126,9 +126,10 @@ Partial Public Class OrdenTrabajo
                     If TextBox4.Tag = 0 Then
                         DatosProducto(dtVentasGarantia.Rows(0)("CODPRODUCTO"))
                     ElseIf Not TextBox4.Tag = dtVentasGarantia.Rows(0)("CODCLIENTEFINAL") Then
-                        If MsgBox("El cliente no ha llevado ningún producto con este Nro de Serie. Continuar?", MsgBoxStyle.YesNo, MsgBoxStyle.Information) = MsgBoxResult.Yes Then
+                        If MsgBox("El cliente no ha llevado ningún producto con este Nro de Serie. Continuar?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.Yes Then
                             DatosProducto(dtVentasGarantia.Rows(0)("CODPRODUCTO"))
                         Else
+                            codProducto = Val(TextBox11.Tag)
                             TextBox9.Tag = ""
                             TextBox9.Text = ""
                             TextBox9.Focus()
@@ -137,7 +138,7 @@ Partial Public Class OrdenTrabajo
                     ElseIf TextBox11.Tag = 0 Then
                         DatosProducto(dtVentasGarantia.Rows(0)("CODPRODUCTO"))
                     ElseIf Not TextBox11.Tag = Val(dtVentasGarantia.Rows(0)("CODPRODUCTO")) Then
-                        If MsgBox("El Nro. de Serie no corresponde al producto. Reemplazar?", MsgBoxStyle.YesNo, MsgBoxStyle.Information) = MsgBoxResult.Yes Then
+                        If MsgBox("El Nro. de Serie no corresponde al producto. Reemplazar?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.Yes Then
                             DatosProducto(Val(dtVentasGarantia.Rows(0)("CODPRODUCTO")))
                         Else
                             TextBox9.Tag = ""
@@ -337,8 +338,9 @@ Partial Public Class OrdenTrabajo
 
     Private Sub EliminarDetalle()
         If linea >= 0 Then
-            ' An empty TextBox6 means no line is loaded, so only the grid selection is dropped.
-            If TextBox6.Text = "" Then
+            ' An empty TextBox6, or no line picked in the grid, means no line is loaded, so only the
+            ' grid selection is dropped.
+            If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception
@@ -502,6 +504,7 @@ Partial Public Class OrdenTrabajo
                 TextBox4.Text = ""
                 Label18.Text = ""
                 TextBox4.Focus()
+                Exit Sub
             End If
         End If
 
