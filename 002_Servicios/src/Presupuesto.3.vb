@@ -60,14 +60,24 @@ Partial Public Class Presupuesto
             If n.Name = "add" Then
                 ' colores predeterminados
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal valor As String) As Color
+        ' Color.Name da el nombre de un color conocido o el valor ARGB en hexadecimal
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor Then
+            Dim argb As Integer
+            If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
 #End Region
 
