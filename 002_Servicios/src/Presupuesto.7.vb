@@ -96,6 +96,7 @@ Partial Public Class Presupuesto
                     If prven < precioventalista Then
                         Mensaje("El precio ingresado no puede ser menor al precio de lista")
                         TxtMoneda4.TextoSQL(precioventalista)
+                        prven = precioventalista
                         TxtMoneda4.Focus()
                     End If
                 End If
