@@ -203,6 +203,8 @@ Partial Public Class Presupuesto
 
                 If detPresupuesto.Rows.Count = 0 Then
                     TextBox6.Enabled = True
+                    TextBox6.ReadOnly = False
+                    TxtMoneda1.ReadOnly = False
                 Else
                     TextBox6.Enabled = False
                 End If
@@ -216,6 +218,10 @@ Partial Public Class Presupuesto
             If MsgBox("¿Desea eliminar todo el detalle?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Venta") = MsgBoxResult.Yes Then
                 ' Clearing everything exits here, so the rebind block below is skipped.
                 detPresupuesto.Rows.Clear()
+                Call MakeTotales()
+                TextBox6.Enabled = True
+                TextBox6.ReadOnly = False
+                TxtMoneda1.ReadOnly = False
                 dgDetalle.TableStyles.Clear()
                 dgDetalle.DataSource = Nothing
                 TextBox2.Focus()
