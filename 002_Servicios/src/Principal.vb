@@ -179,8 +179,8 @@ Module Principal
             dr = sentconfiguracion.BuscarConfiguracion(EmpCodigo)
             Try
                 ' With several rows the last one wins. With none, every setting stays Nothing.
-                ' Errors are swallowed, so a missing column leaves that setting and all later ones
-                ' unassigned.
+                ' Errors are shown, but a missing column still leaves that setting and all later
+                ' ones unassigned.
                 While dr.Read()
                     MONEDA1 = dr.Item("MONEDA1")
                     MONEDA2 = dr.Item("MONEDA2")
@@ -233,12 +233,12 @@ Module Principal
                     DESCUEDIFCAMCOBRO = dr.Item("DESDIFCAMCOBRO")
                 End While
             Catch ex As Exception
-
+                MsgBox(ex.ToString)
             Finally
                 dr.Close()
             End Try
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -383,12 +383,12 @@ Module Principal
                     CUENTACLIENTE = dr.Item("CUENTATEMPORAL3")
                 End While
             Catch ex As Exception
-
+                MsgBox(ex.ToString)
             Finally
                 dr.Close()
             End Try
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -398,8 +398,8 @@ Module Principal
         Try
             dr = sentconfiguracion.BuscarConfiguracionStock(EmpCodigo)
             Try
-                ' Unlike the other loaders, a read error here is shown to the user. A failed query
-                ' is still silent and leaves the sales settings at 0.
+                ' A read error here is shown to the user. A failed query is shown too and leaves
+                ' the sales settings at 0.
                 While dr.Read()
                     PORCIENTODESCUENTO = dr.Item("PorcientoDescuento")
                     CONTROLLIMITE = dr.Item("ControlLimite")
@@ -419,7 +419,7 @@ Module Principal
                 dr.Close()
             End Try
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
     End Sub 'ConfiguracionVenta
 
@@ -444,6 +444,8 @@ Module Principal
                 MsgBox("FALTA FECHA DE ACTUALIZACION DE SISTEMA")
                 Verifica = True
                 Exit Sub
+            Finally
+                dr.Close()
             End Try
             Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
             Dim AsmPath As String = Asm.Location
