@@ -289,6 +289,7 @@ Partial Public Class Producto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMsg.Dispose()
         End If
         ' Focus moves to New whether or not anything was deleted.
         cmdNuevo.Focus()
