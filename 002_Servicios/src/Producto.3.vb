@@ -238,9 +238,9 @@ Partial Public Class Producto
                 Label85.Text = ""
 
             End If
-            Label86.Font = New Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            If Not (Label86.Font.Size = 10.0! AndAlso Label86.Font.Style = System.Drawing.FontStyle.Bold) Then Label86.Font = New Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
             Label86.ForeColor = Color.Blue
-            Label85.Font = New Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            If Not (Label85.Font.Size = 10.0! AndAlso Label85.Font.Style = System.Drawing.FontStyle.Bold) Then Label85.Font = New Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
             Label85.ForeColor = Color.Blue
 
 

@@ -217,10 +217,10 @@ Partial Public Class Producto
                 Label85.Text = ""
             End If
             ' The last-supplier caption and name are set to bold blue on every load that reaches
-            ' this point.
-            Label86.Font = New Font("Microsoft Sans Serif", 10.0!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            ' this point; a new font is made only when the label does not have it yet.
+            If Not (Label86.Font.Size = 10.0! AndAlso Label86.Font.Style = FontStyle.Bold) Then Label86.Font = New Font("Microsoft Sans Serif", 10.0!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
             Label86.ForeColor = Color.Blue
-            Label85.Font = New Font("Microsoft Sans Serif", 10.0!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            If Not (Label85.Font.Size = 10.0! AndAlso Label85.Font.Style = FontStyle.Bold) Then Label85.Font = New Font("Microsoft Sans Serif", 10.0!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
             Label85.ForeColor = Color.Blue
 
         End If
