@@ -52,7 +52,7 @@ Partial Public Class Producto
                 TxtMoneda11.Focus()
                 e.Handled = True
             Case e.KeyCode.Down
-                TxtMoneda11.Focus()
+                TxtMoneda12.Focus()
                 e.Handled = True
         End Select
     End Sub
