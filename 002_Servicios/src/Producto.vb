@@ -241,7 +241,6 @@ Partial Public Class Producto
 
     Private Sub Limpiar()
         direccionImagen = ""
-        direccionTemporal = ""
         ' A Tag of 0 marks that no code is selected.
         TextBox1.Tag = 0 'Codigo
         TextBox1.Text = "" 'Codigo
@@ -330,12 +329,15 @@ Partial Public Class Producto
         CheckBox1.Checked = False
         FlatCheckBox1.Checked = True
         FlatCheckBox2.Checked = False
+        Dim imagen As Drawing.Image = PictureBox1.Image
+        PictureBox1.Image = Nothing
+        If imagen IsNot Nothing Then imagen.Dispose()
         Try
             ' Borra archivo de disco
             IO.File.Delete(direccionTemporal)
         Catch ex As Exception
         Finally
-            PictureBox1.Image = Nothing
+            direccionTemporal = ""
         End Try
         ' After any clear, including from Nuevo, the discount field stays read-only until Texto or
         ' Modificar unlocks it for level 1.
