@@ -516,6 +516,8 @@ Public Class RangodeComprobantes
 
             End If
 
+            _frmMensaje.Dispose()
+
         End If
 
         cmdNuevo.Focus()
@@ -1085,10 +1087,12 @@ Public Class RangodeComprobantes
             ' build the delete key.
             If TextBox5.Text = "" Then
                 Mensaje("No ha elegido una comprobante a eliminar")
+                _frmMensaje.Dispose()
                 Exit Sub
             End If
             If TextBox1.Text = "" Then
                 Mensaje("No ha seleccionado una máquina válida")
+                _frmMensaje.Dispose()
                 Exit Sub
             End If
             If SentRangoComprobanteDetalle.Eliminar(EmpCodigo, TextBox4.Tag, _
