@@ -57,7 +57,7 @@ Public Class sentVentasGarantia
             ' as the insert, so an empty table starts at 1 and a highest code of 41 gives 42.
             ' Soft-deleted rows stay in the table and still count toward the maximum.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODVTAGARANTIA), 0) + 1 FROM VENTASGARANTIA) " & _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODVTAGARANTIA), 0) + 1 FROM VENTASGARANTIA WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO VENTASGARANTIA(CODVTAGARANTIA, CODVENTA, CODPRODUCTO, CODEMPRESA, SERIE, " & _
                                               "GARANTIA, TIPOGARANTIA, FECINIGARANTIA, FECFINGARANTIA, " & _
                                               "CODUSUARIO, FECGRA, CODCLIENTEMAYORISTA, CODCLIENTEFINAL)" & _
@@ -257,7 +257,7 @@ Public Class sentVentasGarantia
                 da.Fill(dtCodigo)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -297,7 +297,7 @@ Public Class sentVentasGarantia
                 da.Fill(dtDescripcion)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -341,7 +341,7 @@ Public Class sentVentasGarantia
                 da.Fill(dtDescripcion)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -351,7 +351,7 @@ Public Class sentVentasGarantia
 
     ''' <summary>
     ''' Has no ELIMINADO filter, so a soft-deleted warranty still counts as existing. A failed query
-    ''' leaves dtCodigo empty and gives False.
+    ''' passes its error to the caller.
     ''' </summary>
     Public Function ExisteGarantia(ByVal codEmpresa As Long, ByVal codVenta As Long, ByVal codProducto As Long) As Boolean
 
@@ -371,7 +371,7 @@ Public Class sentVentasGarantia
                 da.Fill(dtCodigo)
             End With
         Catch ex As Exception
-
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -414,7 +414,7 @@ Public Class sentVentasGarantia
                 da.Fill(dtDescripcion)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -424,9 +424,9 @@ Public Class sentVentasGarantia
     End Function
 
     ''' <summary>
-    ''' Returns an open SqlDataReader and never closes sqlc, because the reader needs the connection
-    ''' open. Closing both falls to the caller. If the query throws, the error is swallowed and dr
-    ''' is returned as it stood from any earlier call, or Nothing.
+    ''' Returns an open SqlDataReader and leaves sqlc open, because the reader needs the connection
+    ''' open. Closing the reader also closes sqlc, and falls to the caller. If the query throws,
+    ''' sqlc is closed and the error is passed to the caller.
     ''' </summary>
     Public Function ConsultaSerie(ByVal serie As String) As SqlClient.SqlDataReader
 
@@ -461,9 +461,11 @@ Public Class sentVentasGarantia
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.Add("@SERIE", SqlDbType.VarChar).Value = If(serie, "")
-                dr = cmd.ExecuteReader
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             End With
         Catch ex As Exception
+            ser.Cerrar(sqlc)
+            Throw
         Finally
         End Try
 
