@@ -669,6 +669,7 @@ Public Class OrdenTrabajo
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -997,6 +998,12 @@ Public Class OrdenTrabajo
                                     "WHERE CODOT = @CODOT" & i & " " & vbCrLf
                     End If
                     ordenes = ordenes & "  " & detalle.Rows(i).Item("NUMOT")
+                ElseIf detalle.Rows(i).Item("CERRADO") = True Then
+                    sql = sql & "UPDATE OTCABECERA SET FECHACIERRE = GETDATE()," & _
+                                "ESTADOCIERRE = 1, USUCIERRE = " & codUsuario & " " & _
+                                "WHERE CODOT = @CODOT" & i & " " & vbCrLf
+                    Parametro("@CODOT" & i, detalle.Rows(i).Item("CODOT"))
+                    ordenes = ordenes & "  " & detalle.Rows(i).Item("NUMOT")
                 End If
             Next
 
@@ -1106,7 +1113,10 @@ Public Class OrdenTrabajo
             Return CantidadRegistros_aux
         Finally
             cmd.Parameters.Clear()
-            dr.Close()
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+            ser.Cerrar(sqlc)
         End Try
     End Function
 
