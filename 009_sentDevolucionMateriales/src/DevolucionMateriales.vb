@@ -63,7 +63,7 @@ Public Class DevolucionMateriales
                   " @NUMEROCOMPROBANTE INTEGER, " & _
                   " @NUMORDEN INTEGER, " & _
                   " @CODIGO AS NUMERIC(18) " & _
-                  " SET @CODIGO = (SELECT ISNULL(MAX(CODOTDEVOLUCION), 0) + 1 FROM OTDEVOLUCIONCABECERA) " & _
+                  " SET @CODIGO = (SELECT ISNULL(MAX(CODOTDEVOLUCION), 0) + 1 FROM OTDEVOLUCIONCABECERA WITH (UPDLOCK, HOLDLOCK)) " & _
                   " SET  @CONDICION = 10 " & _
                   " SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D " & _
                                    " WHERE D.CODEMPRESA = " & codEmpresa & " " & _
@@ -329,7 +329,7 @@ Public Class DevolucionMateriales
                             "WHERE CODSUCURSAL = " & codSucursal & " " & _
                             "AND CODPRODUCTO = @CODPRODUCTO" & i & ") " & _
                             "BEGIN " & _
-                            "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD" & i & ", STOCKINICIAL = 1 " & _
+                            "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD" & i & " " & _
                             "WHERE CODSUCURSAL = " & codSucursal & " " & _
                             "AND CODPRODUCTO = @CODPRODUCTO" & i & " " & _
                             "END " & _
@@ -508,6 +508,7 @@ Public Class DevolucionMateriales
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
