@@ -48,14 +48,15 @@ Public Class Presupuesto
             cmd.Parameters.AddWithValue("@TGRAVADA", If(total_gravada, ""))
             cmd.Parameters.AddWithValue("@TIVA", If(total_iva, ""))
             cmd.Parameters.AddWithValue("@TDESC", If(total_descuento, ""))
+            cmd.Parameters.AddWithValue("@FECHA", fechaPresupuesto)
             sql = ""
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER," & _
             " @CODIGO AS NUMERIC(18) " & _
-                "SET @CODIGO = (SELECT ISNULL(MAX(CODPRESUPUESTO), 0) + 1 FROM PRESUPUESTOVENTAS) " & _
+                "SET @CODIGO = (SELECT ISNULL(MAX(CODPRESUPUESTO), 0) + 1 FROM PRESUPUESTOVENTAS WITH (UPDLOCK, HOLDLOCK)) " & _
                 "SET @CONDICION = 10 " & _
-                "SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & _
+                "SET @NUMORDEN = ISNULL((SELECT D.ULTIMO+1 AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & _
                 " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP" & _
-                " AND D.CODCOMPROBANTE = " & codComprobante & ") " & _
+                " AND D.CODCOMPROBANTE = " & codComprobante & "), 1) " & _
                 "WHILE @CONDICION = 10 " & _
                 "	BEGIN " & _
                 "		SELECT @EXISTE=ISNULL(MAX(CODPRESUPUESTO), 0) FROM PRESUPUESTOVENTAS" & _
@@ -77,7 +78,7 @@ Public Class Presupuesto
                 "TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, ESTADO, FECGRA, DIRENVIO, CODLISTA,VALIDEZ) " & vbCrLf & _
                 "VALUES (@CODIGO," & codMoneda & ", " & codUsuario & ", " & vbCrLf & _
                 "" & codEmpresa & ", " & codSucursal & ", " & codCliente & ", " & vbCrLf & _
-                "" & codComprobante & ", @NUMEROCOMPROBANTE, '" & fechaPresupuesto & "', " & vbCrLf & _
+                "" & codComprobante & ", @NUMEROCOMPROBANTE, @FECHA, " & vbCrLf & _
                 "@PORCDESC, " & codvendedor & ", @TIPOVENTA, " & vbCrLf & _
                 "@COT1, @COT2, @MODALIDAD, " & vbCrLf & _
                 "@TEXENTA, @TGRAVADA, @TIVA, " & vbCrLf & _
@@ -278,6 +279,7 @@ Public Class Presupuesto
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -366,6 +368,7 @@ Public Class Presupuesto
             da = New SqlDataAdapter(cmd)
             da.Fill(dtProducto)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -443,7 +446,7 @@ Public Class Presupuesto
         Catch ex As Exception
             Return Nothing
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(sqlc)
         End Try
     End Function
@@ -503,7 +506,7 @@ Public Class Presupuesto
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(cnn)
         End Try
     End Function
@@ -528,7 +531,7 @@ Public Class Presupuesto
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(cnn)
         End Try
     End Function
@@ -553,7 +556,7 @@ Public Class Presupuesto
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(cnn)
         End Try
     End Function
