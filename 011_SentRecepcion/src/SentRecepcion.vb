@@ -56,7 +56,7 @@ Public Class SentRecepcion
             ' The new key is one above the current highest, for example 42 when the highest is 41,
             ' or 1 when the table is empty.
             sql = "DECLARE @CODIGO AS INTEGER, @NUMORDEN INTEGER " + _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODRECEPCION),0) + 1 FROM OTRECEPCION) " + _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODRECEPCION),0) + 1 FROM OTRECEPCION WITH (UPDLOCK, HOLDLOCK)) " + _
                   "SET @NUMORDEN = @NUM" + _
                   vbCrLf + "INSERT INTO OTRECEPCION(CODRECEPCION, CODCOMPROBANTE, CODCLIENTE, CODSUCURSAL, CODTECNICO, " + _
                   " NUMRECEPCION, FECHARECEPCION, FECGRA, CODUSUARIO, CODEMPRESA, CONTACTO, NROCHAPA, MARCAVEHICULO, NROINYECTOR, NROTURBO, TIPOVEHICULO, CHOFER, NROBOMBA) " + _
@@ -130,7 +130,7 @@ Public Class SentRecepcion
             ' raised to that number, never lowered.
             For i = 0 To detalle.Rows.Count - 1
                 sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, @CODIGO AS NUMERIC(18) " + vbCrLf + _
-                      "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA) " + vbCrLf + _
+                      "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA WITH (UPDLOCK, HOLDLOCK)) " + vbCrLf + _
                       "SET @CONDICION = 10 " + vbCrLf + _
                       "SET @NUMEROCOMPROBANTE = @NUM" + vbCrLf + _
                       "INSERT INTO OTCABECERA(CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, " + vbCrLf + _
@@ -314,6 +314,10 @@ Public Class SentRecepcion
         cmd.Transaction = myTrans
 
         Try
+            cmd.CommandText = "SELECT NUMRECEPCION FROM OTRECEPCION WHERE CODRECEPCION = @CODRECEPCION"
+            cmd.Parameters.AddWithValue("@CODRECEPCION", codigo)
+            numerocomp = Convert.ToString(cmd.ExecuteScalar())
+            cmd.Parameters.Clear()
 
             ' Children are deleted before parents. The problem rows are found through OTCABECERA,
             ' so they must go before the work orders are removed.
