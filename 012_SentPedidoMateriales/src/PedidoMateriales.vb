@@ -443,9 +443,10 @@ Public Class PedidoMateriales
             cmd.Connection = sqlc
             cmd.CommandText = sql
             da = New SqlDataAdapter(cmd)
-            ' Errors are swallowed, so a failure returns an empty table.
+            ' A failure is shown in a message box and returns an empty table.
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -529,9 +530,10 @@ Public Class PedidoMateriales
             cmd.CommandText = sql
             ' The connection stays open because the reader still needs it. The caller has to read
             ' and close the reader.
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ser.Cerrar(sqlc)
         Finally
         End Try
         Return dr
