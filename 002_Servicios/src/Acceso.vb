@@ -447,11 +447,11 @@ Partial Public Class Acceso
                     Case "AccesoColor1"
                         Dim objValue As String
                         objValue = i.Attributes.GetNamedItem("value").Value.ToString
-                        TopLeftColor.Color = Color.FromName(objValue)
+                        TopLeftColor.Color = ColorDesdeNombre(objValue)
                     Case "AccesoColor2"
                         Dim objValue As String
                         objValue = i.Attributes.GetNamedItem("value").Value.ToString
-                        BottomRightColor.Color = Color.FromName(objValue)
+                        BottomRightColor.Color = ColorDesdeNombre(objValue)
                 End Select
             End If
         Next

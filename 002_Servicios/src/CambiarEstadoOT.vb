@@ -136,29 +136,14 @@ Public Class CambiarEstadoOT
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
                     ' The colour is looked up by the name that ColorChanged stored.
-                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
-
-    ''' <summary>
-    ''' Turns a stored colour name back into a colour. A custom colour is stored as its ARGB hex
-    ''' name, which FromName does not know, so that case is read as hex.
-    ''' </summary>
-    Private Function LeerColor(ByVal valor As String) As Color
-        Dim c As Color = Color.FromName(valor)
-        If Not c.IsKnownColor Then
-            Dim argb As Integer
-            If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-                c = Color.FromArgb(argb)
-            End If
-        End If
-        Return c
-    End Function
 
 #End Region
 

@@ -61,8 +61,8 @@ Partial Public Class Cliente
                         WindowState = FormWindowState.Normal
                     End If
                 End If
-                If clave = Name.ToString & "Color1" Then TopLeftColor.Color = Color.FromName(valor)
-                If clave = Name.ToString & "Color2" Then BottomRightColor.Color = Color.FromName(valor)
+                If clave = Name.ToString & "Color1" Then TopLeftColor.Color = ColorDesdeNombre(valor)
+                If clave = Name.ToString & "Color2" Then BottomRightColor.Color = ColorDesdeNombre(valor)
                 If clave = Name.ToString & "Ultimo" Then CheckBox2.Checked = Val(valor)
             End If
         Next

@@ -51,10 +51,10 @@ Public Class ControlCargaDevolucionMateriales
                     End If
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -18,7 +18,7 @@ Public Class ControlCargaPedidoMateriales
     Dim Color2 As String
     ''' <summary>
     ''' Stores the colour names that _Closing writes to the settings file. Configuraciones reads
-    ''' them back with Color.FromName, so both places must keep using names.
+    ''' them back with ColorDesdeNombre, so both places must keep using names.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -79,10 +79,10 @@ Public Class ControlCargaPedidoMateriales
                     End If
                 End If
                 If oNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(oNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(oNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(oNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(oNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

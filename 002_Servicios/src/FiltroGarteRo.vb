@@ -79,10 +79,10 @@ Partial Public Class FiltroGarteRo
                     If node.Attributes.GetNamedItem("value").Value = "2" Then opCodigo.Checked = True
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -22,7 +22,7 @@ Public Class MovimientoPedidoMateriales
     Dim canDecimales As Integer
  
     ''' <summary>
-    ''' Caches the colour names that _Closing saves. Color.Name is used so Color.FromName can read
+    ''' Caches the colour names that _Closing saves. Color.Name is used so ColorDesdeNombre can read
     ''' them back on the next load.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -59,7 +59,7 @@ Public Class MovimientoPedidoMateriales
     ''' Reads ElriVo.xml from the assembly's folder. Entries under configuration/Usuario keyed by
     ''' the form name set the window state, where "1" means maximized and any other value normal.
     ''' Keys with the name plus "Color1" or "Color2" set the gradient colours through
-    ''' Color.FromName. Only existing entries are applied.
+    ''' ColorDesdeNombre. Only existing entries are applied.
     ''' </summary>
     Private Sub Configuraciones()
         Dim rutaEnsamblado As [Assembly] = [Assembly].GetExecutingAssembly()
@@ -75,8 +75,8 @@ Public Class MovimientoPedidoMateriales
                     If n.Attributes.GetNamedItem("value").Value = "1" Then Me.WindowState = FormWindowState.Maximized Else Me.WindowState = FormWindowState.Normal
                 End If
 
-                If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then TopLeftColor.Color = Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
-                If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then BottomRightColor.Color = Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then TopLeftColor.Color = ColorDesdeNombre(n.Attributes.GetNamedItem("value").Value.ToString)
+                If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then BottomRightColor.Color = ColorDesdeNombre(n.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub

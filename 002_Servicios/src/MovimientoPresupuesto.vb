@@ -15,7 +15,7 @@ Partial Public Class MovimientoPresupuesto
         Refresh()
         ' Mantiene el color seleccionado del usuario para mandarlo al archivo de configuración
         Color1 = TopLeftColor.Color.Name.ToString
-        ' The colour's Name string is what Configuraciones later passes to Color.FromName.
+        ' The colour's Name string is what Configuraciones later passes to ColorDesdeNombre.
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
@@ -84,10 +84,10 @@ Partial Public Class MovimientoPresupuesto
                     End If
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -13,7 +13,7 @@ Partial Public Class OrdenTrabajo
     'Permite redibujar el fondo del formulario pintando el back del picker de colores.
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Color1 and Color2 keep the picker colour names. _Closing writes them back to the XML
-        ' file, and Configuraciones rebuilds the colours from them with Color.FromName.
+        ' file, and Configuraciones rebuilds the colours from them with ColorDesdeNombre.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -74,10 +74,10 @@ Partial Public Class OrdenTrabajo
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -99,10 +99,10 @@ Partial Public Class OrdenTrabajoManoObra
                     End If
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

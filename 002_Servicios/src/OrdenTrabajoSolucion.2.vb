@@ -79,16 +79,6 @@ Partial Public Class OrdenTrabajoSolucion
         Next
     End Sub
 
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        ' Custom colours have no known name; Color.Name gives their ARGB value in hexadecimal.
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
     Public Sub Mensaje(ByVal mensaje_desplegar As String)
         ' "0" means no message, and no popup is shown.
         If mensaje_desplegar <> "0" Then

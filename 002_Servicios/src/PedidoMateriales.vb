@@ -106,11 +106,11 @@ Public Class PedidoMateriales
                 End If
                 If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
 
-                    TopLeftColor.Color = System.Drawing.Color.FromName(NW.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(NW.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
 
-                    BottomRightColor.Color = System.Drawing.Color.FromName(NW.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(NW.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

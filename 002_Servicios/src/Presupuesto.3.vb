@@ -69,16 +69,6 @@ Partial Public Class Presupuesto
         Next
     End Sub
 
-    Private Function ColorDesdeNombre(ByVal valor As String) As Color
-        ' Color.Name da el nombre de un color conocido o el valor ARGB en hexadecimal
-        Dim c As Color = Color.FromName(valor)
-        If Not c.IsKnownColor Then
-            Dim argb As Integer
-            If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
 #End Region
 
 

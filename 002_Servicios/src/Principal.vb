@@ -317,6 +317,21 @@ Module Principal
     End Sub
 
     ''' <summary>
+    ''' Turns a colour name that a form saved from Color.Name back into a colour. A custom colour
+    ''' is saved as its ARGB hex name, which FromName does not know, so that case is read as hex.
+    ''' </summary>
+    Public Function ColorDesdeNombre(ByVal valor As String) As Color
+        Dim c As Color = Color.FromName(valor)
+        If Not c.IsKnownColor Then
+            Dim argb As Integer
+            If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+                c = Color.FromArgb(argb)
+            End If
+        End If
+        Return c
+    End Function
+
+    ''' <summary>
     ''' There is no Try here, so a missing or malformed ElriVo.XML, or a missing Usuario section,
     ''' raises out of Main. IpMaquina stays Nothing if no add element has key "IpMaquina".
     ''' </summary>

@@ -11,7 +11,7 @@ Partial Public Class Producto
             ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, _
             BottomRightColor.ColorChanged
         ' Repaints so OnPaintBackground uses the new colour. The colour names are kept for
-        ' _Closing to write back, and Configuraciones reads them with Color.FromName.
+        ' _Closing to write back, and Configuraciones reads them with ColorDesdeNombre.
         Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -88,13 +88,13 @@ Partial Public Class Producto
                 End If
                 If thisNode.Attributes.GetNamedItem("key").Value = _
                           Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName( _
+                    TopLeftColor.Color = ColorDesdeNombre( _
                         thisNode.Attributes.GetNamedItem("value").Value _
                         .ToString)
                 End If
                 If thisNode.Attributes.GetNamedItem("key").Value = _
                           Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName( _
+                    BottomRightColor.Color = ColorDesdeNombre( _
                         thisNode.Attributes.GetNamedItem("value").Value _
                         .ToString)
                 End If

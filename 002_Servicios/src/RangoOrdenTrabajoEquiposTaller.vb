@@ -65,10 +65,10 @@ Public Class RangoOrdenTrabajoEquiposTaller
                     End If
                 End If
                 If cNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(cNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(cNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If cNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(cNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(cNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -91,11 +91,11 @@ Public Class VentaGarantia
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VentaGarantiaColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
