@@ -600,6 +600,7 @@ Public Class ControlCargaDevolucionMateriales
             dt = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(dt.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
+            TxtMoneda1.Text = ""
 
         Finally
             If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")

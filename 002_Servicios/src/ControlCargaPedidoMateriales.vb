@@ -823,9 +823,10 @@ Public Class ControlCargaPedidoMateriales
             ' Only the first row's COTIZACION1VENTA is used.
             TxtMoneda1.TextoSQL(rs.Rows(0)("COTIZACION1VENTA"))
         Catch ex As Exception
+            TxtMoneda1.Text = ""
         Finally
-            ' Errors are swallowed. A missing or zero rate is reported here, and the user is left
-            ' to type one.
+            ' A failed lookup empties the rate. A missing or zero rate is reported here, and the user
+            ' is left to type one.
             If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
         End Try
     End Sub

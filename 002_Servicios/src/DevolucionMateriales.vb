@@ -550,8 +550,8 @@ Public Class DevolucionMateriales
         End Try
     End Sub
     ''' <summary>
-    ''' Rates come from the selling rates for the currency and the date. A missing row is ignored,
-    ''' and a warning follows when the first rate is empty or zero.
+    ''' Rates come from the selling rates for the currency and the date. A missing row empties both
+    ''' rates, and a warning follows when the first rate is empty or zero.
     ''' </summary>
     Private Sub MonedaCotizacion()
         Try
@@ -560,6 +560,7 @@ Public Class DevolucionMateriales
             TxtMoneda1.TextoSQL(ds.Rows(0).Item("COTIZACION1VENTA"))
             TxtMoneda2.TextoSQL(ds.Rows(0).Item("COTIZACION2VENTA"))
         Catch ex As Exception
+            TxtMoneda1.Text = "" : TxtMoneda2.Text = ""
         Finally
             If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")

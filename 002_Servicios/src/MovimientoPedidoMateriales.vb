@@ -597,7 +597,7 @@ Public Class MovimientoPedidoMateriales
     End Sub
 
     ''' <summary>
-    ''' Loads the selling rate for Fecha2's date into TxtMoneda1. Errors are swallowed, and the
+    ''' Loads the selling rate for Fecha2's date into TxtMoneda1. An error empties the rate, and the
     ''' message asks for a rate when none was loaded.
     ''' </summary>
     Private Sub MonedaCotizacion()
@@ -606,6 +606,7 @@ Public Class MovimientoPedidoMateriales
             tabla = funcion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox19.Tag), Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(CStr(tabla.Rows(0).Item("COTIZACION1VENTA")))
         Catch ex As Exception
+            TxtMoneda1.Text = ""
         Finally
             If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")

@@ -914,7 +914,7 @@ Partial Public Class MovimientoPresupuesto
 
     ''' <summary>
     ''' Loads the sale rate (COTIZACION1VENTA) for the currency key in TextBox19.Tag on Fecha2's
-    ''' date, taking the first row. Any error, including an empty result, is swallowed, and the
+    ''' date, taking the first row. Any error, including an empty result, empties the rate, and the
     ''' message below reports the missing rate. The rate is looked up only when the currency is set
     ''' or cleared, so editing Fecha2 afterwards leaves it unchanged.
     ''' </summary>
@@ -924,6 +924,7 @@ Partial Public Class MovimientoPresupuesto
             dt = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             Me.TxtMoneda1.TextoSQL(dt.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
+            Me.TxtMoneda1.Text = ""
         Finally
             If Me.TxtMoneda1.Text = "" OrElse CDbl(Me.TxtMoneda1.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Me.Fecha2.FechaCadena & " , por favor ingrese una")

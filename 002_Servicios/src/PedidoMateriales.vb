@@ -678,6 +678,7 @@ Public Class PedidoMateriales
             TxtMoneda2.TextoSQL(dt.Rows(0)("COTIZACION2VENTA"))
 
         Catch ex As Exception
+            TxtMoneda1.Text = "" : TxtMoneda2.Text = ""
         Finally
             ' OrElse keeps the numeric comparison away from empty text, which cannot be
             ' converted to a number.
