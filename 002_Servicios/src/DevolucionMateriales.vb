@@ -718,6 +718,8 @@ Public Class DevolucionMateriales
                 reporte.SetDataSource(informe.ImpOrdenTrabajo(funcion.Validar_Tabla("CODOT", "OTPEDIDOCABECERA", "CODOTPEDIDO", TextBox4.Tag, EmpCodigo)))
                 reporte.PrintOptions.PrinterName = nomImpresora
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
+                Ver.Dispose()
             End If
 
         Else

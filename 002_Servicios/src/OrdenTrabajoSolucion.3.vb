@@ -245,6 +245,8 @@ Partial Public Class OrdenTrabajoSolucion
                 reporte.PrintOptions.PrinterName = nomImpresora
                 ' Sends one copy, not collated. Start and end page 0 print every page.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
+                Ver.Dispose()
             End If
         Else
             Call Mensaje("Comprobante no impreso")

@@ -887,6 +887,8 @@ Public Class PedidoMateriales
                 reporte.SetDataSource(informe.ImpOrdenTrabajo(Val(Me.Tag)))
                 reporte.PrintOptions.PrinterName = nomImpresora
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
+                Ver.Dispose()
 
             End If
 

@@ -305,6 +305,7 @@ Partial Public Class Presupuesto
 
                 ' One copy, not collated. Start and end page 0 print every page.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Dispose()
             End If
         End If
     End Sub
