@@ -105,6 +105,7 @@ Partial Public Class Cliente
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMsg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -489,6 +489,7 @@ Public Class DevolucionMateriales
                 End If
 
             End If
+            Msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -598,6 +598,7 @@ Partial Public Class OrdenTrabajo
             Else : Mensaje("Registro no eliminado")
             End If
         End If
+        frmMensaje.Dispose()
         cmdNuevo.Focus()
     End Sub
     Private Sub Primero()

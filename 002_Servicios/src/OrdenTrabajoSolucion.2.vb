@@ -496,6 +496,7 @@ Partial Public Class OrdenTrabajoSolucion
                         Mensaje("Registros no fueron Eliminados")
                     End If
                 End If
+                mens.Dispose()
             Else
                 Mensaje("Este registro no puede ser eliminado por que está cerrado")
                 Exit Sub

@@ -594,6 +594,7 @@ Public Class PedidoMateriales
                 Else : Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            f.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -1167,6 +1167,7 @@ Public Class Recepcion
             cantidadposterior = sentFuncion.ExecuteScalar("SELECT MAX(ISNULL(CODVENTAS,0)) FROM OTCABECERA WHERE CODRECEPCION = " & Val(Me.Tag) & " ")
             If Not cantidadposterior = 0 Then
                 Mensaje("No puede elimianr esta Recepcion")
+                dialogo.Dispose()
                 Exit Sub
             End If
             If sentRecepcion.Eliminar(Val(Me.Tag), txtTecnico.Tag, txtCliente.Tag, txtFechaRecepcion.FechaCadena, dtDetalle, IpMaquina, Val(txtSucursal.Tag), Val(txtTipoComprobante.Tag), UsuCodigo, EmpCodigo) Then
@@ -1178,6 +1179,7 @@ Public Class Recepcion
                 Mensaje("Registro no eliminado")
             End If
         End If
+        dialogo.Dispose()
         cmdNuevo.Focus()
     End Sub
 
