@@ -69,7 +69,7 @@ Public Class OrdenTrabajo
                   "@NUMEROCOMPROBANTE INTEGER, " & vbCrLf & _
                   "@NUMORDEN INTEGER, " & vbCrLf & _
                   "@CODIGO AS NUMERIC(18) " & vbCrLf & _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA) " & vbCrLf & _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf & _
                   "SET  @CONDICION = 10 " & vbCrLf & _
                   "SET @NUMEROCOMPROBANTE = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D " & vbCrLf & _
                   "                          WHERE D.CODEMPRESA = " & codEmpresa & " " & vbCrLf & _

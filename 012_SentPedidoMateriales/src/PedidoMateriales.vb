@@ -41,7 +41,7 @@ Public Class PedidoMateriales
             ' into DETPC and returns both values.
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, " & _
             "@CODIGO AS NUMERIC(18) " & _
-            "SET @CODIGO = (SELECT ISNULL(MAX(CODOTPEDIDO), 0) + 1 FROM OTPEDIDOCABECERA) " & _
+            "SET @CODIGO = (SELECT ISNULL(MAX(CODOTPEDIDO), 0) + 1 FROM OTPEDIDOCABECERA WITH (UPDLOCK, HOLDLOCK)) " & _
             "SET  @CONDICION = 10 " & _
             "SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & ") " & _
             "WHILE @CONDICION = 10 " & _

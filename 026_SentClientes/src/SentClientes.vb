@@ -279,7 +279,7 @@ Public Class Clientes
             If codigo = 0 Then
                 ' El código nuevo es el mayor más uno, calculado en el mismo lote que el INSERT.
                 sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                      "SET @CODIGO = (SELECT ISNULL(MAX(CODCLIENTE), 0) + 1 FROM CLIENTES) " & _
+                      "SET @CODIGO = (SELECT ISNULL(MAX(CODCLIENTE), 0) + 1 FROM CLIENTES WITH (UPDLOCK, HOLDLOCK)) " & _
                       "INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, " & String.Join(", ", columnas) & ") " & _
                       "VALUES (@CODIGO, @CODEMPRESA, @" & String.Join(", @", columnas) & ")"
             Else
