@@ -387,6 +387,7 @@ Public Class Presupuesto
             da = New SqlDataAdapter(cmd)
             da.Fill(dtPrioridad)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try

@@ -363,8 +363,8 @@ Public Class SentRecepcion
     End Function
 
     ''' <summary>
-    ''' codigo filters by CODEMPRESA, not by reception. Errors are swallowed, so a failure returns
-    ''' the table empty.
+    ''' codigo filters by CODEMPRESA, not by reception. An error is shown, and the table is returned
+    ''' empty.
     ''' </summary>
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
         dtCodigo.Rows.Clear()
@@ -379,7 +379,7 @@ Public Class SentRecepcion
                 da = New SqlDataAdapter(cmd)
                 da.Fill(dtCodigo)
             Catch ex As Exception
-
+                MsgBox(ex.ToString)
             End Try
         Finally
             ser.Cerrar(sqlc)
