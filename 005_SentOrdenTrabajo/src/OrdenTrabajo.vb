@@ -1081,9 +1081,10 @@ Public Class OrdenTrabajo
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch ex As Exception
             MsgBox(ex.ToString)
+            ser.Cerrar(sqlc)
         Finally
         End Try
         Return dr

@@ -500,7 +500,7 @@ Public Class SentRangoComprobanteDetalle
 
         Finally
 
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(sqlc)
 
         End Try
@@ -528,7 +528,7 @@ Public Class SentRangoComprobanteDetalle
 
         Finally
 
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(sqlc)
 
         End Try
