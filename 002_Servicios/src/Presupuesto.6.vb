@@ -436,6 +436,7 @@ Partial Public Class Presupuesto
                         If price < precioventalista Then
                             Mensaje("El precio ingresado no puede ser menor al precio de lista")
                             txtMoneda4.TextoSQL(precioventalista)
+                            price = precioventalista
                             txtMoneda4.Focus()
                         End If
                     End If
