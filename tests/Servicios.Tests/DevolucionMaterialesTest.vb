@@ -85,6 +85,7 @@ Public Class DevolucionMaterialesTest
         Dim numero As String = "", codot As Long
         CrearPedido("3", numero, codot)
         Dim antes As Decimal = Stock()
+        Sql("UPDATE PRODUCTOSUCURSAL SET STOCKINICIAL = 0 WHERE CODPRODUCTO = 2 AND CODSUCURSAL = 1")
         Dim f As DevolucionMateriales = Sesion.Abrir(Of DevolucionMateriales)()
         Dim codigo As Long = Grabada(f, numero, "2")
         Assert.Equal(antes + 2, Stock())
@@ -99,6 +100,8 @@ Public Class DevolucionMaterialesTest
         End Using
         Assert.Equal(1D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = " & codigo)))
         Assert.Equal(antes + 1, Stock())
+        ' Modificar mueve solo la cantidad, no la marca de stock inicial del producto.
+        Assert.Equal(0, CInt(Sql("SELECT STOCKINICIAL FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 2 AND CODSUCURSAL = 1")))
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
         End Using

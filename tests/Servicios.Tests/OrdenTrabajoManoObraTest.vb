@@ -109,6 +109,12 @@ Public Class OrdenTrabajoManoObraTest
         Assert.Equal("Ingrese una Descripción", f.WinPopup1.WinPopupMensaje)
         Linea(f, "5", "60000", "Primera")
         Assert.Equal("60000", f.TxtMoneda3.Text)
+        ' Borrar con una descripción escrita pero sin una línea elegida en la grilla no borra nada.
+        f.TextBox6.Text = "Otra"
+        Using c As New Contestador(DialogResult.Yes)
+            Cliquear(f.Borrar2)
+        End Using
+        Assert.Equal(1, Filas(f.dgDetalle))
         Linea(f, "5", "60000", "Segunda")
         Assert.Equal("La mano de obra supera a la solucion propuesta", f.WinPopup1.WinPopupMensaje)
         Assert.Null(f.dgDetalle.DataSource)

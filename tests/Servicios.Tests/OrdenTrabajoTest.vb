@@ -18,6 +18,15 @@ Public Class OrdenTrabajoTest
         ' La orden grabada vuelve a la pantalla con su número y el tipo de servicio.
         Assert.Equal(CStr(ultimo + 1), f.TextBoxNum16.Text)
         Assert.Equal("REPARACION", f.Label26.Text)
+        ' La orden nueva que sigue no hereda el técnico asignado de la grabada.
+        Using c As New Contestador()
+            f.cmdNuevo.PerformClick()
+            OT.Escribir(f.TextBox1, "1") : OT.Escribir(f.TextBox2, "OT") : OT.Escribir(f.TextBox7, "1") : OT.Escribir(f.TextBox4, "2") : OT.Escribir(f.TextBox11, "1")
+            f.Fecha4.Text = Now.AddDays(1).ToShortDateString
+            f.DateTimePicker2.Value = Now.Date.AddHours(10)
+            f.cmdGrabar.PerformClick()
+        End Using
+        Assert.Equal("Ingrese el Técnico Asignado", MDI.WinPopup1.WinPopupMensaje)
         f.Close()
     End Sub
 
@@ -208,13 +217,17 @@ Public Class OrdenTrabajoTest
 
     <Fact>
     Public Sub LaRecepcionLlenaTecnicoClienteYVehiculoYControlaElServicio()
-        Sql("DELETE FROM OTRECEPCIONDETALLE WHERE CODRECEPCION = 9320; DELETE FROM OTRECEPCION WHERE CODRECEPCION = 9320; " & _
+        Sql("DELETE FROM OTRECEPCIONDETALLE WHERE CODRECEPCION IN (9320, 9321); DELETE FROM OTRECEPCION WHERE CODRECEPCION IN (9320, 9321); " & _
+                   "INSERT INTO OTRECEPCION (CODRECEPCION, CODEMPRESA, NUMRECEPCION, CODCLIENTE, CODCOMPROBANTE, CODSUCURSAL, CODTECNICO, FECHARECEPCION, NROCHAPA) VALUES (9321, 1, 9321, 2, 5, 1, 1, GETDATE(), 'XYZ 999'); " & _
                    "INSERT INTO OTRECEPCION (CODRECEPCION, CODEMPRESA, NUMRECEPCION, CODCLIENTE, CODCOMPROBANTE, CODSUCURSAL, CODTECNICO, CONTACTO, FECHARECEPCION, NROCHAPA, MARCAVEHICULO, TIPOVEHICULO, NROINYECTOR, NROTURBO, CHOFER, NROBOMBA) " & _
                    "VALUES (9320, 1, 9320, 2, 5, 1, 1, 'ANA', GETDATE(), 'ABC 123', 'TOYOTA', 'CAMION', 'I-1', 'T-1', 'PEDRO', 'B-1'); " & _
                    "INSERT INTO OTRECEPCIONDETALLE (CODRECEPCION, LINEA, CANTIDAD, CODTIPOSERVICIO, FALLA, OBSERVACION) VALUES (9320, 1, 1, 1, 'No arranca', 'Urgente')")
         Dim f As OrdenTrabajo
         Using c As New Contestador()
             f = Sesion.Abrir(Of OrdenTrabajo)()
+            ' Una recepción sin contacto trae igual sus datos.
+            OT.Escribir(f.TextBox13, "9321")
+            Assert.Equal("XYZ 999", f.TextBox20.Text)
             OT.Escribir(f.TextBox13, "9320")
             Assert.Equal("1|TECNICO DE RECEPCION|2|PEREZ JUAN|ANA|ABC 123|TOYOTA|PEDRO", String.Join("|", f.TextBox7.Text, f.Label15.Text, f.TextBox4.Text, f.Label18.Text, f.Label33.Text, f.TextBox20.Text, f.TextBox19.Text, f.TextBox15.Text))
             OT.Escribir(f.TextBox11, "2")

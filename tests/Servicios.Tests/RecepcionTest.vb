@@ -360,12 +360,15 @@ Public Class RecepcionTest
         f.cmdNuevo.PerformClick()
         Llenar(f, Unico(), "1", "uno")
         Dim cod As Long = Grabar(f)
+        Dim borrada As String = CStr(Dato("SELECT NUMRECEPCION FROM OTRECEPCION WHERE CODRECEPCION = " & cod))
 
         Using c As New Contestador(DialogResult.Yes)
             f.cmdEliminar.PerformClick()
             Assert.Equal("¿Está seguro de eliminar este registro?", c.Ultimo)
         End Using
         Assert.Equal("Registro Eliminado", Aviso())
+        ' La auditoría de la baja lleva el número de la recepción eliminada.
+        Assert.Equal(borrada, CStr(Dato("SELECT RTRIM(NUMERO) FROM AUDITORIA WHERE CODAUDITORIA = (SELECT MAX(CODAUDITORIA) FROM AUDITORIA WHERE MODULO = 'Orden de Trabajo' AND BAJA = 1)")))
         Assert.Equal(0, Cuenta("FROM OTRECEPCION WHERE CODRECEPCION = " & cod))
         Assert.Equal(0, Cuenta("FROM OTRECEPCIONDETALLE WHERE CODRECEPCION = " & cod))
         Assert.Equal(0, Cuenta("FROM OTCABECERA WHERE CODRECEPCION = " & cod))
