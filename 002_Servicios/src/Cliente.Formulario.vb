@@ -313,7 +313,7 @@ Partial Public Class Cliente
     ''' fija "Último" antes de que se pregunte por él.
     ''' </summary>
     Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Los campos de datos de Cliente.2.vb se declaran sin New.
+        ' Cada carga usa un SentClientes nuevo y el Funcion compartido de Principal.
         sentCliente = New SentClientes.Clientes
         sentFuncion = Principal.sentfuncion
         Principal.AsignarEventos(Me)
