@@ -277,13 +277,13 @@ Partial Public Class OrdenTrabajo
         c.Width = 40
         ts.GridColumnStyles.Add(c)
 
-        Dim oPt2 As New DataGridTextMultiColumn
-        oPt2.MappingName = "DESCRIPCION"
-        oPt2.HeaderText = "Descripción"
+        Dim columnaDescripcion As New DataGridTextMultiColumn
+        columnaDescripcion.MappingName = "DESCRIPCION"
+        columnaDescripcion.HeaderText = "Descripción"
         ' The description column width follows the form width at the moment the style is built. It
         ' is rebuilt on each add and load.
-        oPt2.Width = Me.Width - 200
-        ts.GridColumnStyles.Add(oPt2)
+        columnaDescripcion.Width = Me.Width - 200
+        ts.GridColumnStyles.Add(columnaDescripcion)
 
         ts.SelectionBackColor = System.Drawing.Color.PaleGreen
         ' The tall rows leave room for the multi-line description column.

@@ -47,11 +47,11 @@ Partial Public Class OrdenTrabajoSolucion
     ''' Absent keys leave the designer defaults.
     ''' </summary>
     Private Sub Configuraciones()
-        Dim vfint As Reflection.Assembly
+        Dim ensamblado As Reflection.Assembly
         Dim Ruta As String
         Dim Act As String
-        vfint = Reflection.Assembly.GetExecutingAssembly
-        Ruta = vfint.Location
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
         Act = Ruta
         Act = IO.Path.GetDirectoryName(Ruta)
         Dim FInfo As New IO.FileInfo(Act & "\ElriVo.xml")
@@ -59,21 +59,21 @@ Partial Public Class OrdenTrabajoSolucion
         ' The file must exist with a configuration/Usuario element, or loading the form fails
         ' here.
         Doc.Load(FInfo.FullName)
-        Dim cof As Xml.XmlNode
-        For Each cof In Doc.Item("configuration").Item("Usuario")
-            If cof.Name = "add" Then
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString() Then
-                    If cof.Attributes.GetNamedItem("value").Value = "1" Then
+        Dim nodo As Xml.XmlNode
+        For Each nodo In Doc.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() Then
+                    If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(cof.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(cof.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -96,31 +96,31 @@ Partial Public Class OrdenTrabajoSolucion
     ''' updated; no key is added.
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim vfint As Reflection.Assembly
+        Dim ensamblado As Reflection.Assembly
         Dim Ruta As String
         Dim Act As String
-        vfint = Reflection.Assembly.GetExecutingAssembly
-        Ruta = vfint.Location
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
         Act = Ruta
         Act = IO.Path.GetDirectoryName(Ruta)
         Dim FInfo As New IO.FileInfo(Act & "\ElriVo.xml")
         Dim Doc As New Xml.XmlDocument
         Doc.Load(FInfo.FullName)
-        Dim cof As Xml.XmlNode
-        For Each cof In Doc.Item("configuration").Item("Usuario")
-            If cof.Name = "add" Then
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString() Then
+        Dim nodo As Xml.XmlNode
+        For Each nodo In Doc.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() Then
                     If Me.WindowState = FormWindowState.Maximized Then
-                        cof.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        cof.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    cof.Attributes.GetNamedItem("value").Value = Color1
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If cof.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    cof.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next

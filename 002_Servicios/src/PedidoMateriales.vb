@@ -95,22 +95,22 @@ Public Class PedidoMateriales
         Dim fic As System.IO.FileInfo = New System.IO.FileInfo(archivo + "\ElriVo.xml")
         Dim xmld As New Xml.XmlDocument
         xmld.Load(fic.FullName)
-        Dim NW As Xml.XmlNode
-        For Each NW In xmld.Item("configuration").Item("Usuario")
-            If NW.Name = "add" Then
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
-                    If NW.Attributes.GetNamedItem("value").Value = "1" Then
+        Dim nodo As Xml.XmlNode
+        For Each nodo In xmld.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                    If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         WindowState = FormWindowState.Maximized
                     Else : WindowState = FormWindowState.Normal
                     End If
                 End If
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
 
-                    TopLeftColor.Color = ColorDesdeNombre(NW.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
 
-                    BottomRightColor.Color = ColorDesdeNombre(NW.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -126,20 +126,20 @@ Public Class PedidoMateriales
         Dim fic As System.IO.FileInfo = New System.IO.FileInfo(archivo + "\ElriVo.xml")
         Dim xmld As New Xml.XmlDocument
         xmld.Load(fic.FullName)
-        Dim NW As Xml.XmlNode
-        For Each NW In xmld.Item("configuration").Item("Usuario")
-            If NW.Name = "add" Then
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+        Dim nodo As Xml.XmlNode
+        For Each nodo In xmld.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If WindowState = FormWindowState.Maximized Then
-                        NW.Attributes.GetNamedItem("value").Value = "1"
-                    Else : NW.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
+                    Else : nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    NW.Attributes.GetNamedItem("value").Value = Color1
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If NW.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    NW.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next

@@ -151,7 +151,7 @@ Partial Public Class Presupuesto
     ''' </summary>
     Private Sub MakeTotales()
         Dim i As Integer
-        Dim vperc As Decimal
+        Dim valorFila As Decimal
 
         Dim ImporteExenta As Decimal
         Dim ImporteGravada As Decimal
@@ -177,14 +177,14 @@ Partial Public Class Presupuesto
 
             ' Each row must hold numeric Exenta, Gravada, Iva, Descuento and cantidad; a DBNull
             ' value fails the conversion to Decimal.
-            vperc = detPresupuesto.Rows(i - 1)("Exenta")
-            ImporteExenta = ImporteExenta + vperc
+            valorFila = detPresupuesto.Rows(i - 1)("Exenta")
+            ImporteExenta = ImporteExenta + valorFila
 
-            vperc = detPresupuesto.Rows(i - 1)("Gravada")
-            ImporteGravada = ImporteGravada + vperc
+            valorFila = detPresupuesto.Rows(i - 1)("Gravada")
+            ImporteGravada = ImporteGravada + valorFila
 
-            vperc = detPresupuesto.Rows(i - 1)("Iva")
-            ImporteIva = ImporteIva + vperc
+            valorFila = detPresupuesto.Rows(i - 1)("Iva")
+            ImporteIva = ImporteIva + valorFila
 
             ' A row's discount counts as taxed when its IVA is above zero; zero or negative IVA
             ' puts it in the exempt discount.
@@ -195,12 +195,12 @@ Partial Public Class Presupuesto
             End If
 
 
-            vperc = detPresupuesto.Rows(i - 1)("Descuento")
-            ImporteDescuento = ImporteDescuento + vperc
+            valorFila = detPresupuesto.Rows(i - 1)("Descuento")
+            ImporteDescuento = ImporteDescuento + valorFila
 
-            vperc = detPresupuesto.Rows(i - 1)("cantidad")
-            ImporteCantidad = ImporteCantidad + vperc
-            vperc = 0
+            valorFila = detPresupuesto.Rows(i - 1)("cantidad")
+            ImporteCantidad = ImporteCantidad + valorFila
+            valorFila = 0
         Next
 
 

@@ -317,15 +317,15 @@ Public Class Recepcion
         AgregarNuevoDetalle()
         Me.dtDetalle.Rows.Clear()
         Dim p As Integer
-        Dim STotalRenglon As Decimal
+        Dim cantidad As Decimal
 
         Try
             For p = 0 To dtDetalle.Rows.Count - 1
                 txtProducto.Tag = dtDetalle.Rows(p).Item("CODTIPOSERVICIO")
                 txtProducto.Text = dtDetalle.Rows(p).Item("NUMTIPOSERVICIO")
                 lblProducto.Text = dtDetalle.Rows(p).Item("DESTIPOSERVICIO")
-                STotalRenglon = dtDetalle.Rows(p).Item("CANTIDAD")
-                txtCantidad.TextoSQL(STotalRenglon)
+                cantidad = dtDetalle.Rows(p).Item("CANTIDAD")
+                txtCantidad.TextoSQL(cantidad)
                 txtFalla.Text = dtDetalle.Rows(p).Item("FALLA")
                 txtObservacion.Text = dtDetalle.Rows(p).Item("OBSERVACION")
 

@@ -745,8 +745,8 @@ Public Class VentaGarantia
 
     Private Sub cmdReporte_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdReporte.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim basura As String = InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico")
-            If basura = "2" Then
+            Dim respuesta As String = InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico")
+            If respuesta = "2" Then
                 tipo = 1
             Else
                 tipo = 0

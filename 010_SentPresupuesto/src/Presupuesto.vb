@@ -120,10 +120,10 @@ Public Class Presupuesto
                 precio_lista = detalles.Rows(i).Item("precioVentaLista")
                 precio_lista = precio_lista.Replace(".", "")
                 precio_lista = precio_lista.Replace(",", ".")
-                Dim costo_ultimo As String
-                costo_ultimo = detalles.Rows(i).Item("CostoPromedio")
-                costo_ultimo = costo_ultimo.Replace(".", "")
-                costo_ultimo = costo_ultimo.Replace(",", ".")
+                Dim costoPromedio As String
+                costoPromedio = detalles.Rows(i).Item("CostoPromedio")
+                costoPromedio = costoPromedio.Replace(".", "")
+                costoPromedio = costoPromedio.Replace(",", ".")
                 Dim UltimoCosto As String
                 UltimoCosto = detalles.Rows(i).Item("UltimoCosto")
                 UltimoCosto = UltimoCosto.Replace(".", "")

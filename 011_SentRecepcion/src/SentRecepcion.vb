@@ -42,7 +42,7 @@ Public Class SentRecepcion
                              ByVal chofer As String, ByVal nrobomba As String) As Boolean
 
         Dim codigo As Long
-        Dim signo As String
+        Dim cantidad As String
 
         ser.Abrir(sqlc)
         myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "InsertarRecepcion")
@@ -106,15 +106,15 @@ Public Class SentRecepcion
             For i = 0 To detalle.Rows.Count - 1
                 ' A dot is always taken as a thousands separator and a comma as the decimal mark:
                 ' "1.234,5" becomes 1234.5. The text "2.5" becomes 25.
-                signo = detalle.Rows(i).Item("CANTIDAD")
-                signo = signo.Replace(".", "").Replace(",", ".")
+                cantidad = detalle.Rows(i).Item("CANTIDAD")
+                cantidad = cantidad.Replace(".", "").Replace(",", ".")
 
                 ' LINEA numbers the lines from 1 in DataTable order. DsRecorrerDetalle sorts by
                 ' this column.
                 sql = sql + "INSERT INTO OTRECEPCIONDETALLE(LINEA, CODRECEPCION, CODTIPOSERVICIO, CANTIDAD, FALLA, OBSERVACION) VALUES(" + CStr(i + 1) + ", " + CStr(codigo) + ", @CODTIPOSERVICIO" & i & _
                           ", @CANTIDAD" & i & ", @FALLA" & i & ", @OBSERVACION" & i & ")" & vbCrLf & ""
                 cmd.Parameters.AddWithValue("@CODTIPOSERVICIO" & i, detalle.Rows(i).Item("CODTIPOSERVICIO"))
-                cmd.Parameters.AddWithValue("@CANTIDAD" & i, Decimal.Parse(signo, NumberStyles.Float, CultureInfo.InvariantCulture))
+                cmd.Parameters.AddWithValue("@CANTIDAD" & i, Decimal.Parse(cantidad, NumberStyles.Float, CultureInfo.InvariantCulture))
                 cmd.Parameters.AddWithValue("@FALLA" & i, detalle.Rows(i).Item("FALLA").ToString())
                 cmd.Parameters.AddWithValue("@OBSERVACION" & i, detalle.Rows(i).Item("OBSERVACION").ToString())
             Next
@@ -213,7 +213,7 @@ Public Class SentRecepcion
                               Optional ByVal chofer As String = "NULL", Optional ByVal nrobomba As String = "NULL") As Boolean
 
 
-        Dim signo As String
+        Dim cantidad As String
 
         ser.Abrir(sqlc)
         myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "ModificarRecepcion")
@@ -258,13 +258,13 @@ Public Class SentRecepcion
             ' An empty table leaves an empty command below, which throws and rolls back the whole
             ' edit.
             For i = 0 To detalle.Rows.Count - 1
-                signo = detalle.Rows(i).Item("CANTIDAD")
-                signo = signo.Replace(".", "").Replace(",", ".")
+                cantidad = detalle.Rows(i).Item("CANTIDAD")
+                cantidad = cantidad.Replace(".", "").Replace(",", ".")
 
                 sql = sql + "INSERT INTO OTRECEPCIONDETALLE(LINEA, CODRECEPCION, CODTIPOSERVICIO, CANTIDAD, FALLA, OBSERVACION) VALUES(" + CStr(i + 1) + ", " + CStr(codigo) + ", @CODTIPOSERVICIO" & i & _
                           ", @CANTIDAD" & i & ", @FALLA" & i & ", @OBSERVACION" & i & ")" & vbCrLf
                 cmd.Parameters.AddWithValue("@CODTIPOSERVICIO" & i, detalle.Rows(i).Item("CODTIPOSERVICIO"))
-                cmd.Parameters.AddWithValue("@CANTIDAD" & i, Decimal.Parse(signo, NumberStyles.Float, CultureInfo.InvariantCulture))
+                cmd.Parameters.AddWithValue("@CANTIDAD" & i, Decimal.Parse(cantidad, NumberStyles.Float, CultureInfo.InvariantCulture))
                 cmd.Parameters.AddWithValue("@FALLA" & i, detalle.Rows(i).Item("FALLA").ToString())
                 cmd.Parameters.AddWithValue("@OBSERVACION" & i, detalle.Rows(i).Item("OBSERVACION").ToString())
             Next
