@@ -24,7 +24,7 @@ Partial Class Imagen
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents TrackBar1 As System.Windows.Forms.TrackBar
-    Friend WithEvents Barra As BarraProgreso
+    Friend WithEvents Barra As System.Windows.Forms.ProgressBar
     Friend WithEvents cmdAbrir As System.Windows.Forms.Button
     Friend WithEvents cmdContorno As System.Windows.Forms.Button
     Friend WithEvents cmdOriginal As System.Windows.Forms.Button
@@ -41,7 +41,7 @@ Partial Class Imagen
         Me.TextBox2 = New System.Windows.Forms.TextBox
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.TrackBar1 = New System.Windows.Forms.TrackBar
-        Me.Barra = New BarraProgreso
+        Me.Barra = New System.Windows.Forms.ProgressBar
         Me.cmdAbrir = New System.Windows.Forms.Button
         Me.cmdContorno = New System.Windows.Forms.Button
         Me.cmdOriginal = New System.Windows.Forms.Button

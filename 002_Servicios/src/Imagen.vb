@@ -45,19 +45,3 @@ Public Class Imagen
     End Sub
 
 End Class
-
-''' <summary>
-''' Barra de avance de Imagenes.Brillo/Contorno, que le asignan Max y Value.
-''' </summary>
-Public Class BarraProgreso
-    Inherits System.Windows.Forms.ProgressBar
-
-    Public Property Max() As Integer
-        Get
-            Return Me.Maximum
-        End Get
-        Set(ByVal value As Integer)
-            Me.Maximum = value
-        End Set
-    End Property
-End Class

@@ -45,7 +45,7 @@ Module Imagenes
         largo = m.Width
         alto = m.Height
         ReDim mColor(alto, largo)
-        barra.max = largo
+        barra.Maximum = largo
         barra.Visible = True
         Dim i As Integer, j As Integer
         For j = 0 To largo - 1
@@ -74,7 +74,7 @@ Module Imagenes
         largo = m.Width
         alto = m.Height
         ReDim mContorno(largo, alto)
-        barra.max = alto
+        barra.Maximum = alto
         barra.Visible = True
         Dim i As Integer, j As Integer
         For i = 0 To alto - 1
