@@ -630,7 +630,7 @@ Partial Public Class Acceso
     Private Sub cbNombreEmpresa_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cbNombreEmpresa.KeyPress
         Dim tec As Short
         tec = Microsoft.VisualBasic.Asc(e.KeyChar)
-        If tec = 13 Then
+        If tec = Keys.Enter Then
             CargarSucursal(cbNombreEmpresa.SelectedValue)
             cbSucursal.Focus()
         End If
@@ -639,7 +639,7 @@ Partial Public Class Acceso
     Private Sub cbSucursal_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cbSucursal.KeyPress
         Dim tec As Short
         tec = Microsoft.VisualBasic.Asc(e.KeyChar)
-        If tec = 13 Then
+        If tec = Keys.Enter Then
             TextBox1.Focus()
         End If
     End Sub

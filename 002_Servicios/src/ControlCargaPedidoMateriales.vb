@@ -480,125 +480,125 @@ Public Class ControlCargaPedidoMateriales
     End Sub
   
     ''' <summary>
-    ''' 38 and 40 are Up and Down. The arrows cycle through the fields in Enter order and wrap from
-    ''' TxtMoneda1 back to TextBox1. Enter on TxtMoneda1 goes to cmdMostrar instead.
+    ''' The Up and Down arrows cycle through the fields in Enter order and wrap from TxtMoneda1
+    ''' back to TextBox1. Enter on TxtMoneda1 goes to cmdMostrar instead.
     ''' </summary>
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TxtMoneda1.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox2.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox1.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox5.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox5.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox2.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox6.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox5.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox7.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox6.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox8.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox7.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox9.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox9.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox8.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox10.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox10.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox9.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 Fecha1.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox10.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 Fecha2.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub Fecha2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha2.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 Fecha1.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox19.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TextBox19_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox19.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 Fecha2.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TxtMoneda1.Focus()
                 e.Handled = True
         End Select
     End Sub
     Private Sub TxtMoneda1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox19.Focus()
                 e.Handled = True
-            Case 40
+            Case Keys.Down
                 TextBox1.Focus()
                 e.Handled = True
         End Select

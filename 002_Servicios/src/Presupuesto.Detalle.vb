@@ -367,9 +367,9 @@ Partial Public Class Presupuesto
 
     Private Sub TextBox21_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox21.KeyDown
         Select Case e.KeyCode
-            Case 38 'arriba
+            Case Keys.Up
                 TextBox7.Focus()
-            Case 40 'abajo
+            Case Keys.Down
                 TextBox18.Focus()
         End Select
     End Sub
@@ -546,9 +546,9 @@ Partial Public Class Presupuesto
 
     Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox5.KeyDown
         Select Case e.KeyCode
-            Case 38 'arriba
+            Case Keys.Up
                 TextBox2.Focus()
-            Case 40 'abajo
+            Case Keys.Down
                 TextBox21.Focus()
         End Select
     End Sub
