@@ -430,7 +430,6 @@ Partial Public Class Acceso
 
         ensXML = System.Reflection.Assembly.GetExecutingAssembly
         sNombreAp = ensXML.Location()
-        objDirectorio = sNombreAp
         objDirectorio = Path.GetDirectoryName(sNombreAp)
         objArchivo = New FileInfo(objDirectorio & "\ElriVo.xml")
         Dim xmlDocument As XmlDocument = New XmlDocument
@@ -466,7 +465,6 @@ Partial Public Class Acceso
         color2 = BottomRightColor.Color.Name.ToString
         ensXML = System.Reflection.Assembly.GetExecutingAssembly
         sNombreAp = ensXML.Location()
-        objDirectorio = sNombreAp
         objDirectorio = Path.GetDirectoryName(sNombreAp)
         objArchivo = New FileInfo(objDirectorio & "\ElriVo.xml")
         Dim xmlDocument As XmlDocument = New XmlDocument
@@ -591,7 +589,6 @@ Partial Public Class Acceso
 
             ensXML = System.Reflection.Assembly.GetExecutingAssembly
             sNombreAp = ensXML.Location()
-            objDirectorio = sNombreAp
             objDirectorio = Path.GetDirectoryName(sNombreAp)
             objArchivo = New FileInfo(objDirectorio & "\Total.xml")
             Dim xmlDocument As XmlDocument = New XmlDocument

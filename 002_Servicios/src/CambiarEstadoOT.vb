@@ -116,7 +116,6 @@ Public Class CambiarEstadoOT
         Dim s As String
         s = ass.Location
         Dim ubicacion As String
-        ubicacion = s
         ubicacion = System.IO.Path.GetDirectoryName(s)
         Dim fi As FileInfo
         fi = New FileInfo(ubicacion + "\ElriVo.xml")
@@ -173,7 +172,6 @@ Public Class CambiarEstadoOT
         Dim s As String
         s = ass.Location
         Dim ubicacion As String
-        ubicacion = s
         ubicacion = System.IO.Path.GetDirectoryName(s)
         Dim fi As FileInfo
         fi = New FileInfo(ubicacion + "\ElriVo.xml")

@@ -62,7 +62,6 @@ Partial Public Class FiltroGarteRo
         ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
         strPath = ensamblado.Location
 
-        sPath = strPath
         sPath = Path.GetDirectoryName(strPath)
 
         Dim archivo As New System.IO.FileInfo(sPath + "\ElriVo.xml")
@@ -96,7 +95,6 @@ Partial Public Class FiltroGarteRo
         ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
         strPath = ensamblado.Location
 
-        sPath = strPath
         sPath = Path.GetDirectoryName(strPath)
 
         Dim archivo As New System.IO.FileInfo(sPath + "\ElriVo.xml")

@@ -62,7 +62,6 @@ Public Class MovimientoDevolucionMateriales
         Dim strRuta As String
         Dim strFolder As String
         strFolder = assembly.Location
-        strRuta = strFolder
         strRuta = Path.GetDirectoryName(strFolder)
         Dim Archivo As New FileInfo(strRuta & "\ElriVo.xml")
         Dim doc As New XmlDocument
@@ -101,7 +100,6 @@ Public Class MovimientoDevolucionMateriales
         Dim strRuta As String
         Dim strFolder As String
         strFolder = assembly.Location
-        strRuta = strFolder
         strRuta = Path.GetDirectoryName(strFolder)
         Dim Archivo As New FileInfo(strRuta & "\ElriVo.xml")
         Dim doc As New XmlDocument

@@ -81,7 +81,6 @@ Partial Public Class OrdenTrabajoManoObra
         Dim RutaAssembly As String
 
         NombreAssembly = MiAssembly.Location
-        RutaAssembly = NombreAssembly
         RutaAssembly = Path.GetDirectoryName(NombreAssembly)
         Dim fi As New FileInfo(RutaAssembly & "\ElriVo.xml")
         Dim xmldoc As New XmlDocument()
@@ -135,7 +134,6 @@ Partial Public Class OrdenTrabajoManoObra
         Dim RutaAssembly As String
 
         NombreAssembly = MiAssembly.Location
-        RutaAssembly = NombreAssembly
         RutaAssembly = Path.GetDirectoryName(NombreAssembly)
         Dim fi As New FileInfo(RutaAssembly & "\ElriVo.xml")
         Dim xmldoc As New XmlDocument()

@@ -52,7 +52,6 @@ Partial Public Class OrdenTrabajoSolucion
         Dim Act As String
         ensamblado = Reflection.Assembly.GetExecutingAssembly
         Ruta = ensamblado.Location
-        Act = Ruta
         Act = IO.Path.GetDirectoryName(Ruta)
         Dim FInfo As New IO.FileInfo(Act & "\ElriVo.xml")
         Dim Doc As New Xml.XmlDocument
@@ -101,7 +100,6 @@ Partial Public Class OrdenTrabajoSolucion
         Dim Act As String
         ensamblado = Reflection.Assembly.GetExecutingAssembly
         Ruta = ensamblado.Location
-        Act = Ruta
         Act = IO.Path.GetDirectoryName(Ruta)
         Dim FInfo As New IO.FileInfo(Act & "\ElriVo.xml")
         Dim Doc As New Xml.XmlDocument

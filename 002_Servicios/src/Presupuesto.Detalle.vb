@@ -335,8 +335,7 @@ Partial Public Class Presupuesto
                 Exit Sub
             End If
 
-            Dim desc As String = funcion.Descripcion_Tabla("DESLISTA", "TIPOLISTA", "NUMLISTA", TextBox21.Text, EmpCodigo)
-            Label39.Text = desc
+            Label39.Text = funcion.Descripcion_Tabla("DESLISTA", "TIPOLISTA", "NUMLISTA", TextBox21.Text, EmpCodigo)
             listaprecio = TextBox21.Tag
         End If
     End Sub

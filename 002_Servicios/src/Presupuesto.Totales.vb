@@ -260,7 +260,6 @@ Partial Public Class Presupuesto
         Dim i, contador As Integer
         Dim precio, cotizacionListaPrecio, precioventaDolar, cotizacionDocumento As Decimal
 
-        Dim dts7 As DataSet
         Dim CODIGO_MONEDA_COMPRA As Long
         Dim COD_LISTA_PRECIO As Long
 

@@ -295,7 +295,7 @@ Module Principal
         Dim indice, indice2 As Integer
         For indice = 0 To MDI.MdiChildren.Length - 1
             AsignarEventos(MDI.MdiChildren(indice))
-            For indice2 = 0 To CType(MDI.MdiChildren(indice).Controls.Count - 1, Integer)
+            For indice2 = 0 To MDI.MdiChildren(indice).Controls.Count - 1
                 AsignarEventos(MDI.MdiChildren(indice).Controls.Item(indice2))
             Next
         Next
@@ -338,8 +338,7 @@ Module Principal
     Public Sub Configuraciones()
         Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim AsmPath As String = Asm.Location
-        Dim Ruta As String = AsmPath
-        Ruta = IO.Path.GetDirectoryName(AsmPath)
+        Dim Ruta As String = IO.Path.GetDirectoryName(AsmPath)
 
         Dim Fichero As New IO.FileInfo(Ruta & "\ElriVo.XML")
         Dim Xml As New XmlDocument
@@ -360,10 +359,9 @@ Module Principal
         Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim AsmPath As String = Asm.Location
         Dim usuarios As New sentUsuarios.sentUsuarios
-        Dim Ruta As String = AsmPath
+        Dim Ruta As String = IO.Path.GetDirectoryName(AsmPath)
         Dim nombre As String
         Dim SisCodigo As Long
-        Ruta = IO.Path.GetDirectoryName(AsmPath)
         Dim Fichero As New IO.FileInfo(Ruta & "\ElriVo.xml")
         Dim Xml As New XmlDocument
         Xml.Load(Fichero.FullName)
@@ -465,10 +463,7 @@ Module Principal
             Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
             Dim AsmPath As String = Asm.Location
             Dim FileInfoString As String
-            Dim Ruta As String = AsmPath
-            Dim Archivo As New IO.FileInfo(Ruta)
             FileInfoString = CStr(IO.File.GetLastWriteTime(AsmPath))
-            Dim pathexe As String = Archivo.ToString
             ' The stored date text is compared with the file's last write time as formatted by the
             ' current culture. Any difference, including format alone, counts as an update. An
             ' empty date, or no row read (Nothing equals "" here), is treated as up to date.

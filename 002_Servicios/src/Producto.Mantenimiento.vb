@@ -348,7 +348,7 @@ Partial Public Class Producto
         ' subcategory or brand using filtro, and each filter text ends at "CODEMPRESA =" without a
         ' value. With no selection (index -1) no search runs, but the key check below still reads
         ' Campo_clave_tablas.
-        Select Case CInt(FlatComboBox1.SelectedIndex)
+        Select Case FlatComboBox1.SelectedIndex
             Case 0
                 MdBuscador.Buscar_Tabla("PRODUCTOS", "DESPRODUCTO", "CODPRODUCTO", "CODIGOBARRA", "Buscar Productos", "", "", "", "CODIGOORIGINAL", "Código Original", "CONVERT(VARCHAR, FECHAINGRESO, 103)", "Ingreso", "", "", "", "", "")
             Case 1

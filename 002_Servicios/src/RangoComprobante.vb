@@ -74,7 +74,6 @@ Public Class RangoComprobante
 
         Dim padre As String
 
-        padre = Ruta
         padre = Path.GetDirectoryName(Ruta)
         Dim Archivo As New FileInfo(padre + "\" + "ElriVo.xml")
         Dim xDoc As New System.Xml.XmlDocument
@@ -111,7 +110,6 @@ Public Class RangoComprobante
 
         Dim padre As String
 
-        padre = Ruta
         padre = Path.GetDirectoryName(Ruta)
         Dim Archivo As New FileInfo(padre + "\" + "ElriVo.xml")
         Dim xDoc As New System.Xml.XmlDocument

@@ -7,7 +7,6 @@ Public Class frmEmail
 
             ADJUNTO = New Attachment(OpenFileDialog1.FileName)
 
-            Dim ROWEST As String = OpenFileDialog1.FileName
             ' Shows only the file name, so "C:\docs\a.pdf" becomes "a.pdf". A name with no "\" is
             ' shown whole.
             TextBoxARCHIVO.Text = OpenFileDialog1.FileName.Remove(0, OpenFileDialog1.FileName.LastIndexOf("\") + 1)
