@@ -598,7 +598,7 @@ Partial Public Class OrdenTrabajoSolucion
             TextBox10.Text = Principal.funcion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", TextBox10.Tag, Principal.EmpCodigo)
 
             TextBox11.Tag = Principal.funcion.Descripcion_Tabla("CODIVA", "PRODUCTOS", "CODPRODUCTO", MdBuscador.Campo_clave_tablas, Principal.EmpCodigo)
-            TextBox11.Text = Principal.funcion.Descripcion_Tabla("NUMIVA", "IVA", "CODIVA", TextBox11.Tag, Principal.EmpCodigo)
+            TextBox11.Text = Principal.funcion.Descripcion_Tabla("LTRIM(STR(PORCENTAJEIVA, 9, " & Principal.CANDECIMALESCANTIDAD & "))", "IVA", "CODIVA", TextBox11.Tag, Principal.EmpCodigo)
 
             TxtMoneda4.Text = 1
 

@@ -248,7 +248,7 @@ Partial Public Class OrdenTrabajoSolucion
         MakeTableDetalleSolucion()
         ' The default IVA and currency are the rows whose PRIORIDAD is 1 for this company.
         CodIVA = sentFuncion.Validar_Tabla("CODIVA", "IVA", "PRIORIDAD", "1", EmpCodigo)
-        DesIVA = sentFuncion.Descripcion_Tabla("NUMIVA", "IVA", "CODIVA", CodIVA, EmpCodigo)
+        DesIVA = sentFuncion.Descripcion_Tabla("LTRIM(STR(PORCENTAJEIVA, 9, " & CANDECIMALESCANTIDAD & "))", "IVA", "CODIVA", CodIVA, EmpCodigo)
         CodMoneda = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "PRIORIDAD", "1", EmpCodigo)
         DesMoneda = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CodMoneda, EmpCodigo)
 

@@ -31,9 +31,10 @@ Partial Public Class OrdenTrabajoSolucion
                     ' chosen earlier for this line.
                     TextBox10.Tag = TextBox17.Tag
                     TextBox10.Text = TextBox17.Text
-                    ' Tag keeps the product's CODIVA, and the text shows that rate's NUMIVA.
+                    ' Tag keeps the product's CODIVA, and the text shows that rate's percentage as the
+                    ' IVA lookup does.
                     TextBox11.Tag = funcion.Descripcion_Tabla("CODIVA", "PRODUCTOS", "CODPRODUCTO", Campo_clave_tablas, EmpCodigo)
-                    TextBox11.Text = funcion.Descripcion_Tabla("NUMIVA", "IVA", "CODIVA", TextBox11.Tag, EmpCodigo)
+                    TextBox11.Text = funcion.Descripcion_Tabla("LTRIM(STR(PORCENTAJEIVA, 9, " & CANDECIMALESCANTIDAD & "))", "IVA", "CODIVA", TextBox11.Tag, EmpCodigo)
                     ' A newly picked product starts with a quantity of 1, and the cursor lands on
                     ' the quantity.
                     TxtMoneda4.Text = 1

@@ -38,6 +38,8 @@ Public Class OrdenTrabajoSolucionTest
         End Using
         Assert.Equal("REPUESTO 9310", f.TextBox6.Text)
         Assert.Equal("55000", f.TxtMoneda1.Text)
+        ' El IVA se muestra como porcentaje, como lo pone la búsqueda de IVA y lo valida el campo.
+        Assert.Equal("10.00", f.TextBox11.Text)
         f.TxtMoneda4.Text = "2"
         Teclear(f.TxtMoneda4, ChrW(13))
         Assert.Equal("110000", f.TxtMoneda3.Text)
@@ -58,10 +60,11 @@ Public Class OrdenTrabajoSolucionTest
     <Fact>
     Public Sub UnPrecioEnOtraMonedaSePasaAGuaraniesConLaCotizacionVigente()
         ' Una moneda con una cotización vieja más alta y la del día con decimales; el repuesto vale 20 + IVA.
+        OT.Repuesto()
         Sql("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, DECIMALES, PRIORIDAD) VALUES (9311, 1, 'EU', 'EUROS', 2, 0); " & _
             "INSERT INTO COTIZACION (CODCOTIZACION, CODEMPRESA, CODMONEDA, FECHA, FACTORCOMPRA, FACTORVENTA) VALUES (9311, 1, 9311, '20100101', 7900, 8000); " & _
             "INSERT INTO COTIZACION (CODCOTIZACION, CODEMPRESA, CODMONEDA, FECHA, FACTORCOMPRA, FACTORVENTA) VALUES (9312, 1, 9311, CONVERT(DATETIME, CONVERT(VARCHAR(8), GETDATE(), 112)), 7400, 7500.5); " & _
-            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9311, 1, 'REP9311', 'REPUESTO EN EUROS', 1, 1, 9311, 1, 0); " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9311, 1, 'REP9311', 'REPUESTO EN EUROS', 1, 9310, 9311, 1, 0); " & _
             "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9311, 1, 1, 1, 9311, 1, 20)")
         Dim f As OrdenTrabajoSolucion = Abierta(OT.Grabada("Euros " & Now.Ticks))
         f.cmdModificar.PerformClick()
@@ -72,6 +75,7 @@ Public Class OrdenTrabajoSolucionTest
         End Using
         Assert.Equal("GS", f.TextBox10.Text)
         Assert.Equal("165011", f.TxtMoneda1.Text)
+        Assert.Equal("10.00", f.TextBox11.Text)
         f.cmdCancelar.PerformClick()
         f.Close()
     End Sub

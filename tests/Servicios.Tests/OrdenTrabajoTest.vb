@@ -272,12 +272,12 @@ End Class
 Friend NotInheritable Class OT
 
     ''' <summary>
-    ''' Un repuesto propio (REP9310, 50000 en la lista 1) con un IVA cuyo número es su porcentaje
-    ''' ('10'), como lo muestra y lo graba la pantalla de solución.
+    ''' Un repuesto propio (REP9310, 50000 en la lista 1) con un IVA del 10 % cuyo número ('I10') no es
+    ''' su porcentaje.
     ''' </summary>
     Public Shared Sub Repuesto()
         If CInt(Sql("SELECT COUNT(*) FROM PRODUCTOS WHERE CODPRODUCTO = 9310")) > 0 Then Exit Sub
-        Sql("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD) VALUES (9310, 1, '10', 'IVA 10 %', 10, 1.1, 0); " & _
+        Sql("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD) VALUES (9310, 1, 'I10', 'IVA 10 %', 10, 1.1, 0); " & _
             "INSERT INTO PRODUCTOS (CODPRODUCTO, CODEMPRESA, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODIVA, CODMONEDA, PRODUCTOACTIVO, GARANTIA) VALUES (9310, 1, 'REP9310', 'REPUESTO 9310', 1, 9310, 1, 1, 0); " & _
             "INSERT INTO PRECIO (CODEMPRESA, CODPRODUCTO, CODLISTA, CODTIPOCLIENTE, CODSUCURSAL, CODMONEDA, CODPRIORIDAD, PRECIOVENTA) VALUES (1, 9310, 1, 1, 1, 1, 1, 50000)")
     End Sub
