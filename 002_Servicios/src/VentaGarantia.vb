@@ -804,7 +804,7 @@ Public Class VentaGarantia
             If cmdGrabar.Enabled = False Then Exit Sub
             Dim c As Long
             c = funcion.Validar_Tabla("CODVTAGARANTIA", "VENTASGARANTIA", "SERIE", TextBox3.Text, CStr(EmpCodigo))
-            If c > 0 Then
+            If c > 0 AndAlso Not (cmdGrabar.Text = "&Grabar Mod." AndAlso c = Val(TextBox1.Tag)) Then
                 Mensaje("El Nro. de Serie ingresado ya existe, verifique")
                 TextBox3.Focus()
             End If

@@ -123,6 +123,10 @@ Public Class VentaGarantiaTest
         Assert.Equal("01/12/2026", f.Fecha1.Text)
         Assert.Equal("11/12/2026", f.Label10.Text)
         f.cmdModificar.PerformClick()
+        ' Su propia serie, al dejar el campo sin cambiarla, no se avisa como repetida.
+        LimpiarAviso()
+        Validar(f.TextBox3)
+        Assert.Equal("", Aviso())
         Poner(f.TextBox4, "2")
         f.ComboBox1.SelectedValue = "M"
         Using c As New Contestador()
